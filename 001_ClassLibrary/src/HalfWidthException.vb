@@ -1,0 +1,51 @@
+''' <summary>
+''' Signals a value that is not half-width digits; Param1 takes the item name and Param2 the
+''' offending value, in that order.
+''' </summary>
+Public Class HalfWidthException
+    Inherits Exception
+
+    Private _Param1 As String
+
+    Private _Param2 As String
+
+    ''' <summary>
+    ''' Both fields become "" rather than Nothing.
+    ''' </summary>
+    Public Sub New()
+        MyClass.New("", "")
+    End Sub
+
+    Public Sub New(ByVal param1 As String, ByVal param2 As String)
+        _Param1 = param1
+        _Param2 = param2
+    End Sub
+
+    Public Overrides ReadOnly Property Message() As String
+        Get
+            If MyBase.Message Is Nothing _
+                Or MyBase.Message = "" Then
+
+                Return "半角数字以外の値です。"
+            Else
+                Return MyBase.Message
+            End If
+        End Get
+    End Property
+
+    ''' <summary>項目名</summary>
+    Public ReadOnly Property Param1()
+        Get
+            Return _Param1
+        End Get
+    End Property
+
+
+    ''' <summary>値</summary>
+    Public ReadOnly Property Param2()
+        Get
+            Return _Param2
+        End Get
+    End Property
+
+End Class
