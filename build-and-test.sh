@@ -1,0 +1,15 @@
+#!/bin/bash
+# Builds every part and runs every test assembly with the xunit console runner under Mono and Xvfb.
+set -euo pipefail
+cd "$(dirname "$0")"
+dotnet build BeltDesignProgram.slnx -nologo -v q
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+mapfile -t tests < <(ls */tests/bin/Debug/*.Tests.dll 2>/dev/null)
+[ ${#tests[@]} -gt 0 ] || { echo "no test assemblies"; exit 1; }
+export MONO_IOMAP=all PATH="$PWD/stubs/bin:$PATH"
+rc=0
+xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "${tests[@]}" -noshadow -xml TestResults.xml || rc=$?
+passed=$(grep -o 'result="Pass"' TestResults.xml | wc -l || true)
+failed=$(grep -o 'result="Fail"' TestResults.xml | wc -l || true)
+echo "$passed passed, $failed failed"
+exit $rc
