@@ -4,7 +4,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build BeltDesignProgram.slnx -nologo -v q
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
-mapfile -t tests < <(ls */tests/bin/Debug/*.Tests.dll 2>/dev/null)
+mapfile -t tests < <(grep -o '[^"]*/tests/[^"/]*\.Tests\.[a-z]*proj' BeltDesignProgram.slnx | sed -E 's#/[^/]*\.([a-z]*proj)$#/bin/Debug/#' | while read -r d; do ls "$d"*.Tests.dll; done)
 [ ${#tests[@]} -gt 0 ] || { echo "no test assemblies"; exit 1; }
 export MONO_IOMAP=all PATH="$PWD/stubs/bin:$PATH"
 rc=0

@@ -4,6 +4,7 @@ using System.Xml;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 using ClassLibrary;
+using Utils = ClassLibrary.Utils;
 using GarneLor.My.Resources;
 using GarneLor.My;
 

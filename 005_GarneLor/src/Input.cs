@@ -17,6 +17,7 @@ namespace GarneLor
         private List<Drive> _DriveList;
         private List<Load> _LoadList;
         private BeltClassList _BeltClassList;
+        public enum DriveTypeUnit { TYPE_SINGLE = 0 }
 
         #region "生成／破棄"
         public Input()

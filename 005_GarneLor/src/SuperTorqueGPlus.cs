@@ -3,6 +3,7 @@ using System.Collections;
 using System.Windows.Forms;
 using ClassLibrary;
 using Microsoft.VisualBasic;
+using Microsoft.VisualBasic.CompilerServices;
 
 using static ClassLibrary.Utils;
 namespace GarneLor

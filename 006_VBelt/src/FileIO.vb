@@ -416,7 +416,7 @@ Public Class FileIO
 		' crtStdBeltList is called for the recommendation and the value is passed through
 		' config.FromLength.
 		If Main.Adjust.Adjustments.TargetLength = 0.0# Then
-			Main.Adjust.crtStdBeltList(Main.Recommend.GetRecommend(Adjust.RecommendID))
+			Main.Adjust.crtStdBeltList(Main.Recommend.GetRecommend(Main.Adjust.RecommendID))
 			TargetLengthStr = CStr(ClassLibrary.config.FromLength(Main.Adjust.NearlyStdBeltLength().StdBeltLength))
 		Else
 			TargetLengthStr = Main.Adjust.Adjustments.TargetLength.ToString()

@@ -252,7 +252,7 @@ Public Class Input
                     Dim TransRpm As Double
                     ' The speed follows the pitch ratio. For example, 1000 rpm with pitch 100 on
                     ' pulley 1 and 200 on this pulley gives 500 rpm.
-                    TransRpm = Rpm * (Inputc.GetLayout(1).Pitch / Inputc.GetLayout(i + 1).Pitch)
+                    TransRpm = Rpm * (Main.Inputc.GetLayout(1).Pitch / Main.Inputc.GetLayout(i + 1).Pitch)
                     If Rpm <> 0 Then
                         DrLoad += config.ToPower(TransPower, TransRpm)
                     End If
@@ -639,13 +639,13 @@ Public Class Input
         With Msg
             .Append("InputData >>>>>>>>>>>>>>>>>>>>>>>>>>>>>>").Append(vbCrLf)
             With Me.InputData
-                .Append("地域ID AreaID:").Append(.AreaID.ToString).Append(vbCrLf)
-                .Append("種類ID(0:自動) SpecID:").Append(.SpecID.ToString).Append(vbCrLf)
-                .Append("形ID(0:自動) FormID:").Append(.FormID.ToString).Append(vbCrLf)
-                .Append("回転方向(0:右 1:左) Rotation:").Append(.Rotation.ToString).Append(vbCrLf)
-                .Append("過負荷係数 SF:").Append(.SF.ToString).Append(vbCrLf)
-                .Append("動力単位(1:kW 2:W 3:HP 4:PS 5:Nm 6:Ncm 7:lbin 8:lbft) PowerUnit:").Append(.PowerUnit.ToString).Append(vbCrLf)
-                .Append("負荷入力種別(0:実負荷入力 1:モータ負荷入力) InputMode:").Append(.InputMode.ToString).Append(vbCrLf)
+                Msg.Append("地域ID AreaID:").Append(.AreaID.ToString).Append(vbCrLf)
+                Msg.Append("種類ID(0:自動) SpecID:").Append(.SpecID.ToString).Append(vbCrLf)
+                Msg.Append("形ID(0:自動) FormID:").Append(.FormID.ToString).Append(vbCrLf)
+                Msg.Append("回転方向(0:右 1:左) Rotation:").Append(.Rotation.ToString).Append(vbCrLf)
+                Msg.Append("過負荷係数 SF:").Append(.SF.ToString).Append(vbCrLf)
+                Msg.Append("動力単位(1:kW 2:W 3:HP 4:PS 5:Nm 6:Ncm 7:lbin 8:lbft) PowerUnit:").Append(.PowerUnit.ToString).Append(vbCrLf)
+                Msg.Append("負荷入力種別(0:実負荷入力 1:モータ負荷入力) InputMode:").Append(.InputMode.ToString).Append(vbCrLf)
             End With
             .Append("InputData <<<<<<<<<<<<<<<<<<<<<<<<<<<<<<").Append(vbCrLf)
         End With

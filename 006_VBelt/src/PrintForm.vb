@@ -14,7 +14,7 @@ Public Class PrintForm
 
             Dim VBelt As VBelt = Main.VBelt
             Dim Input As Input = Main.Input
-            Dim Inputc As Inputc = Main.Inputc
+            Dim Inputc As Input = Main.Inputc
             Dim ServiceFactor As ServiceFactor = Main.ServiceFactor
             Dim Recommend As Recommend = Main.Recommend
             Dim Adjust As Adjust = Main.Adjust

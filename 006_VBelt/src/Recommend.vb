@@ -227,12 +227,12 @@ Imports ClassLibrary
         ' Adjust.LayoutList and LayoutListB are indexed by the candidate's layout count, so
         ' both must hold at least that many entries.
         For lbIdx As Integer = 0 To PutRecommend.LayoutList.Count - 1
-            Layout = Adjust.LayoutList(lbIdx)
-            LayoutB = Adjust.LayoutListB(lbIdx)
+            Layout = Main.Adjust.LayoutList(lbIdx)
+            LayoutB = Main.Adjust.LayoutListB(lbIdx)
 
             '軸情報比較（座標のみチェック）
             If LayoutB.Xcoord <> Layout.Xcoord Or LayoutB.Ycoord <> Layout.Ycoord Then
-                Result.ResetAll()
+                Main.Result.ResetAll()
                 PutRecommend.ReCalc = Reculc.Notdone
             End If
 
@@ -250,13 +250,13 @@ Imports ClassLibrary
         Next
 
         'ベルト長さのセット
-        PutRecommend.CalcLength = Adjust.CalcLength
+        PutRecommend.CalcLength = Main.Adjust.CalcLength
         ' Both lengths take the unrounded adjusted length here, while CheckRead rounds
         ' BeltLength to two decimals.
-        PutRecommend.BeltLength = Adjust.CalcLength
+        PutRecommend.BeltLength = Main.Adjust.CalcLength
 
         'スパン長計算
-        PutRecommend.SumSpanLength = Calc.SumSpanLength(PutRecommend.LayoutList)
+        PutRecommend.SumSpanLength = Main.Calc.SumSpanLength(PutRecommend.LayoutList)
         ' The span total was computed from the updated layouts, so it must follow the loop.
         Me._BeltRecommendList(Me.RecommendID) = PutRecommend
     End Sub
@@ -275,7 +275,7 @@ Imports ClassLibrary
         Dim MinimumLimit As Double
         Dim Message As String
 
-        LoadTol = VFact.GetLoadTolerance()
+        LoadTol = Main.VFact.GetLoadTolerance()
         Dim MinSeq As Integer = Inputc.GetMinPulleyNo()
 
         Message = String.Empty
@@ -329,13 +329,13 @@ Imports ClassLibrary
                     End If
 
                     '最小内プーリ制限による除外チェック
-                    NarrowFlg = Calc.IsMinInnerPulley(_BeltRecommend.SpecID, _BeltRecommend.FormID, wBeltRecommendList, 1)
+                    NarrowFlg = Main.Calc.IsMinInnerPulley(_BeltRecommend.SpecID, _BeltRecommend.FormID, wBeltRecommendList, 1)
 
                     '外プーリ制限による除外チェック
                     If NarrowFlg = False Then
                         ' The outer and idler checks run only while the earlier checks pass,
                         ' so at most one of the three flags ends up True.
-                        MaxstarPowerFlg = Calc.IsMinInnerPulley(_BeltRecommend.SpecID, _BeltRecommend.FormID, wBeltRecommendList, 2)
+                        MaxstarPowerFlg = Main.Calc.IsMinInnerPulley(_BeltRecommend.SpecID, _BeltRecommend.FormID, wBeltRecommendList, 2)
 
                         'オイルプーリ制限によるチェック
                         If MaxstarPowerFlg = False Then
@@ -344,10 +344,10 @@ Imports ClassLibrary
                             ' candidates too, so the later FormID and InputMode checks read
                             ' the copy.
                             Inputc = GarneLor.DeepCopyHelper.DeepCopy(Of Input)(Main.Input)
-                            Dim OilMin As Double = VBelt.GetForm(_BeltRecommend.SpecID, _BeltRecommend.FormID).MinIdlerPulley
+                            Dim OilMin As Double = Main.VBelt.GetForm(_BeltRecommend.SpecID, _BeltRecommend.FormID).MinIdlerPulley
 
                             Dim _LayoutList As List(Of Layout) = Inputc.GetLayoutList()
-                            MaxstarWEDGEFlg = Calc.IsMinIdlerPulley(OilMin, _LayoutList, 2)
+                            MaxstarWEDGEFlg = Main.Calc.IsMinIdlerPulley(OilMin, _LayoutList, 2)
                         End If
                     End If
 
@@ -411,39 +411,39 @@ Imports ClassLibrary
                                     Dim BeltSpecObj As Object
                                     Select Case _BeltRecommend.SpecID
                                         Case E_BELT_TYPE.STANDARD
-                                            BeltSpecObj = New Standard(VBelt.GetSpecs)
+                                            BeltSpecObj = New Standard(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.REDBAND
-                                            BeltSpecObj = New Red(VBelt.GetSpecs)
+                                            BeltSpecObj = New Red(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.SUPERGOLD_C
-                                            BeltSpecObj = New Sgc(VBelt.GetSpecs)
+                                            BeltSpecObj = New Sgc(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.SUPERGOLD_I
-                                            BeltSpecObj = New Sgi(VBelt.GetSpecs)
+                                            BeltSpecObj = New Sgi(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.SUPERGOLD_U
-                                            BeltSpecObj = New Sgu(VBelt.GetSpecs)
+                                            BeltSpecObj = New Sgu(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.NARROWSERIES
-                                            BeltSpecObj = New Narrow(VBelt.GetSpecs)
+                                            BeltSpecObj = New Narrow(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.MAXSERIES_POWER, E_BELT_TYPE.SUPERHMEX_POWER
-                                            BeltSpecObj = New MaxstarPower(VBelt.GetSpecs)
+                                            BeltSpecObj = New MaxstarPower(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.MAXSERIES_WEDGE
-                                            BeltSpecObj = New MaxstarWedge(VBelt.GetSpecs)
+                                            BeltSpecObj = New MaxstarWedge(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.SUPERWEDGE2
-                                            BeltSpecObj = New SuperWedge2(VBelt.GetSpecs)
+                                            BeltSpecObj = New SuperWedge2(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.EPOWER_COG_R, E_BELT_TYPE.EPOWER_COG_L
-                                            BeltSpecObj = New E_PowerCog(VBelt.GetSpecs)
+                                            BeltSpecObj = New E_PowerCog(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.TRIPLEX
-                                            BeltSpecObj = New Triplex(VBelt.GetSpecs)
+                                            BeltSpecObj = New Triplex(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.NARROWSERIES_COG
-                                            BeltSpecObj = New NarrowCog(VBelt.GetSpecs)
+                                            BeltSpecObj = New NarrowCog(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.TIMINGCOMET
-                                            BeltSpecObj = New Supreme(VBelt.GetSpecs)
+                                            BeltSpecObj = New Supreme(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.EPOWER_NL, E_BELT_TYPE.EPOWER_NR
-                                            BeltSpecObj = New E_PowerNotched(VBelt.GetSpecs)
+                                            BeltSpecObj = New E_PowerNotched(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.EPOWER_NX
-                                            BeltSpecObj = New E_PowerNX(VBelt.GetSpecs)
+                                            BeltSpecObj = New E_PowerNX(Main.VBelt.GetSpecs)
                                         Case E_BELT_TYPE.EPOWER_WEDGE
-                                            BeltSpecObj = New E_PowerWedge(VBelt.GetSpecs)
+                                            BeltSpecObj = New E_PowerWedge(Main.VBelt.GetSpecs)
                                         Case Else
-                                            BeltSpecObj = VBelt
+                                            BeltSpecObj = Main.VBelt
                                     End Select
 
                                     '6.4.1　選定条件Check(設計曲線や文字伝達の干渉CHECKなど)
@@ -472,9 +472,9 @@ Imports ClassLibrary
                         '   ※有効な範囲内の選定ベルトであるかを判断する
 
                         ' [1]液同士チェック   ;_BeltSpeedLimit
-                        Dim BeltSpeedLimit As Double = VBelt.BeltSpeedLimit(_BeltRecommend.SpecID, _BeltRecommend.FormID)
-                        Dim wBasicPowTable As List(Of BasicPowerTable) = VBelt.BasicPowerTable(_BeltRecommend.SpecID, _BeltRecommend.FormID) '基礎動力表
-                        Dim MinPulley As Double = VBelt.MinPulley(_BeltRecommend.SpecID, _BeltRecommend.FormID) '最小ベルト径のチェック
+                        Dim BeltSpeedLimit As Double = Main.VBelt.BeltSpeedLimit(_BeltRecommend.SpecID, _BeltRecommend.FormID)
+                        Dim wBasicPowTable As List(Of BasicPowerTable) = Main.VBelt.BasicPowerTable(_BeltRecommend.SpecID, _BeltRecommend.FormID) '基礎動力表
+                        Dim MinPulley As Double = Main.VBelt.MinPulley(_BeltRecommend.SpecID, _BeltRecommend.FormID) '最小ベルト径のチェック
 
                         ' Only the first row's RpmLimit serves as the rpm ceiling; an empty
                         ' table throws ArgumentOutOfRangeException.
@@ -644,7 +644,7 @@ Continue1:
                     Next
 
                     'ベルト長さを再計算 
-                    Dim wBeltLength As GarneLor.BeltLength = Calc.CallCalcBelt(Selected.LayoutList, wVBeltBean)
+                    Dim wBeltLength As GarneLor.BeltLength = Main.Calc.CallCalcBelt(Selected.LayoutList, wVBeltBean)
                     Selected.CalcLength = wBeltLength.Length
                     ' BeltLength is rounded to two decimals with halves away from zero
                     ' (1234.565 becomes 1234.57), while CalcLength keeps the full value.

@@ -29,7 +29,7 @@ Imports ClassLibrary
         End Get
     End Property
 
-    Public ReadOnly Property GetSpec() As Spec
+    Public ReadOnly Property CurrentSpec() As Spec
         Get
             ' _SpecID starts at 0, so this throws unless SpecID has been set or the file contains
             ' SpecID 0.

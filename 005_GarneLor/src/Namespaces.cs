@@ -1,0 +1,3 @@
+// Namespaces that the series classes import but use no member of.
+namespace ClassLibrary.DT { }
+namespace GarneLor.Calculations { }
