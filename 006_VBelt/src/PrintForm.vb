@@ -109,7 +109,7 @@ Public Class PrintForm
             ' The canvas has to be assigned to the picture box before the control image is
             ' captured on the next line.
             Main.pctAdjust.Image = Optimize.canvasb
-            printImageRow.Picture = GarneLor.Main.SaveControlImage(My.Forms.Main.pctAdjust)
+            printImageRow.Picture = GarneLor.Main.SaveControlImage(Main.pctAdjust)
             printDataSet.PrintImage.Rows.Add(printImageRow)
 
             'リットの単位
