@@ -148,12 +148,13 @@ namespace GarneLor
             this.cboType.SelectedIndexChanged += new System.EventHandler(this.cboType_SelectedIndexChanged);
             this.cboSpec.SelectedIndexChanged += new System.EventHandler(this.cboSpec_SelectedIndexChanged);
             this.cboPulleyInput.SelectedIndexChanged += new System.EventHandler(this.cboPulleyInput_SelectedIndexChanged);
+            this.cboPowerUnit.SelectedIndexChanged += new System.EventHandler(this.cboPowerUnit_SelectedIndexChanged);
             this.nudPulleyCount.ValueChanged += new System.EventHandler(this.nudPulleyCount_ValueChanged);
             this.nudCondCount.ValueChanged += new System.EventHandler(this.nudCondCount_ValueChanged);
             this.optActual.CheckedChanged += new System.EventHandler(this.optInputMode_CheckedChanged);
             this.btnServiceFactor.Click += new System.EventHandler(this.btnServiceFactor_Click);
             this.btnCalculation.Click += new System.EventHandler(this.btnCalculation_Click);
-            this.grdRecommend.SortCompare += new DataGridViewSortCompareEventHandler(this.grdRecommend_SortCompare);
+            this.grdRecommend.ColumnHeaderMouseClick += new DataGridViewCellMouseEventHandler(this.grdRecommend_ColumnHeaderMouseClick);
             this.grdRecommend.CellDoubleClick += new DataGridViewCellEventHandler(this.grdRecommend_CellDoubleClick);
             this.btnSelect.Click += new System.EventHandler(this.btnSelect_Click);
             this.cboStdBelt.SelectedIndexChanged += new System.EventHandler(this.cboStdBelt_SelectedIndexChanged);

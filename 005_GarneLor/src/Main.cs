@@ -69,9 +69,9 @@ namespace GarneLor
             // The running window registers itself; a Main built elsewhere (frmServiceFactor's Return
             // key) is never shown and so never replaces it.
             My.MyProject.Forms.Main = this;
-            config.BeltDesignConfig.IsShow = true;
             if (!OpenMaster())
             {
+                config.BeltDesignConfig.IsShow = true;
                 Close();
                 return;
             }
@@ -164,6 +164,11 @@ namespace GarneLor
             optActual.Text = ResourceNames1.InputMode_Actual;
             optMotor.Text = ResourceNames1.InputMode_Motor;
             toolTip.SetToolTip(pctAdjust, ResourceNames1.Layout_ToolTip_01);
+            toolTip.SetToolTip(txtDirection, "Direction (deg)");
+            toolTip.SetToolTip(txtArmX, "Arm centre X (" + config.Unit1 + ")");
+            toolTip.SetToolTip(txtArmY, "Arm centre Y (" + config.Unit1 + ")");
+            toolTip.SetToolTip(txtSpringLength, "Spring point on the arm (" + config.Unit1 + ")");
+            toolTip.SetToolTip(txtSpringTension, "Belt tension (" + config.Unit3 + ")");
             openFileDialog.Title = ResourceNames1.FileOpenDialogTitle;
             openFileDialog.Filter = ResourceNames1.FileSaveDialogFilter;
             saveFileDialog.Title = ResourceNames1.FileSaveDialogTitle;
@@ -400,6 +405,14 @@ namespace GarneLor
             if (!filling)
             {
                 SetTransmissionGrid((int)nudPulleyCount.Value, (int)nudCondCount.Value);
+            }
+        }
+
+        private void cboPowerUnit_SelectedIndexChanged(object sender, EventArgs e)
+        {
+            for (int i = 1; i < grdTransmission.Rows.Count; i++)
+            {
+                grdTransmission.Rows[i].Cells[2].Value = cboPowerUnit.Text;
             }
         }
 
@@ -655,6 +668,10 @@ namespace GarneLor
                 ShowRecommend();
                 return false;
             }
+            // The widths shown are recalculated per candidate (ReCalcWidth writes them to Main.Recommend
+            // while chkRecommendBelt walks a copy of the list).
+            Recommend.chkRecommendBelt(DeepCopyHelper.DeepCopy(Recommend), Adjust);
+            Adjust = new Adjust();
             btnCalculation.Text = ResourceNames1.btnCalculation_2;
             ShowRecommend();
             tabCtrl.SelectedIndex = ClsConst.TABIDX_TG.RCMMND;
@@ -682,7 +699,7 @@ namespace GarneLor
             grd.Columns.Add("Drive", ResourceNames1.DataGridView3_9 + "\r\n" + config.Unit1);
             foreach (DataGridViewColumn c in grd.Columns)
             {
-                c.SortMode = DataGridViewColumnSortMode.Automatic;
+                c.SortMode = DataGridViewColumnSortMode.Programmatic;
             }
         }
 
@@ -693,31 +710,68 @@ namespace GarneLor
             {
                 BeltRecommend r = Recommend.GetRecommend(i);
                 grdRecommend.Rows.Add((i + 1).ToString(), r.SpecName, r.ProfileName,
-                    config.FromLength(r.RecommendWidth).ToString("0.0"), config.FromLength(r.CalcWidth).ToString("0.00"),
+                    config.FromLength(r.RecommendWidthRslt).ToString("0.0"), config.FromLength(r.CalcWidthRslt).ToString("0.00"),
                     config.FromLength(r.BeltLength).ToString("0.00"), r.CalcTeeth.ToString("0.0"), r.ServiceFactor.ToString("0.0"),
                     config.FromVelocity(r.MaxVelocity).ToString("0.00"), config.FromLength(r.Pitch).ToString("0.000"),
                     config.FromLength(r.DrivePully).ToString("0.00"));
             }
         }
 
-        /// <summary>Numeric columns sort by value, ties by candidate number.</summary>
-        private void grdRecommend_SortCompare(object sender, DataGridViewSortCompareEventArgs e)
+        /// <summary>
+        /// A header click sorts by that column: a new column ascending, the same column toggled.
+        /// </summary>
+        private void grdRecommend_ColumnHeaderMouseClick(object sender, DataGridViewCellMouseEventArgs e)
         {
-            string a = Convert.ToString(e.CellValue1), b = Convert.ToString(e.CellValue2);
-            if (Information.IsNumeric(a) && Information.IsNumeric(b))
+            DataGridView grd = grdRecommend;
+            SortOrder order = SortOrder.Ascending;
+            if (Equals(grd.Tag, e.ColumnIndex) && Equals(grd.Columns[e.ColumnIndex].Tag, SortOrder.Ascending))
             {
-                e.SortResult = Utils.ToDouble(a).CompareTo(Utils.ToDouble(b));
+                order = SortOrder.Descending;
             }
-            else
+            GridSortMart(grd, e.ColumnIndex, order);
+            grd.Sort(new RowComparer(grd.Columns[e.ColumnIndex], order));
+        }
+
+        /// <summary>
+        /// Marks the sorted column: its header shows the sort glyph, its Tag holds the order and the
+        /// grid's Tag holds its index; the other columns lose their glyph.
+        /// </summary>
+        public static void GridSortMart(DataGridView grd, int colIdx, SortOrder order)
+        {
+            foreach (DataGridViewColumn col in grd.Columns)
             {
-                e.SortResult = string.CompareOrdinal(a, b);
+                col.HeaderCell.SortGlyphDirection = SortOrder.None;
+                col.Tag = null;
             }
-            if (e.SortResult == 0)
+            grd.Columns[colIdx].HeaderCell.SortGlyphDirection = order;
+            grd.Columns[colIdx].Tag = order;
+            grd.Tag = colIdx;
+        }
+
+        /// <summary>Numeric cells compare by value, others as text; ties keep the candidate order.</summary>
+        private class RowComparer : System.Collections.IComparer
+        {
+            private readonly int column;
+            private readonly int modifier;
+
+            public RowComparer(DataGridViewColumn sortCol, SortOrder order)
             {
-                e.SortResult = Utils.ToInt(Convert.ToString(grdRecommend.Rows[e.RowIndex1].Cells[0].Value))
-                    .CompareTo(Utils.ToInt(Convert.ToString(grdRecommend.Rows[e.RowIndex2].Cells[0].Value)));
+                column = sortCol.Index;
+                modifier = order == SortOrder.Descending ? -1 : 1;
             }
-            e.Handled = true;
+
+            public int Compare(object x, object y)
+            {
+                DataGridViewRow r1 = (DataGridViewRow)x, r2 = (DataGridViewRow)y;
+                string a = Convert.ToString(r1.Cells[column].Value), b = Convert.ToString(r2.Cells[column].Value);
+                int result = Information.IsNumeric(a) && Information.IsNumeric(b)
+                    ? Utils.ToDouble(a).CompareTo(Utils.ToDouble(b)) : string.CompareOrdinal(a, b);
+                if (result == 0)
+                {
+                    return Utils.ToInt(Convert.ToString(r1.Cells[0].Value)).CompareTo(Utils.ToInt(Convert.ToString(r2.Cells[0].Value)));
+                }
+                return result * modifier;
+            }
         }
 
         private void grdRecommend_CellDoubleClick(object sender, DataGridViewCellEventArgs e)
@@ -920,11 +974,11 @@ namespace GarneLor
             return true;
         }
 
-        private static bool TextValue(TextBox txt, int f, out double value)
+        private bool TextValue(TextBox txt, int f, out double value)
         {
             value = 0;
             txt.BackColor = SystemColors.Window;
-            string item = txt.Name;
+            string item = toolTip.GetToolTip(txt);
             string msg = null;
             if (txt.Text.Trim() == "")
             {
@@ -969,7 +1023,7 @@ namespace GarneLor
             RecalcLength();
             Recommend.SaveLayout();
             BeltRecommend r = Recommend.GetRecommend(Recommend.RecommendID);
-            r.LayoutList = Adjust.LayoutList;
+            r.LayoutList = new List<Layout>(Adjust.LayoutList);
             Adjust.BeltRecommend = r;
             PictureBox pcb = pctAdjust;
             Picture.DrawPicture(ref pcb, Input.InputData, Adjust.LayoutList, Adjust.RotationalMove);
@@ -1075,7 +1129,7 @@ namespace GarneLor
             BeltRecommend r = Adjust.BeltRecommend;
             Result.CondList.Clear();
             Result.WarningMessage.Clear();
-            List<Conds> conds = Result.AddCond(Input.InputData, r, Input.GetDriveList());
+            List<Conds> conds = Result.AddCond(Input.InputData, r, Inputc.GetDriveList());
             List<string> warnings = new List<string>();
             Input checkInput = DeepCopyHelper.DeepCopy(Inputc);
             checkInput.SpecID = r.SpecId;
@@ -1128,13 +1182,13 @@ namespace GarneLor
                 }
             }
             AddResultRow(conds, ResourceNames1.DataGridView6_01, res => res.Rpm.ToString("0"));
-            AddResultRow(conds, ResourceNames1.DataGridView6_02 + " (" + config.Unit2 + ")", res => config.FromPower(res.TransPower, res.Rpm == 0 ? 1 : res.Rpm).ToString("0.00"));
+            AddResultRow(conds, ResourceNames1.DataGridView6_02 + " (" + config.Unit2 + ")", res => config.FromPower(res.TransPower, res.Rpm).ToString("0.00"));
             AddResultRow(conds, ResourceNames1.DataGridView6_03 + " (" + config.Unit3 + ")", res => config.FromTension(res.ValidTension).ToString("0.0"));
             AddResultRow(conds, ResourceNames1.DataGridView6_04 + " (" + config.Unit3 + ")", res => config.FromTension(Result.InitMinTension).ToString("0.0"));
             AddResultRow(conds, ResourceNames1.DataGridView6_05 + " (" + config.Unit3 + ")", res => config.FromTension(Result.InitMaxTension).ToString("0.0"));
             AddResultRow(conds, ResourceNames1.DataGridView6_06 + " (" + config.Unit3 + ")", res => config.FromTension(res.DeflectionLoadMin).ToString("0.0") + " - " + config.FromTension(res.DeflectionLoadMax).ToString("0.0"));
             AddResultRow(conds, ResourceNames1.DataGridView6_07, res => res.Mething.ToString("0.00"));
-            AddResultRow(conds, ResourceNames1.DataGridView6_08, res => res.NeedWidth.ToString("0.00"));
+            AddResultRow(conds, ResourceNames1.DataGridView6_08 + " (" + config.Unit1 + ")", res => config.FromLength(res.NeedWidth).ToString("0.00"));
             AddResultRow(conds, ResourceNames1.DataGridView6_09, res => r.ServiceFactor.ToString("0.0"));
         }
 
@@ -1278,6 +1332,7 @@ namespace GarneLor
                 ShowRecommend();
                 return false;
             }
+            Recommend.chkRecommendBelt(DeepCopyHelper.DeepCopy(Recommend), Adjust);
             ShowRecommend();
             Adjust = saved;
             BeltRecommend r = Recommend.GetRecommend(Recommend.RecommendID);

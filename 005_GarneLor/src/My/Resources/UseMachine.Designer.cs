@@ -32,7 +32,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Office machines, projectors
+        ///   Office machines
         /// </summary>
         internal static string UseMachine01 {
             get {
@@ -41,7 +41,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Household appliances
+        ///   Projectors
         /// </summary>
         internal static string UseMachine02 {
             get {
@@ -50,7 +50,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Measuring and medical instruments
+        ///   Light printers
         /// </summary>
         internal static string UseMachine03 {
             get {
@@ -59,7 +59,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Small fans and blowers
+        ///   Household appliances
         /// </summary>
         internal static string UseMachine04 {
             get {
@@ -68,7 +68,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Light conveyors
+        ///   Sewing machines
         /// </summary>
         internal static string UseMachine05 {
             get {
@@ -77,7 +77,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Textile machines (light)
+        ///   Vacuum cleaners
         /// </summary>
         internal static string UseMachine06 {
             get {
@@ -86,7 +86,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Printing machines
+        ///   Measuring instruments
         /// </summary>
         internal static string UseMachine07 {
             get {
@@ -95,7 +95,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Paper machinery
+        ///   Medical equipment
         /// </summary>
         internal static string UseMachine08 {
             get {
@@ -104,7 +104,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Agitators and mixers
+        ///   Cameras and optics
         /// </summary>
         internal static string UseMachine09 {
             get {
@@ -113,7 +113,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Machine tools (lathes, drills)
+        ///   Small fans
         /// </summary>
         internal static string UseMachine10 {
             get {
@@ -122,7 +122,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Woodworking machines
+        ///   Blowers
         /// </summary>
         internal static string UseMachine11 {
             get {
@@ -131,7 +131,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Food machinery
+        ///   Ventilators
         /// </summary>
         internal static string UseMachine12 {
             get {
@@ -140,7 +140,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Centrifugal pumps
+        ///   Light conveyors
         /// </summary>
         internal static string UseMachine13 {
             get {
@@ -149,7 +149,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Compressors (rotary)
+        ///   Belt conveyors (heavy)
         /// </summary>
         internal static string UseMachine14 {
             get {
@@ -158,7 +158,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Belt conveyors (heavy)
+        ///   Screw conveyors
         /// </summary>
         internal static string UseMachine15 {
             get {
@@ -167,7 +167,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Screw conveyors
+        ///   Textile machines
         /// </summary>
         internal static string UseMachine16 {
             get {
@@ -176,7 +176,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Bucket elevators
+        ///   Printing machines
         /// </summary>
         internal static string UseMachine17 {
             get {
@@ -185,7 +185,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Laundry machines
+        ///   Paper machinery
         /// </summary>
         internal static string UseMachine18 {
             get {
@@ -194,7 +194,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Textile machines (heavy)
+        ///   Lathes and drills
         /// </summary>
         internal static string UseMachine19 {
             get {
@@ -203,7 +203,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Generators and exciters
+        ///   Grinders
         /// </summary>
         internal static string UseMachine20 {
             get {
@@ -212,7 +212,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Piston pumps
+        ///   Woodworking machines
         /// </summary>
         internal static string UseMachine21 {
             get {
@@ -221,7 +221,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Piston compressors
+        ///   Centrifugal pumps
         /// </summary>
         internal static string UseMachine22 {
             get {
@@ -230,7 +230,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Hoists
+        ///   Rotary compressors
         /// </summary>
         internal static string UseMachine23 {
             get {
@@ -239,7 +239,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Crushers
+        ///   Piston pumps
         /// </summary>
         internal static string UseMachine24 {
             get {
@@ -248,7 +248,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Mills
+        ///   Hoists
         /// </summary>
         internal static string UseMachine25 {
             get {
@@ -257,7 +257,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Presses and shears
+        ///   Bucket elevators
         /// </summary>
         internal static string UseMachine26 {
             get {
@@ -266,7 +266,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Rubber machinery
+        ///   Cranes
         /// </summary>
         internal static string UseMachine27 {
             get {
@@ -275,7 +275,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Saws (frame)
+        ///   Crushers
         /// </summary>
         internal static string UseMachine28 {
             get {
@@ -284,7 +284,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Kneaders
+        ///   Mills
         /// </summary>
         internal static string UseMachine29 {
             get {
@@ -293,7 +293,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Vibrating screens
+        ///   Kneaders
         /// </summary>
         internal static string UseMachine30 {
             get {
@@ -302,7 +302,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Mining machinery
+        ///   Presses and shears
         /// </summary>
         internal static string UseMachine31 {
             get {
@@ -311,7 +311,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Steel mill machinery
+        ///   Punches
         /// </summary>
         internal static string UseMachine32 {
             get {
@@ -320,7 +320,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Cranes
+        ///   Mining machinery
         /// </summary>
         internal static string UseMachine33 {
             get {
@@ -329,7 +329,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Other heavy machinery
+        ///   Steel mill machinery
         /// </summary>
         internal static string UseMachine34 {
             get {
