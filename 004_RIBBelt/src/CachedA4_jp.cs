@@ -5,6 +5,7 @@ using System.Runtime.Serialization;
 using CrystalDecisions.ReportSource;
 using CrystalDecisions.Shared;
 using CrystalDecisions.CrystalReports.Engine;
+using ExportOptions = CrystalDecisions.Shared.ExportOptions;
 
 namespace RIB_Belt
 {

@@ -8,6 +8,8 @@ namespace RIB_Belt
     [System.Serializable()]
     public struct Layout
     {
+        public enum InOutEnum { Inside = 0, Outside = 1 }
+
         public int No; // 識別Ｎｏ
 
         public double Xcoord; // Ｘ座標

@@ -39,7 +39,7 @@ namespace RIB_Belt
                 if (Result.RecommendID != Recommend.RecommendID)
                 {
                     Result.RecommendID = Recommend.RecommendID;
-                    Result.SelectCon = Conversions.ToInteger(ClassLibrary.ClsConst.TR_GRD_RIB.ToStringConNo(ClassLibrary.ClsConst.TR_GRD_RIB.COL.STR_CON1_COL));
+                    Result.SelectCon = Conversions.ToInteger(ClassLibrary.ClsConst.TR_GRD_RIB.ToStringConNo(ClassLibrary.ClsConst.TR_GRD_RIB.COL.CON01));
                 }
 
                 var withBlock = grdTransmissionResult;

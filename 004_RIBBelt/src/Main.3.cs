@@ -61,7 +61,7 @@ namespace RIB_Belt
             // If the tension check further down fails, both are restored from these copies, so a
             // rejected entry leaves the earlier calculation in place.
             var backupresult = new RIB_Belt.Result();
-            var backuprecommend = default(GarneLor.BeltRecommend);
+            var backuprecommend = default(RIB_Belt.BeltRecommend);
 
             backupresult = DeepCopyHelper.DeepCopy(Result);
             backuprecommend = DeepCopyHelper.DeepCopy(Recommend.GetRecommend());
@@ -537,8 +537,9 @@ namespace RIB_Belt
                 {
                     r = Calc.CalcDesignStudy(i, r);
                     List<Conds> calcResult = new List<Conds>();
-                    foreach (Conds calc in r.CondList)
+                    foreach (Conds calcItem in r.CondList)
                     {
+                        Conds calc = calcItem;
                         calc.SelectNumber = Result.FNumber;
                         calcResult.Add(calc);
                     }
@@ -553,7 +554,7 @@ namespace RIB_Belt
                 }
                 r = Calc.CalcDesignTension(i, r);
                 double maxtension = 0;
-                foreach (GarneLor.Conds c in r.CondList)
+                foreach (RIB_Belt.Conds c in r.CondList)
                 {
                     // ResultList is indexed with no as given, not no - 1, unlike TransPowerList in
                     // btnRecalc_Click.

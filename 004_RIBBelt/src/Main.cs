@@ -550,16 +550,16 @@ namespace RIB_Belt
                 withBlock1.Rows.Clear();
                 withBlock1.AllowUserToDeleteRows = false;
                 withBlock1.Columns[2].HeaderText = Strings.Trim(My.Resources.ResourceNames1.grdTransmission_06);        // 伝達(接続)No.
-                withBlock1.Columns[3].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.ROW3);     // 3
-                withBlock1.Columns[4].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.ROW4);     // 4
-                withBlock1.Columns[5].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.ROW5);     // 5
-                withBlock1.Columns[6].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.ROW6);     // 6
-                withBlock1.Columns[7].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.ROW7);     // 7
-                withBlock1.Columns[8].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.ROW8);     // 8
-                withBlock1.Columns[9].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.ROW9);     // 9
-                withBlock1.Columns[10].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.ROW10);   // 10
-                withBlock1.Columns[11].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.ROW11);   // 11
-                withBlock1.Columns[12].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.ROW12);   // 12
+                withBlock1.Columns[3].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.CON01);     // 3
+                withBlock1.Columns[4].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.CON02);     // 4
+                withBlock1.Columns[5].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.CON03);     // 5
+                withBlock1.Columns[6].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.CON04);     // 6
+                withBlock1.Columns[7].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.CON05);     // 7
+                withBlock1.Columns[8].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.CON06);     // 8
+                withBlock1.Columns[9].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.CON07);     // 9
+                withBlock1.Columns[10].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.CON08);   // 10
+                withBlock1.Columns[11].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.CON09);   // 11
+                withBlock1.Columns[12].HeaderText = My.Resources.ResourceNames1.grdTransmission_1 + ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.CON10);   // 12
 
                 // 行追加
                 for (i = 0; i <= 21; i++)
@@ -598,7 +598,7 @@ namespace RIB_Belt
                 withBlock5.Cells[0].Value = My.Resources.ResourceNames1.grdTransmission_04;
                 // Row 3 shows connection number 3 from the constant, and the loop below labels
                 // rows 4 to 22 with connections 2 to 20.
-                withBlock5.Cells[1].Value = ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.ROW3);
+                withBlock5.Cells[1].Value = ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.CON01);
 
                 var loopTo1 = 20;
                 for (i = 2; i <= loopTo1; i++)

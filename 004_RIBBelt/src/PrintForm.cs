@@ -11,6 +11,7 @@ using RIB_Belt.My.Resources;
 using GarneLor;
 using CrystalDecisions.CrystalReports.Engine;
 using CrystalDecisions.Shared;
+using Utils = ClassLibrary.Utils;
 using System.Windows.Forms;
 
 namespace RIB_Belt

@@ -118,8 +118,9 @@ namespace RIB_Belt
 
                 var lstStudyAya = new System.Collections.Generic.List<Conds>();
                 //本数補正
-                foreach (var itmCond in BeltRecommend_neg.CondList)
+                foreach (var itmCondItem in BeltRecommend_neg.CondList)
                 {
+                    var itmCond = itmCondItem;
                     System.Collections.Generic.Dictionary<int, Results> dicResStudy = new System.Collections.Generic.Dictionary<int, Results>();
                     foreach (var itmResult in itmCond.ResultList.Keys)
                     {
@@ -171,21 +172,21 @@ namespace RIB_Belt
 				// auto-tension mode overwrite InitialTension with 0 for every condition, so any
 				// user-entered value is lost in those modes.
 				switch (SelectTension) {
-					case SelectTension.NonTension:
+					case (int)RIB_Belt.SelectTension.NonTension:
 
 						InitialTension = 0;
                         
 						break;
-					case SelectTension.Without:
+					case (int)RIB_Belt.SelectTension.Without:
                      
                         tmpCond = Calc.SpanTensionCalcWithout(BeltRecommend_neg, tmpCond, InitialTension, Main.Input.Rotation);
 						break;
-					case SelectTension.SpringTypeWihtAutoTension:
+					case (int)RIB_Belt.SelectTension.SpringTypeWihtAutoTension:
 						InitialTension = 0;
                   
                         tmpCond = Calc.SpanTensionCalcWith(BeltRecommend_neg, tmpCond, SpringNo);
 						break;
-					case SelectTension.SpringTypeWithFreeTension:
+					case (int)RIB_Belt.SelectTension.SpringTypeWithFreeTension:
                      
                         // Free-tension mode passes the initial tension rounded to a whole number.
                         // For example, 152.6 becomes 153.
@@ -226,8 +227,8 @@ namespace RIB_Belt
                     }
 					//---たわみ荷重、周波数
 					switch (SelectTension) {
-						case SelectTension.NonTension:
-						case SelectTension.SpringTypeWihtAutoTension:
+						case (int)RIB_Belt.SelectTension.NonTension:
+						case (int)RIB_Belt.SelectTension.SpringTypeWihtAutoTension:
 
 							double dblInitTension = BeltRecommend_neg.MaxInitTension;
 							tmpResult.DeflectionLoadMin = Calc.CalcDeflectionLoadMin(dblInitTension, dblDeflectionLoad);
@@ -239,8 +240,8 @@ namespace RIB_Belt
 							tmpResult.PullyLoadStatic = Calc.CalcStaticLoad(dblInitTension, Number2, InputLayoutList[intKey - 1].ContactAngle);
 
 							break;
-						case SelectTension.Without:
-						case SelectTension.SpringTypeWithFreeTension:
+						case (int)RIB_Belt.SelectTension.Without:
+						case (int)RIB_Belt.SelectTension.SpringTypeWithFreeTension:
 
 
 							tmpResult.DeflectionLoadMin = Calc.CalcDeflectionLoadMin(InitialTension, dblDeflectionLoad);
@@ -368,7 +369,7 @@ namespace RIB_Belt
 
 			//たるみ代、その他推奨無し、推奨テンション異常
 
-			if (SelectTension == SelectTension.NonTension | SelectTension == SelectTension.Without) {
+			if (SelectTension == (int)RIB_Belt.SelectTension.NonTension | SelectTension == (int)RIB_Belt.SelectTension.Without) {
 				WarningMsg = Main.Calc.WarningLogicalTension(Main.Recommend.GetRecommend());
 				WarningMessage = Utils.AddList(Main.Result.WarningMessage, WarningMsg);
 			}

@@ -5,6 +5,7 @@ using System.Xml;
 using Microsoft.VisualBasic.CompilerServices;
 
 using ClassLibrary;
+using Utils = ClassLibrary.Utils;
 /// <summary>
 /// RibBelt -  RIB-BELTクラス
 /// </summary>

@@ -1,5 +1,6 @@
 using System;
 using ClassLibrary;
+using Utils = ClassLibrary.Utils;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 using System.ComponentModel;
@@ -13,7 +14,7 @@ using System.Windows.Forms;
 namespace RIB_Belt
 {
 	[DesignerGenerated()]
-	public class frmServiceFactor : Form
+	public class frmServiceFactor : System.Windows.Forms.Form
 	{
 		private System.ComponentModel.IContainer components;
 		[AccessedThroughProperty("Label1")]
@@ -159,8 +160,8 @@ namespace RIB_Belt
 
 		private Control tmpControl;
 
-		private ClassLibrary.ServiceFactor ServiceFactor;
-		private ClassLibrary.ServiceFactor ServiceFactorbk;
+		private RIB_Belt.ServiceFactor ServiceFactor;
+		private RIB_Belt.ServiceFactor ServiceFactorbk;
 		private double SF;
 
 		private bool bkFlg;
@@ -1373,9 +1374,9 @@ namespace RIB_Belt
 
 			// The working ServiceFactor starts empty. CalcServiceFactor fills it from the
 			// controls, and only Set publishes it.
-			this.ServiceFactor = new ClassLibrary.ServiceFactor();
+			this.ServiceFactor = new RIB_Belt.ServiceFactor();
 
-			ServiceFactorbk = new ClassLibrary.ServiceFactor();
+			ServiceFactorbk = new RIB_Belt.ServiceFactor();
 			// The backup holds the caller's current ServiceFactor object itself, not a copy.
 			// FormClosing puts it back into Main.ServiceFactor whenever bkFlg is true, which
 			// undoes a Clear that was not followed by Set.
@@ -1780,7 +1781,7 @@ namespace RIB_Belt
 			// option and blanks the idler counts. The backup still points at the old object, so
 			// cancelling afterwards restores it.
 			Main.ServiceFactor = null;
-			Main.ServiceFactor = new ClassLibrary.ServiceFactor();
+			Main.ServiceFactor = new RIB_Belt.ServiceFactor();
 			frmServiceFactor_init();
 		}
 

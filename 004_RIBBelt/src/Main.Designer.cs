@@ -1,0 +1,323 @@
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace RIB_Belt
+{
+    public partial class Main
+    {
+        private System.ComponentModel.IContainer components = null;
+
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing && components != null)
+                components.Dispose();
+            base.Dispose(disposing);
+        }
+
+        private void InitializeComponent()
+        {
+            components = new System.ComponentModel.Container();
+            tabCtrl = new TabControl { Location = new Point(8, 8), Size = new Size(800, 590) };
+            tabInput = new TabPage { Text = "Input" };
+            tabRecommend = new TabPage { Text = "Recommend" };
+            tabAdjust = new TabPage { Text = "Layout" };
+            tabResult = new TabPage { Text = "Result" };
+            tabProduct = new TabPage { Text = "Product", BackgroundImageLayout = ImageLayout.Zoom };
+            tabLayoutDesign = new TabPage { Text = "Layout design" };
+            tabCtrl.TabPages.AddRange(new TabPage[] { tabInput, tabRecommend, tabAdjust, tabResult, tabProduct, tabLayoutDesign });
+
+            // input tab
+            Lbl(tabInput, 10, 12, 60).Text = "Area";
+            lblAreaVal = Lbl(tabInput, 70, 12, 120);
+            Lbl(tabInput, 200, 12, 60).Text = "Belt";
+            cboSpec = Cbo(tabInput, 260, 8, 150);
+            Lbl(tabInput, 420, 12, 50).Text = "Form";
+            cboForm = Cbo(tabInput, 470, 8, 110);
+            Lbl(tabInput, 590, 12, 70).Text = "Rotation";
+            cboRotation = Cbo(tabInput, 660, 8, 120);
+            Lbl(tabInput, 10, 42, 60).Text = "Pulleys";
+            nudPulleyCount = new NumericUpDown { Location = new Point(70, 40), Size = new Size(60, 22), Minimum = 2, Maximum = 20, Value = 2 };
+            tabInput.Controls.Add(nudPulleyCount);
+            Lbl(tabInput, 140, 42, 80).Text = "Conditions";
+            nudCondCount = new NumericUpDown { Location = new Point(220, 40), Size = new Size(60, 22), Minimum = 1, Maximum = 10, Value = 1 };
+            tabInput.Controls.Add(nudCondCount);
+            Lbl(tabInput, 290, 42, 80).Text = "Power unit";
+            cboPowerUnit = Cbo(tabInput, 370, 38, 90);
+            optActual = new RadioButton { Location = new Point(470, 40), Size = new Size(140, 22), Checked = true, Text = My.Resources.ResourceNames1.InputMode_Actual };
+            optMotor = new RadioButton { Location = new Point(610, 40), Size = new Size(140, 22), Text = My.Resources.ResourceNames1.InputMode_Motor };
+            tabInput.Controls.AddRange(new Control[] { optActual, optMotor });
+            grdLayout = new DataGridView { Location = new Point(10, 70), Size = new Size(520, 250) };
+            Grid(grdLayout, tabInput);
+            grdLayout.Columns.Add("colNo", "No");
+            grdLayout.Columns.Add("colX", "X");
+            grdLayout.Columns.Add("colY", "Y");
+            DataGridViewComboBoxColumn colInOut = new DataGridViewComboBoxColumn { Name = "colInOut", HeaderText = "In/Out" };
+            colInOut.Items.AddRange(My.Resources.ResourceNames1.RadioIN, My.Resources.ResourceNames1.RadioOUT);
+            grdLayout.Columns.Add(colInOut);
+            grdLayout.Columns.Add("colDia", "Pulley dia.");
+            grdLayout.Columns[0].ReadOnly = true;
+            for (int i = 0; i < 20; i++)
+                grdLayout.Rows.Add(i + 1, null, null, My.Resources.ResourceNames1.RadioIN, null);
+            Lbl(tabInput, 540, 74, 100).Text = "Service factor";
+            txtService = new TextBox { Location = new Point(640, 72), Size = new Size(60, 22), ReadOnly = true };
+            tabInput.Controls.Add(txtService);
+            btnServiceFactor = Btn(tabInput, 540, 100, 160);
+            btnServiceFactor.Text = "Service factor...";
+            btnCalculation = Btn(tabInput, 540, 290, 160);
+            btnCalculation.Text = "Calculate";
+            grdTransmission = new DataGridView { Location = new Point(10, 330), Size = new Size(770, 220) };
+            Grid(grdTransmission, tabInput);
+            TransmissionColumns(grdTransmission);
+
+            // recommend tab
+            grdRecommend = new DataGridView { Location = new Point(10, 10), Size = new Size(770, 260), ReadOnly = true, SelectionMode = DataGridViewSelectionMode.FullRowSelect, MultiSelect = false };
+            Grid(grdRecommend, tabRecommend);
+            for (int i = 0; i <= 10; i++)
+                grdRecommend.Columns.Add("colRecommend" + i, "");
+            for (int i = 7; i <= 10; i++)
+                grdRecommend.Columns[i].Visible = false;
+            foreach (DataGridViewColumn c in grdRecommend.Columns)
+                c.SortMode = DataGridViewColumnSortMode.Programmatic;
+            pctRecommend = new PictureBox { Location = new Point(10, 280), Size = new Size(450, 260), BackColor = Color.White, BorderStyle = BorderStyle.FixedSingle };
+            tabRecommend.Controls.Add(pctRecommend);
+            lblMinPulley = Lbl(tabRecommend, 470, 280, 310);
+            lblMinPulley.Size = new Size(310, 60);
+            btnGoToAdjust = Btn(tabRecommend, 620, 510, 160);
+            btnGoToAdjust.Text = "Layout >>";
+
+            // layout tab
+            pctAdjust = new PictureBox { Location = new Point(10, 10), Size = new Size(450, 260), BackColor = Color.White, BorderStyle = BorderStyle.FixedSingle };
+            tabAdjust.Controls.Add(pctAdjust);
+            Lbl(tabAdjust, 470, 12, 110).Text = "Standard length";
+            cboStdBelt = Cbo(tabAdjust, 580, 8, 200);
+            Lbl(tabAdjust, 470, 40, 110).Text = "Belt length";
+            lblCalcLength = Lbl(tabAdjust, 580, 40, 200);
+            Lbl(tabAdjust, 470, 68, 110).Text = "Move pulley";
+            nudMovePulley = new NumericUpDown { Location = new Point(580, 66), Size = new Size(60, 22), Minimum = 1, Maximum = 20, Value = 2 };
+            tabAdjust.Controls.Add(nudMovePulley);
+            optLinear = new RadioButton { Location = new Point(470, 96), Size = new Size(100, 22), Checked = true, Text = "Linear" };
+            optRotational = new RadioButton { Location = new Point(470, 122), Size = new Size(100, 22), Text = "Arm" };
+            tabAdjust.Controls.AddRange(new Control[] { optLinear, optRotational });
+            Lbl(tabAdjust, 580, 98, 90).Text = "Direction";
+            txtDirection = Txt(tabAdjust, 680, 96, 100);
+            Lbl(tabAdjust, 580, 124, 40).Text = "X, Y";
+            txtArmX = Txt(tabAdjust, 620, 122, 76);
+            txtArmY = Txt(tabAdjust, 704, 122, 76);
+            cboArmRotation = Cbo(tabAdjust, 580, 150, 200);
+            chkSpring = new CheckBox { Location = new Point(470, 180), Size = new Size(100, 22), Text = "Spring" };
+            tabAdjust.Controls.Add(chkSpring);
+            Lbl(tabAdjust, 580, 182, 90).Text = "Pivot, tension";
+            txtSpringLength = Txt(tabAdjust, 680, 180, 48);
+            txtSpringTension = Txt(tabAdjust, 732, 180, 48);
+            btnAdjust = Btn(tabAdjust, 470, 212, 150);
+            btnAdjust.Text = "Adjust";
+            lblAdjustInfo = Lbl(tabAdjust, 470, 244, 310);
+            grdAdjustLayout = new DataGridView { Location = new Point(10, 280), Size = new Size(770, 220), ReadOnly = true };
+            Grid(grdAdjustLayout, tabAdjust);
+            LayoutColumns(grdAdjustLayout);
+            btnGoToDetails = Btn(tabAdjust, 620, 510, 160);
+            btnGoToDetails.Text = "Result >>";
+
+            // result tab
+            lblResultArea = Lbl(tabResult, 10, 8, 90);
+            lblResultSpec = Lbl(tabResult, 100, 8, 150);
+            lblResultForm = Lbl(tabResult, 250, 8, 80);
+            lblResultRotation = Lbl(tabResult, 330, 8, 120);
+            lblLoadMethodText = Lbl(tabResult, 450, 8, 110);
+            lblPowerUnit = Lbl(tabResult, 560, 8, 80);
+            Lbl(tabResult, 10, 30, 40).Text = "SF";
+            lblResultService = Lbl(tabResult, 50, 30, 50);
+            lblSFResult = Lbl(tabResult, 100, 30, 50);
+            Lbl(tabResult, 160, 30, 60).Text = "Size";
+            lblBeltSizeText = Lbl(tabResult, 220, 30, 160);
+            lblBeltNumberText = Lbl(tabResult, 380, 30, 40);
+            lblBeltNumberUnit = Lbl(tabResult, 420, 30, 40);
+            lblBeltLengthText = Lbl(tabResult, 460, 30, 80);
+            lblBeltLengthUnit = Lbl(tabResult, 540, 30, 40);
+            pbxBelt1 = new PictureBox { Location = new Point(640, 8), Size = new Size(140, 44), SizeMode = PictureBoxSizeMode.Zoom };
+            tabResult.Controls.Add(pbxBelt1);
+            optLogicalTension = new RadioButton { Location = new Point(10, 54), Size = new Size(150, 22), Checked = true, Text = "Logical tension" };
+            optwithoutSpring = new RadioButton { Location = new Point(160, 54), Size = new Size(150, 22), Text = "Without spring" };
+            optWithSpringClogicalTension = new RadioButton { Location = new Point(310, 54), Size = new Size(170, 22), Text = "Spring, logical tension" };
+            optWithSpringINitTension = new RadioButton { Location = new Point(480, 54), Size = new Size(170, 22), Text = "Spring, initial tension" };
+            tabResult.Controls.AddRange(new Control[] { optLogicalTension, optwithoutSpring, optWithSpringClogicalTension, optWithSpringINitTension });
+            lblInitTension = Lbl(tabResult, 10, 82, 100);
+            lblInitTension.Text = "Initial tension";
+            txtInitTension = Txt(tabResult, 110, 80, 70);
+            lblPullyNo = Lbl(tabResult, 190, 82, 90);
+            lblPullyNo.Text = "Spring pulley";
+            txtPullyNo = Txt(tabResult, 280, 80, 50);
+            lblInputNumber = Lbl(tabResult, 340, 82, 60);
+            lblInputNumber.Text = "Ribs";
+            txtInputNumber = Txt(tabResult, 400, 80, 50);
+            btnRecalc = Btn(tabResult, 460, 78, 100);
+            btnRecalc.Text = "Recalculate";
+            btnPrint = Btn(tabResult, 680, 78, 100);
+            btnPrint.Text = "Print";
+            grdTransmissionResult = new DataGridView { Location = new Point(10, 110), Size = new Size(380, 150) };
+            Grid(grdTransmissionResult, tabResult);
+            // InitResult adds one row less than it fills: the last one is the grid's new row.
+            grdTransmissionResult.AllowUserToAddRows = true;
+            TransmissionColumns(grdTransmissionResult);
+            foreach (DataGridViewColumn c in grdTransmissionResult.Columns)
+                c.ReadOnly = true;
+            grdLayoutResult = new DataGridView { Location = new Point(400, 110), Size = new Size(380, 150) };
+            Grid(grdLayoutResult, tabResult);
+            grdLayoutResult.AllowUserToAddRows = true;
+            LayoutColumns(grdLayoutResult);
+            foreach (DataGridViewColumn c in grdLayoutResult.Columns)
+                c.ReadOnly = true;
+            grdCalcResult = new DataGridView { Location = new Point(10, 266), Size = new Size(520, 200), ReadOnly = true };
+            Grid(grdCalcResult, tabResult);
+            for (int i = 0; i <= 21; i++)
+                grdCalcResult.Columns.Add("colCalc" + i, "");
+            pctResult = new PictureBox { Location = new Point(540, 266), Size = new Size(240, 200), BackColor = Color.White, BorderStyle = BorderStyle.FixedSingle, SizeMode = PictureBoxSizeMode.Zoom };
+            tabResult.Controls.Add(pctResult);
+            TxtWarningMessage = new TextBox { Location = new Point(10, 472), Size = new Size(770, 80), Multiline = true, ReadOnly = true, ScrollBars = ScrollBars.Vertical };
+            tabResult.Controls.Add(TxtWarningMessage);
+
+            // product tab
+            lblPDF_RIB = new LinkLabel { Location = new Point(10, 530), Size = new Size(200, 20), Text = "Product information (PDF)" };
+            tabProduct.Controls.Add(lblPDF_RIB);
+
+            // layout design tab
+            grdLCLayout = new DataGridView { Location = new Point(10, 10), Size = new Size(440, 300) };
+            Grid(grdLCLayout, tabLayoutDesign);
+            grdLCLayout.Columns.Add("colLCNo", "No");
+            grdLCLayout.Columns.Add("colLCX", "X");
+            grdLCLayout.Columns.Add("colLCY", "Y");
+            grdLCLayout.Columns.Add("colLCDia", "Pulley dia.");
+            grdLCLayout.Columns[0].ReadOnly = true;
+            for (int i = 0; i < 20; i++)
+                grdLCLayout.Rows.Add(i + 1, null, null, null);
+            pctLCAdjust = new PictureBox { Location = new Point(460, 10), Size = new Size(320, 300), BackColor = Color.White, BorderStyle = BorderStyle.FixedSingle };
+            tabLayoutDesign.Controls.Add(pctLCAdjust);
+            btnLCCalc = Btn(tabLayoutDesign, 10, 320, 150);
+            btnLCCalc.Text = "Draw";
+            txtLCResult = new TextBox { Location = new Point(10, 356), Size = new Size(770, 190), Multiline = true, ReadOnly = true };
+            tabLayoutDesign.Controls.Add(txtLCResult);
+
+            btnOpen = Btn(this, 816, 30, 110);
+            btnOpen.Text = "Open";
+            btnSave = Btn(this, 816, 64, 110);
+            btnSave.Text = "Save";
+            btnReturn = Btn(this, 816, 520, 110);
+            btnReturn.Text = "Menu";
+            btnExit = Btn(this, 816, 554, 110);
+            btnExit.Text = "Exit";
+            Controls.Add(tabCtrl);
+            ClientSize = new Size(936, 606);
+            FormBorderStyle = FormBorderStyle.FixedSingle;
+            MaximizeBox = false;
+            StartPosition = FormStartPosition.CenterScreen;
+            Name = "Main";
+            Text = "RIB Belt";
+
+            Load += Main_Load;
+            FormClosing += Main_FormClosing;
+            tabCtrl.SelectedIndexChanged += tabCtrl_SelectedIndexChanged;
+            nudPulleyCount.ValueChanged += nudPulleyCount_ValueChanged;
+            nudCondCount.ValueChanged += nudCondCount_ValueChanged;
+            cboSpec.SelectedIndexChanged += cboSpec_SelectedIndexChanged;
+            optMotor.CheckedChanged += optInputMode_CheckedChanged;
+            btnServiceFactor.Click += btnServiceFactor_Click;
+            btnCalculation.Click += btnCalculation_Click;
+            grdRecommend.CurrentCellChanged += grdRecommend_CurrentCellChanged;
+            grdRecommend.ColumnHeaderMouseClick += grdRecommend_SortCompare;
+            btnGoToAdjust.Click += btnGoToAdjust_Click;
+            cboStdBelt.SelectedIndexChanged += cboStdBelt_SelectedIndexChanged;
+            btnAdjust.Click += btnAdjust_Click;
+            pctAdjust.MouseClick += pctAdjust_MouseClick;
+            btnGoToDetails.Click += btnGoToDetails_Click;
+            grdTransmissionResult.CellPainting += grdTransmissionResult_CellPainting;
+            grdTransmissionResult.CurrentCellChanged += grdTransmissionResult_CurrentCellChanged;
+            optLogicalTension.CheckedChanged += optTension_CheckedChanged;
+            optwithoutSpring.CheckedChanged += optTension_CheckedChanged;
+            optWithSpringClogicalTension.CheckedChanged += optTension_CheckedChanged;
+            optWithSpringINitTension.CheckedChanged += optTension_CheckedChanged;
+            grdLayoutResult.Leave += DgrdLayoutResult_Leave;
+            grdCalcResult.Leave += grdCalcResult_Leave;
+            btnRecalc.Click += btnRecalc_Click;
+            btnPrint.Click += btnPrint_Click;
+            lblPDF_RIB.Click += lblPDF_RIB_Click;
+            btnLCCalc.Click += btnLCCalc_Click;
+            btnOpen.Click += btnOpen_Click;
+            btnSave.Click += btnSave_Click;
+            btnReturn.Click += btnReturn_Click;
+            btnExit.Click += btnExit_Click;
+        }
+
+        /// <summary>
+        /// Name, unit, load and ten condition columns (ClsConst.TR_GRD_RIB.COL) with the 23 rows
+        /// of ClsConst.TR_GRD_RIB.ROW.
+        /// </summary>
+        private static void TransmissionColumns(DataGridView g)
+        {
+            for (int i = 0; i <= 12; i++)
+                g.Columns.Add("colTr" + i, "");
+            foreach (DataGridViewColumn c in g.Columns)
+                c.SortMode = DataGridViewColumnSortMode.NotSortable;
+        }
+
+        /// <summary>No, X, Y, in/out, diameter, arc of contact, span, centre distance (SetgrdLayout).</summary>
+        private static void LayoutColumns(DataGridView g)
+        {
+            for (int i = 0; i <= 7; i++)
+                g.Columns.Add("colLay" + i, "");
+            foreach (DataGridViewColumn c in g.Columns)
+                c.SortMode = DataGridViewColumnSortMode.NotSortable;
+        }
+
+        private static Label Lbl(Control parent, int x, int y, int w)
+        {
+            Label l = new Label { Location = new Point(x, y), Size = new Size(w, 18) };
+            parent.Controls.Add(l);
+            return l;
+        }
+
+        private static ComboBox Cbo(Control parent, int x, int y, int w)
+        {
+            ComboBox c = new ComboBox { Location = new Point(x, y), Size = new Size(w, 22), DropDownStyle = ComboBoxStyle.DropDownList };
+            parent.Controls.Add(c);
+            return c;
+        }
+
+        private static TextBox Txt(Control parent, int x, int y, int w)
+        {
+            TextBox t = new TextBox { Location = new Point(x, y), Size = new Size(w, 22) };
+            parent.Controls.Add(t);
+            return t;
+        }
+
+        private static Button Btn(Control parent, int x, int y, int w)
+        {
+            Button b = new Button { Location = new Point(x, y), Size = new Size(w, 28) };
+            parent.Controls.Add(b);
+            return b;
+        }
+
+        private static void Grid(DataGridView g, Control parent)
+        {
+            g.AllowUserToAddRows = false;
+            g.AllowUserToDeleteRows = false;
+            g.RowHeadersVisible = false;
+            g.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize;
+            parent.Controls.Add(g);
+        }
+
+        internal TabControl tabCtrl;
+        internal TabPage tabInput, tabRecommend, tabAdjust, tabResult, tabProduct, tabLayoutDesign;
+        internal Label lblAreaVal, lblMinPulley, lblCalcLength, lblAdjustInfo, lblLoadMethodText, lblPowerUnit;
+        internal ComboBox cboSpec, cboForm, cboRotation, cboPowerUnit, cboStdBelt, cboArmRotation;
+        internal NumericUpDown nudPulleyCount, nudCondCount, nudMovePulley;
+        internal RadioButton optActual, optMotor, optLinear, optRotational;
+        internal RadioButton optwithoutSpring, optWithSpringClogicalTension, optWithSpringINitTension;
+        internal DataGridView grdLayout, grdTransmission, grdRecommend, grdAdjustLayout, grdTransmissionResult, grdLCLayout;
+        internal TextBox txtService, txtDirection, txtArmX, txtArmY, txtSpringLength, txtSpringTension, txtLCResult;
+        internal CheckBox chkSpring;
+        internal PictureBox pctRecommend, pctAdjust, pctLCAdjust;
+        internal Button btnServiceFactor, btnCalculation, btnGoToAdjust, btnAdjust, btnGoToDetails, btnRecalc, btnPrint, btnLCCalc;
+        internal Button btnOpen, btnSave, btnReturn, btnExit;
+        internal LinkLabel lblPDF_RIB;
+    }
+}
