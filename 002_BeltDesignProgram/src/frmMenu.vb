@@ -25,7 +25,7 @@ Public Class frmMenu
         Catch ex As ClassLibrary.NotExistsException
             ' 対象のファイルが存在しない場合
 
-            Message.MessageShow(sMsg1 & My.Resources.ResourceMessage.MSG_006, "BeltDesignProgram.exe.config")
+            Message.MeaageShow(sMsg1 & My.Resources.ResourceMessage.MSG_006, "BeltDesignProgram.exe.config")
             Application.Exit()
 
         Catch ex As ClassLibrary.ValueNothingException
@@ -44,7 +44,7 @@ Public Class frmMenu
             ' names are shown because the source is not known.
             Dim sMsg2 As String = My.Resources.ResourceMessage.MSG_005
             Dim sMsg3 As String = "BeltDesignProgram.exe.config or user.config"
-            Message.MessageShow(sMsg1 & sMsg2, sMsg3)
+            Message.MeaageShow(sMsg1 & sMsg2, sMsg3)
             Application.Exit()
 
         End Try
@@ -353,7 +353,7 @@ Public Class frmMenu
         Dim config As System.Configuration.Configuration = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.PerUserRoamingAndLocal)
 
         ' 実体が無いとき
-        Dim exists As Boolean = System.IO.File.Exists(config.FilePath)
+        Dim exists As Boolean = System.IO.File.Exists(config.FilePath) OrElse CStr(My.Settings("UILanguage")) <> ""
 
         If Not exists Then
             ' On first run, OS_Type "1" selects Japanese for both the UI and print language. Any
@@ -595,7 +595,7 @@ Public Class frmMenu
         End Select
 
 
-        With ClassLibrary.config
+        With New ClassLibrary.config
 
             ' These come from the file values, not from the controls, so a region the belt handler
             ' moved to Japan is still stored as read.
