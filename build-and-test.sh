@@ -8,8 +8,12 @@ mapfile -t tests < <(grep -o '[^"]*/tests/[^"/]*\.Tests\.[a-z]*proj' BeltDesignP
 [ ${#tests[@]} -gt 0 ] || { echo "no test assemblies"; exit 1; }
 export MONO_IOMAP=all PATH="$PWD/stubs/bin:$PATH"
 rc=0
-xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "${tests[@]}" -noshadow -xml TestResults.xml || rc=$?
-passed=$(grep -o 'result="Pass"' TestResults.xml | wc -l || true)
-failed=$(grep -o 'result="Fail"' TestResults.xml | wc -l || true)
+rm -rf TestResults && mkdir TestResults
+for t in "${tests[@]}"; do
+  # One runner process an assembly: Mono fails to load Xunit.Assert when several share a run.
+  xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$t" -noshadow -xml "TestResults/$(basename "$t" .dll).xml" || rc=1
+done
+passed=$(cat TestResults/*.xml | grep -o 'result="Pass"' | wc -l || true)
+failed=$(cat TestResults/*.xml | grep -o 'result="Fail"' | wc -l || true)
 echo "$passed passed, $failed failed"
 exit $rc

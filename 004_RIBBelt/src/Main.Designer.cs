@@ -78,6 +78,8 @@ namespace RIB_Belt
                 grdRecommend.Columns[i].Visible = false;
             foreach (DataGridViewColumn c in grdRecommend.Columns)
                 c.SortMode = DataGridViewColumnSortMode.Programmatic;
+            grdRecommend.Columns[2].DefaultCellStyle.Format = "0.00";
+            grdRecommend.Columns[4].DefaultCellStyle.Format = "0.00";
             pctRecommend = new PictureBox { Location = new Point(10, 280), Size = new Size(450, 260), BackColor = Color.White, BorderStyle = BorderStyle.FixedSingle };
             tabRecommend.Controls.Add(pctRecommend);
             lblMinPulley = Lbl(tabRecommend, 470, 280, 310);
@@ -230,7 +232,6 @@ namespace RIB_Belt
             pctAdjust.MouseClick += pctAdjust_MouseClick;
             btnGoToDetails.Click += btnGoToDetails_Click;
             grdTransmissionResult.CellPainting += grdTransmissionResult_CellPainting;
-            grdTransmissionResult.CurrentCellChanged += grdTransmissionResult_CurrentCellChanged;
             optLogicalTension.CheckedChanged += optTension_CheckedChanged;
             optwithoutSpring.CheckedChanged += optTension_CheckedChanged;
             optWithSpringClogicalTension.CheckedChanged += optTension_CheckedChanged;
@@ -266,6 +267,8 @@ namespace RIB_Belt
                 g.Columns.Add("colLay" + i, "");
             foreach (DataGridViewColumn c in g.Columns)
                 c.SortMode = DataGridViewColumnSortMode.NotSortable;
+            foreach (int i in new[] { 1, 2, 4, 5, 6, 7 })
+                g.Columns[i].DefaultCellStyle.Format = "0.00";
         }
 
         private static Label Lbl(Control parent, int x, int y, int w)

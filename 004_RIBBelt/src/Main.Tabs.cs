@@ -64,6 +64,10 @@ namespace RIB_Belt
             InitRecommend();
             InitResult();
             InitProducts();
+            for (int i = 0; i < grdLayoutResult.Columns.Count; i++)
+                grdAdjustLayout.Columns[i].HeaderText = grdLayoutResult.Columns[i].HeaderText;
+            // Wired once the objects exist: the grid makes a current cell as soon as it is shown.
+            grdTransmissionResult.CurrentCellChanged += grdTransmissionResult_CurrentCellChanged;
         }
 
         /// <summary>
@@ -604,6 +608,9 @@ namespace RIB_Belt
                     if (Adjust.RecommendID != Recommend.RecommendID)
                         SelectAdjust();
                     SelectResults();
+                    // The result shows the adjusted layout's drawing (printed from there too).
+                    if (pctAdjust.Image != null)
+                        Picture.DrawCopy(pctAdjust, pctResult);
                     break;
             }
         }
@@ -724,7 +731,7 @@ namespace RIB_Belt
             if (optLinear.Checked)
             {
                 double direction;
-                if (!TextValue(txtDirection, lblDirection(), 0, out direction))
+                if (!TextValue(txtDirection, ResourceNames1.Direction, 0, out direction))
                     return;
                 GarneLor.LinearMove move = new GarneLor.LinearMove();
                 move.No = no;
@@ -748,9 +755,8 @@ namespace RIB_Belt
                 arm.Y = config.ToLength(ay);
                 arm.DX = ax;
                 arm.DY = ay;
+                Adjust.RotationalMove = arm;
                 arm.Length = Calc.CalcArmLength(Adjust.Adjustments, (float)l.Xcoord, (float)l.Ycoord);
-                if (arm.Length == 0)
-                    arm.Length = Math.Sqrt(Math.Pow(l.Xcoord - arm.X, 2) + Math.Pow(l.Ycoord - arm.Y, 2));
                 arm.DLength = config.FromLength(arm.Length);
                 arm.Rotation = ItemId(cboArmRotation);
                 arm.FRotation = arm.Rotation;
@@ -785,11 +791,6 @@ namespace RIB_Belt
             DrawLayout();
         }
 
-        private static string lblDirection()
-        {
-            return ResourceNames1.Direction;
-        }
-
         /// <summary>
         /// Spring idler on the arm: tension line, spring line and forces (Calc.CalcTensionLine,
         /// CalcSpring, CalcForth).
@@ -809,6 +810,17 @@ namespace RIB_Belt
             s.FDLength = length;
             s.FDTension = tension;
             Adjust.SpringMove = s;
+            CalcSpringForces();
+            return true;
+        }
+
+        /// <summary>
+        /// Tension and spring lines of the spring on the arm and the forces on them, from
+        /// Adjust.SpringMove and the last belt length calculation.
+        /// </summary>
+        private void CalcSpringForces()
+        {
+            GarneLor.SpringMove s = Adjust.SpringMove;
             GarneLor.CalcTension t = Calc.CalcTensionLine(Adjust.Adjustments);
             s.Tensionx = t.qx;
             s.Tensiony = t.qy;
@@ -822,12 +834,11 @@ namespace RIB_Belt
             Adjust.AngleSpring = sp.degSpring;
             Adjust.BeltForce = f.TensionForth;
             Adjust.SpringForce = f.SpringForth;
-            return true;
         }
 
         /// <summary>
-        /// A click in the drawing with the arm move chosen takes the clicked point as the arm's
-        /// pivot (Calc.RotationalClic places the pulley on the arm through it).
+        /// A click in the drawing with the arm move chosen turns the arm towards the clicked point
+        /// (Calc.RotationalClic places the pulley on the arm through it).
         /// </summary>
         private void pctAdjust_MouseClick(object sender, MouseEventArgs e)
         {
@@ -838,6 +849,8 @@ namespace RIB_Belt
             Layout moved = Calc.RotationalClic(xy[0], xy[1], Adjust.RotationalMove, Adjust.LayoutList[no - 1]);
             Adjust.LayoutList[no - 1] = moved;
             RecalcLength();
+            if (Adjust.SpringChk == 1)
+                CalcSpringForces();
             Recommend.SaveLayout();
             Adjust.Renew = true;
             DrawLayout();
@@ -1015,6 +1028,8 @@ namespace RIB_Belt
                 Adjust.LayoutListW = new List<Layout>(r.LayoutList);
                 Adjust.CalcLength = r.CalcLength;
                 Adjust.crtStdBeltList(r);
+                if (Adjust.SpringChk == 1)
+                    CalcSpringForces();
                 _BeforeTab = 2;
                 SelectAdjust();
                 Adjust.Renew = true;
@@ -1022,6 +1037,7 @@ namespace RIB_Belt
                 SetSettingCondView();
                 _BeforeTab = 3;
                 SelectResults();
+                Picture.DrawCopy(pctAdjust, pctResult);
                 SetResult();
                 return true;
             }

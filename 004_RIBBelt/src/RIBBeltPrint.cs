@@ -147,11 +147,7 @@ namespace RIB_Belt
             {
             }
 
-            public string UserType
-            {
-                get { return (string)this["UserType"]; }
-                set { this["UserType"] = value; }
-            }
+            public string UserType { get { return (string)this["UserType"]; } set { this["UserType"] = value; } }
         }
 
         public class PrintPrepareDataTable : DataTable
@@ -180,23 +176,9 @@ namespace RIB_Belt
             {
             }
 
-            public string Customer
-            {
-                get { return (string)this["Customer"]; }
-                set { this["Customer"] = value; }
-            }
-
-            public string Title
-            {
-                get { return (string)this["Title"]; }
-                set { this["Title"] = value; }
-            }
-
-            public string DocNumber
-            {
-                get { return (string)this["DocNumber"]; }
-                set { this["DocNumber"] = value; }
-            }
+            public string Customer { get { return (string)this["Customer"]; } set { this["Customer"] = value; } }
+            public string Title { get { return (string)this["Title"]; } set { this["Title"] = value; } }
+            public string DocNumber { get { return (string)this["DocNumber"]; } set { this["DocNumber"] = value; } }
         }
 
         public class PrintImageDataTable : DataTable
@@ -223,11 +205,7 @@ namespace RIB_Belt
             {
             }
 
-            public byte[] Picture
-            {
-                get { return (byte[])this["Picture"]; }
-                set { this["Picture"] = value; }
-            }
+            public byte[] Picture { get { return (byte[])this["Picture"]; } set { this["Picture"] = value; } }
         }
 
         public class PrintUnitDataTable : DataTable
@@ -259,41 +237,12 @@ namespace RIB_Belt
             {
             }
 
-            public string UnitLength
-            {
-                get { return (string)this["UnitLength"]; }
-                set { this["UnitLength"] = value; }
-            }
-
-            public string UnitForce
-            {
-                get { return (string)this["UnitForce"]; }
-                set { this["UnitForce"] = value; }
-            }
-
-            public string UnitForcePerOne
-            {
-                get { return (string)this["UnitForcePerOne"]; }
-                set { this["UnitForcePerOne"] = value; }
-            }
-
-            public string UnitPower
-            {
-                get { return (string)this["UnitPower"]; }
-                set { this["UnitPower"] = value; }
-            }
-
-            public string UnitVelocity
-            {
-                get { return (string)this["UnitVelocity"]; }
-                set { this["UnitVelocity"] = value; }
-            }
-
-            public string UnitHz
-            {
-                get { return (string)this["UnitHz"]; }
-                set { this["UnitHz"] = value; }
-            }
+            public string UnitLength { get { return (string)this["UnitLength"]; } set { this["UnitLength"] = value; } }
+            public string UnitForce { get { return (string)this["UnitForce"]; } set { this["UnitForce"] = value; } }
+            public string UnitForcePerOne { get { return (string)this["UnitForcePerOne"]; } set { this["UnitForcePerOne"] = value; } }
+            public string UnitPower { get { return (string)this["UnitPower"]; } set { this["UnitPower"] = value; } }
+            public string UnitVelocity { get { return (string)this["UnitVelocity"]; } set { this["UnitVelocity"] = value; } }
+            public string UnitHz { get { return (string)this["UnitHz"]; } set { this["UnitHz"] = value; } }
         }
 
         public class PrintResultDataTable : DataTable
@@ -329,65 +278,16 @@ namespace RIB_Belt
             {
             }
 
-            public string lblArea
-            {
-                get { return (string)this["lblArea"]; }
-                set { this["lblArea"] = value; }
-            }
-
-            public string lblBeltSpec
-            {
-                get { return (string)this["lblBeltSpec"]; }
-                set { this["lblBeltSpec"] = value; }
-            }
-
-            public string lblForm
-            {
-                get { return (string)this["lblForm"]; }
-                set { this["lblForm"] = value; }
-            }
-
-            public string lblBeltSize
-            {
-                get { return (string)this["lblBeltSize"]; }
-                set { this["lblBeltSize"] = value; }
-            }
-
-            public string lblRibNumber
-            {
-                get { return (string)this["lblRibNumber"]; }
-                set { this["lblRibNumber"] = value; }
-            }
-
-            public string lblBeltLength
-            {
-                get { return (string)this["lblBeltLength"]; }
-                set { this["lblBeltLength"] = value; }
-            }
-
-            public string lblLogicTension
-            {
-                get { return (string)this["lblLogicTension"]; }
-                set { this["lblLogicTension"] = value; }
-            }
-
-            public string lblInstallTension
-            {
-                get { return (string)this["lblInstallTension"]; }
-                set { this["lblInstallTension"] = value; }
-            }
-
-            public string lblReInstallTension
-            {
-                get { return (string)this["lblReInstallTension"]; }
-                set { this["lblReInstallTension"] = value; }
-            }
-
-            public string lblSFResult
-            {
-                get { return (string)this["lblSFResult"]; }
-                set { this["lblSFResult"] = value; }
-            }
+            public string lblArea { get { return (string)this["lblArea"]; } set { this["lblArea"] = value; } }
+            public string lblBeltSpec { get { return (string)this["lblBeltSpec"]; } set { this["lblBeltSpec"] = value; } }
+            public string lblForm { get { return (string)this["lblForm"]; } set { this["lblForm"] = value; } }
+            public string lblBeltSize { get { return (string)this["lblBeltSize"]; } set { this["lblBeltSize"] = value; } }
+            public string lblRibNumber { get { return (string)this["lblRibNumber"]; } set { this["lblRibNumber"] = value; } }
+            public string lblBeltLength { get { return (string)this["lblBeltLength"]; } set { this["lblBeltLength"] = value; } }
+            public string lblLogicTension { get { return (string)this["lblLogicTension"]; } set { this["lblLogicTension"] = value; } }
+            public string lblInstallTension { get { return (string)this["lblInstallTension"]; } set { this["lblInstallTension"] = value; } }
+            public string lblReInstallTension { get { return (string)this["lblReInstallTension"]; } set { this["lblReInstallTension"] = value; } }
+            public string lblSFResult { get { return (string)this["lblSFResult"]; } set { this["lblSFResult"] = value; } }
         }
 
         public class PrintLayoutDataTable : DataTable
@@ -420,47 +320,13 @@ namespace RIB_Belt
             {
             }
 
-            public int No
-            {
-                get { return (int)this["No"]; }
-                set { this["No"] = value; }
-            }
-
-            public double Xcoord
-            {
-                get { return (double)this["Xcoord"]; }
-                set { this["Xcoord"] = value; }
-            }
-
-            public double Ycoord
-            {
-                get { return (double)this["Ycoord"]; }
-                set { this["Ycoord"] = value; }
-            }
-
-            public double Pulley
-            {
-                get { return (double)this["Pulley"]; }
-                set { this["Pulley"] = value; }
-            }
-
-            public double ArcContact
-            {
-                get { return (double)this["ArcContact"]; }
-                set { this["ArcContact"] = value; }
-            }
-
-            public double SpanLen
-            {
-                get { return (double)this["SpanLen"]; }
-                set { this["SpanLen"] = value; }
-            }
-
-            public double CenterDistance
-            {
-                get { return (double)this["CenterDistance"]; }
-                set { this["CenterDistance"] = value; }
-            }
+            public int No { get { return (int)this["No"]; } set { this["No"] = value; } }
+            public double Xcoord { get { return (double)this["Xcoord"]; } set { this["Xcoord"] = value; } }
+            public double Ycoord { get { return (double)this["Ycoord"]; } set { this["Ycoord"] = value; } }
+            public double Pulley { get { return (double)this["Pulley"]; } set { this["Pulley"] = value; } }
+            public double ArcContact { get { return (double)this["ArcContact"]; } set { this["ArcContact"] = value; } }
+            public double SpanLen { get { return (double)this["SpanLen"]; } set { this["SpanLen"] = value; } }
+            public double CenterDistance { get { return (double)this["CenterDistance"]; } set { this["CenterDistance"] = value; } }
         }
 
         public class PrintSelectDataTable : DataTable
@@ -488,17 +354,8 @@ namespace RIB_Belt
             {
             }
 
-            public string SelectTension
-            {
-                get { return (string)this["SelectTension"]; }
-                set { this["SelectTension"] = value; }
-            }
-
-            public string LoadInputMethod
-            {
-                get { return (string)this["LoadInputMethod"]; }
-                set { this["LoadInputMethod"] = value; }
-            }
+            public string SelectTension { get { return (string)this["SelectTension"]; } set { this["SelectTension"] = value; } }
+            public string LoadInputMethod { get { return (string)this["LoadInputMethod"]; } set { this["LoadInputMethod"] = value; } }
         }
 
         public class PrintDriveDataTable : DataTable
@@ -527,23 +384,9 @@ namespace RIB_Belt
             {
             }
 
-            public int Cond
-            {
-                get { return (int)this["Cond"]; }
-                set { this["Cond"] = value; }
-            }
-
-            public string Velocity
-            {
-                get { return (string)this["Velocity"]; }
-                set { this["Velocity"] = value; }
-            }
-
-            public double CentTension
-            {
-                get { return (double)this["CentTension"]; }
-                set { this["CentTension"] = value; }
-            }
+            public int Cond { get { return (int)this["Cond"]; } set { this["Cond"] = value; } }
+            public string Velocity { get { return (string)this["Velocity"]; } set { this["Velocity"] = value; } }
+            public double CentTension { get { return (double)this["CentTension"]; } set { this["CentTension"] = value; } }
         }
 
         public class PrintResultListDataTable : DataTable
@@ -582,83 +425,19 @@ namespace RIB_Belt
             {
             }
 
-            public int Cond
-            {
-                get { return (int)this["Cond"]; }
-                set { this["Cond"] = value; }
-            }
-
-            public int No
-            {
-                get { return (int)this["No"]; }
-                set { this["No"] = value; }
-            }
-
-            public double Rpm
-            {
-                get { return (double)this["Rpm"]; }
-                set { this["Rpm"] = value; }
-            }
-
-            public double TransPower
-            {
-                get { return (double)this["TransPower"]; }
-                set { this["TransPower"] = value; }
-            }
-
-            public double DesignPower
-            {
-                get { return (double)this["DesignPower"]; }
-                set { this["DesignPower"] = value; }
-            }
-
-            public string TransPowerwK
-            {
-                get { return (string)this["TransPowerwK"]; }
-                set { this["TransPowerwK"] = value; }
-            }
-
-            public string SpeedFacter
-            {
-                get { return (string)this["SpeedFacter"]; }
-                set { this["SpeedFacter"] = value; }
-            }
-
-            public string ArcContactFacter
-            {
-                get { return (string)this["ArcContactFacter"]; }
-                set { this["ArcContactFacter"] = value; }
-            }
-
-            public string TransPowerCorrect
-            {
-                get { return (string)this["TransPowerCorrect"]; }
-                set { this["TransPowerCorrect"] = value; }
-            }
-
-            public double LengthFacter
-            {
-                get { return (double)this["LengthFacter"]; }
-                set { this["LengthFacter"] = value; }
-            }
-
-            public double NeedNumber
-            {
-                get { return (double)this["NeedNumber"]; }
-                set { this["NeedNumber"] = value; }
-            }
-
-            public int SelectNumber
-            {
-                get { return (int)this["SelectNumber"]; }
-                set { this["SelectNumber"] = value; }
-            }
-
-            public string SpanTension
-            {
-                get { return (string)this["SpanTension"]; }
-                set { this["SpanTension"] = value; }
-            }
+            public int Cond { get { return (int)this["Cond"]; } set { this["Cond"] = value; } }
+            public int No { get { return (int)this["No"]; } set { this["No"] = value; } }
+            public double Rpm { get { return (double)this["Rpm"]; } set { this["Rpm"] = value; } }
+            public double TransPower { get { return (double)this["TransPower"]; } set { this["TransPower"] = value; } }
+            public double DesignPower { get { return (double)this["DesignPower"]; } set { this["DesignPower"] = value; } }
+            public string TransPowerwK { get { return (string)this["TransPowerwK"]; } set { this["TransPowerwK"] = value; } }
+            public string SpeedFacter { get { return (string)this["SpeedFacter"]; } set { this["SpeedFacter"] = value; } }
+            public string ArcContactFacter { get { return (string)this["ArcContactFacter"]; } set { this["ArcContactFacter"] = value; } }
+            public string TransPowerCorrect { get { return (string)this["TransPowerCorrect"]; } set { this["TransPowerCorrect"] = value; } }
+            public double LengthFacter { get { return (double)this["LengthFacter"]; } set { this["LengthFacter"] = value; } }
+            public double NeedNumber { get { return (double)this["NeedNumber"]; } set { this["NeedNumber"] = value; } }
+            public int SelectNumber { get { return (int)this["SelectNumber"]; } set { this["SelectNumber"] = value; } }
+            public string SpanTension { get { return (string)this["SpanTension"]; } set { this["SpanTension"] = value; } }
         }
 
         public class PrintSFDataTable : DataTable
@@ -688,29 +467,10 @@ namespace RIB_Belt
             {
             }
 
-            public string lblResultService
-            {
-                get { return (string)this["lblResultService"]; }
-                set { this["lblResultService"] = value; }
-            }
-
-            public string UseMachine
-            {
-                get { return (string)this["UseMachine"]; }
-                set { this["UseMachine"] = value; }
-            }
-
-            public string DrivingUnit
-            {
-                get { return (string)this["DrivingUnit"]; }
-                set { this["DrivingUnit"] = value; }
-            }
-
-            public string RunningTime
-            {
-                get { return (string)this["RunningTime"]; }
-                set { this["RunningTime"] = value; }
-            }
+            public string lblResultService { get { return (string)this["lblResultService"]; } set { this["lblResultService"] = value; } }
+            public string UseMachine { get { return (string)this["UseMachine"]; } set { this["UseMachine"] = value; } }
+            public string DrivingUnit { get { return (string)this["DrivingUnit"]; } set { this["DrivingUnit"] = value; } }
+            public string RunningTime { get { return (string)this["RunningTime"]; } set { this["RunningTime"] = value; } }
         }
 
         public class PrintUseEnvironmentsDataTable : DataTable
@@ -737,11 +497,7 @@ namespace RIB_Belt
             {
             }
 
-            public string Env
-            {
-                get { return (string)this["Env"]; }
-                set { this["Env"] = value; }
-            }
+            public string Env { get { return (string)this["Env"]; } set { this["Env"] = value; } }
         }
 
         public class PrintIdlersDataTable : DataTable
@@ -769,17 +525,8 @@ namespace RIB_Belt
             {
             }
 
-            public string Idler
-            {
-                get { return (string)this["Idler"]; }
-                set { this["Idler"] = value; }
-            }
-
-            public string Numbers
-            {
-                get { return (string)this["Numbers"]; }
-                set { this["Numbers"] = value; }
-            }
+            public string Idler { get { return (string)this["Idler"]; } set { this["Idler"] = value; } }
+            public string Numbers { get { return (string)this["Numbers"]; } set { this["Numbers"] = value; } }
         }
 
         public class PrintServiceFactorDataTable : DataTable
@@ -806,11 +553,7 @@ namespace RIB_Belt
             {
             }
 
-            public string SF
-            {
-                get { return (string)this["SF"]; }
-                set { this["SF"] = value; }
-            }
+            public string SF { get { return (string)this["SF"]; } set { this["SF"] = value; } }
         }
 
         public class PrintTensionDataTable : DataTable
@@ -847,71 +590,17 @@ namespace RIB_Belt
             {
             }
 
-            public int Cond
-            {
-                get { return (int)this["Cond"]; }
-                set { this["Cond"] = value; }
-            }
-
-            public int No
-            {
-                get { return (int)this["No"]; }
-                set { this["No"] = value; }
-            }
-
-            public string DefLength
-            {
-                get { return (string)this["DefLength"]; }
-                set { this["DefLength"] = value; }
-            }
-
-            public string DefTensionNew
-            {
-                get { return (string)this["DefTensionNew"]; }
-                set { this["DefTensionNew"] = value; }
-            }
-
-            public string DefTensionRe
-            {
-                get { return (string)this["DefTensionRe"]; }
-                set { this["DefTensionRe"] = value; }
-            }
-
-            public string DefTensionMin
-            {
-                get { return (string)this["DefTensionMin"]; }
-                set { this["DefTensionMin"] = value; }
-            }
-
-            public string FrequencyNew
-            {
-                get { return (string)this["FrequencyNew"]; }
-                set { this["FrequencyNew"] = value; }
-            }
-
-            public string FrequencyRe
-            {
-                get { return (string)this["FrequencyRe"]; }
-                set { this["FrequencyRe"] = value; }
-            }
-
-            public string FrequencyMin
-            {
-                get { return (string)this["FrequencyMin"]; }
-                set { this["FrequencyMin"] = value; }
-            }
-
-            public string ShaftLoadStatic
-            {
-                get { return (string)this["ShaftLoadStatic"]; }
-                set { this["ShaftLoadStatic"] = value; }
-            }
-
-            public string ShaftLoadDynamic
-            {
-                get { return (string)this["ShaftLoadDynamic"]; }
-                set { this["ShaftLoadDynamic"] = value; }
-            }
+            public int Cond { get { return (int)this["Cond"]; } set { this["Cond"] = value; } }
+            public int No { get { return (int)this["No"]; } set { this["No"] = value; } }
+            public string DefLength { get { return (string)this["DefLength"]; } set { this["DefLength"] = value; } }
+            public string DefTensionNew { get { return (string)this["DefTensionNew"]; } set { this["DefTensionNew"] = value; } }
+            public string DefTensionRe { get { return (string)this["DefTensionRe"]; } set { this["DefTensionRe"] = value; } }
+            public string DefTensionMin { get { return (string)this["DefTensionMin"]; } set { this["DefTensionMin"] = value; } }
+            public string FrequencyNew { get { return (string)this["FrequencyNew"]; } set { this["FrequencyNew"] = value; } }
+            public string FrequencyRe { get { return (string)this["FrequencyRe"]; } set { this["FrequencyRe"] = value; } }
+            public string FrequencyMin { get { return (string)this["FrequencyMin"]; } set { this["FrequencyMin"] = value; } }
+            public string ShaftLoadStatic { get { return (string)this["ShaftLoadStatic"]; } set { this["ShaftLoadStatic"] = value; } }
+            public string ShaftLoadDynamic { get { return (string)this["ShaftLoadDynamic"]; } set { this["ShaftLoadDynamic"] = value; } }
         }
 
         public class PrintMoveInfoDataTable : DataTable
@@ -946,59 +635,15 @@ namespace RIB_Belt
             {
             }
 
-            public string MoveType
-            {
-                get { return (string)this["MoveType"]; }
-                set { this["MoveType"] = value; }
-            }
-
-            public string TargetLength
-            {
-                get { return (string)this["TargetLength"]; }
-                set { this["TargetLength"] = value; }
-            }
-
-            public string LinearMove
-            {
-                get { return (string)this["LinearMove"]; }
-                set { this["LinearMove"] = value; }
-            }
-
-            public string Direction
-            {
-                get { return (string)this["Direction"]; }
-                set { this["Direction"] = value; }
-            }
-
-            public string Rotation
-            {
-                get { return (string)this["Rotation"]; }
-                set { this["Rotation"] = value; }
-            }
-
-            public string RotationalMove
-            {
-                get { return (string)this["RotationalMove"]; }
-                set { this["RotationalMove"] = value; }
-            }
-
-            public string X
-            {
-                get { return (string)this["X"]; }
-                set { this["X"] = value; }
-            }
-
-            public string Y
-            {
-                get { return (string)this["Y"]; }
-                set { this["Y"] = value; }
-            }
-
-            public string Length
-            {
-                get { return (string)this["Length"]; }
-                set { this["Length"] = value; }
-            }
+            public string MoveType { get { return (string)this["MoveType"]; } set { this["MoveType"] = value; } }
+            public string TargetLength { get { return (string)this["TargetLength"]; } set { this["TargetLength"] = value; } }
+            public string LinearMove { get { return (string)this["LinearMove"]; } set { this["LinearMove"] = value; } }
+            public string Direction { get { return (string)this["Direction"]; } set { this["Direction"] = value; } }
+            public string Rotation { get { return (string)this["Rotation"]; } set { this["Rotation"] = value; } }
+            public string RotationalMove { get { return (string)this["RotationalMove"]; } set { this["RotationalMove"] = value; } }
+            public string X { get { return (string)this["X"]; } set { this["X"] = value; } }
+            public string Y { get { return (string)this["Y"]; } set { this["Y"] = value; } }
+            public string Length { get { return (string)this["Length"]; } set { this["Length"] = value; } }
         }
 
         public class PrintSpringDataTable : DataTable
@@ -1030,41 +675,12 @@ namespace RIB_Belt
             {
             }
 
-            public string Length
-            {
-                get { return (string)this["Length"]; }
-                set { this["Length"] = value; }
-            }
-
-            public string BeltTension
-            {
-                get { return (string)this["BeltTension"]; }
-                set { this["BeltTension"] = value; }
-            }
-
-            public string AngleTension
-            {
-                get { return (string)this["AngleTension"]; }
-                set { this["AngleTension"] = value; }
-            }
-
-            public string AngleSpring
-            {
-                get { return (string)this["AngleSpring"]; }
-                set { this["AngleSpring"] = value; }
-            }
-
-            public string BeltForce
-            {
-                get { return (string)this["BeltForce"]; }
-                set { this["BeltForce"] = value; }
-            }
-
-            public string SpringForce
-            {
-                get { return (string)this["SpringForce"]; }
-                set { this["SpringForce"] = value; }
-            }
+            public string Length { get { return (string)this["Length"]; } set { this["Length"] = value; } }
+            public string BeltTension { get { return (string)this["BeltTension"]; } set { this["BeltTension"] = value; } }
+            public string AngleTension { get { return (string)this["AngleTension"]; } set { this["AngleTension"] = value; } }
+            public string AngleSpring { get { return (string)this["AngleSpring"]; } set { this["AngleSpring"] = value; } }
+            public string BeltForce { get { return (string)this["BeltForce"]; } set { this["BeltForce"] = value; } }
+            public string SpringForce { get { return (string)this["SpringForce"]; } set { this["SpringForce"] = value; } }
         }
 
         public class PrintMessageDataTable : DataTable
@@ -1091,11 +707,7 @@ namespace RIB_Belt
             {
             }
 
-            public string Message
-            {
-                get { return (string)this["Message"]; }
-                set { this["Message"] = value; }
-            }
+            public string Message { get { return (string)this["Message"]; } set { this["Message"] = value; } }
         }
 
         public class PrintFootDataTable : DataTable
@@ -1124,23 +736,9 @@ namespace RIB_Belt
             {
             }
 
-            public string PrintFoot
-            {
-                get { return (string)this["PrintFoot"]; }
-                set { this["PrintFoot"] = value; }
-            }
-
-            public string PritntFootVer
-            {
-                get { return (string)this["PritntFootVer"]; }
-                set { this["PritntFootVer"] = value; }
-            }
-
-            public byte[] PrintFootLogo
-            {
-                get { return (byte[])this["PrintFootLogo"]; }
-                set { this["PrintFootLogo"] = value; }
-            }
+            public string PrintFoot { get { return (string)this["PrintFoot"]; } set { this["PrintFoot"] = value; } }
+            public string PritntFootVer { get { return (string)this["PritntFootVer"]; } set { this["PritntFootVer"] = value; } }
+            public byte[] PrintFootLogo { get { return (byte[])this["PrintFootLogo"]; } set { this["PrintFootLogo"] = value; } }
         }
     }
 }

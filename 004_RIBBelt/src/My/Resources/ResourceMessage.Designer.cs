@@ -138,14 +138,6 @@ namespace RIB_Belt.My.Resources
         }
 
         /// <summary>
-        ///   [Hand:Ok]$1
-        /// </summary>
-        internal static string MSG_040
-        {
-            get { return ResourceManager.GetString("MSG_040", resourceCulture); }
-        }
-
-        /// <summary>
         ///   [Hand:Ok]The design file could not be read.
         /// </summary>
         internal static string MSG_041
