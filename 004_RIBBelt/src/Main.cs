@@ -6,6 +6,7 @@ using System.Drawing;
 using System.Runtime.CompilerServices;
 using System.Windows.Forms;
 using ClassLibrary;
+using TGMain = GarneLor.Main;
 
 namespace RIB_Belt
 {
