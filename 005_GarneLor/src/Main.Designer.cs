@@ -73,7 +73,7 @@ namespace GarneLor
             this.btnSelect = Btn(tabRecommend, 630, 518, 150);
 
             // layout tab
-            this.pctAdjust = new PictureBox { Location = new Point(10, 10), Size = new Size(440, 380), BackColor = Color.White, BorderStyle = BorderStyle.FixedSingle };
+            this.pctAdjust = new PictureBox { Location = new Point(5, 10), Size = new Size(450, 260), BackColor = Color.White, BorderStyle = BorderStyle.FixedSingle };
             this.tabLayout.Controls.Add(this.pctAdjust);
             this.lblStdBelt = Lbl(tabLayout, 460, 14, 100);
             this.cboStdBelt = Cbo(tabLayout, 564, 10, 210);
@@ -116,9 +116,10 @@ namespace GarneLor
             this.nudLCPulleyCount = new NumericUpDown { Location = new Point(390, 10), Size = new Size(60, 22), Minimum = 2, Maximum = 20, Value = 2 };
             this.tabLayoutDesign.Controls.Add(this.nudLCPulleyCount);
             this.btnLCCalc = Btn(tabLayoutDesign, 460, 8, 120);
-            this.grdLCLayout = new UserDataGridView { Location = new Point(10, 40), Size = new Size(440, 300) };
+            this.grdLCLayout = new UserDataGridView { Location = new Point(10, 40), Size = new Size(320, 300) };
             Grid(this.grdLCLayout, tabLayoutDesign);
-            this.pctLCAdjust = new PictureBox { Location = new Point(460, 40), Size = new Size(320, 300), BackColor = Color.White, BorderStyle = BorderStyle.FixedSingle };
+            this.grdLCLayout.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill;
+            this.pctLCAdjust = new PictureBox { Location = new Point(335, 40), Size = new Size(450, 260), BackColor = Color.White, BorderStyle = BorderStyle.FixedSingle };
             this.tabLayoutDesign.Controls.Add(this.pctLCAdjust);
             this.txtLCResult = new TextBox { Location = new Point(10, 350), Size = new Size(770, 190), Multiline = true, ReadOnly = true };
             this.tabLayoutDesign.Controls.Add(this.txtLCResult);

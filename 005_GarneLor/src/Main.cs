@@ -820,8 +820,8 @@ namespace GarneLor
             Adjust.LayoutListW = new List<Layout>(r.LayoutList);
             Adjust.LayoutListB = new List<Layout>(r.LayoutList);
             Adjust.LayoutListF = new List<Layout>(r.LayoutList);
-            Adjust.MoveType = 1;
-            Adjust.FMoveType = 1;
+            Adjust.MoveType = 0;
+            Adjust.FMoveType = 0;
             Adjust.LinearMove = new LinearMove { No = r.LayoutList.Count, Direction = 0, FNo = r.LayoutList.Count };
             crtStdBeltList();
             Adjust.TargetTeeth = Adjust.TargetTeeth_StdBelt;
@@ -901,7 +901,7 @@ namespace GarneLor
                 {
                     return;
                 }
-                Adjust.MoveType = 1;
+                Adjust.MoveType = 0;
                 Adjust.LinearMove = new LinearMove { No = no, Direction = direction, FNo = no, FDirection = direction };
                 moved = Calc.LinearCal(Adjust.Adjustments, Adjust.LayoutList, ref profile);
             }
@@ -919,8 +919,9 @@ namespace GarneLor
                 arm.Length = Math.Sqrt(Math.Pow(l.Xcoord - arm.X, 2) + Math.Pow(l.Ycoord - arm.Y, 2));
                 arm.Rotation = cboArmRotation.SelectedIndex == 0 ? 1 : 0;
                 arm.ArmView = 1;
+                arm.FNo = no; arm.FDX = ax; arm.FDY = ay; arm.FDLength = config.FromLength(arm.Length); arm.FRotation = arm.Rotation;
                 Adjust.RotationalMove = arm;
-                Adjust.MoveType = 2;
+                Adjust.MoveType = 1;
                 moved = Calc.RotationalCal(Adjust.Adjustments, Adjust.LayoutList, ref profile);
             }
             if (moved.No == 0)
@@ -958,6 +959,8 @@ namespace GarneLor
             s.SpringView = 1;
             s.Length = config.ToLength(length);
             s.Tension = config.ToTension(tension);
+            s.FDLength = length;
+            s.FDTension = tension;
             Adjust.SpringMove = s;
             RecalcLength();
             CalcTension t = Calc.CalcTensionLine(Adjust.Adjustments);
@@ -1363,12 +1366,6 @@ namespace GarneLor
 
         private void btnSave_Click(object sender, EventArgs e)
         {
-            if (Recommend.RecommendID < 0)
-            {
-                string msg = ResourceMessage.MSG_014;
-                Message.MeaageShow(ref msg);
-                return;
-            }
             if (saveFileDialog.ShowDialog(this) == DialogResult.OK)
             {
                 SaveDesign(saveFileDialog.FileName);

@@ -101,6 +101,25 @@ namespace GarneLor.Tests
             Assert.Equal(1450f, Main.Input.GetDrive(1).Rpm);
             // actual load: the driver carries the sum of the driven pulleys
             Assert.Equal(2.0, Main.Inputc.GetDrive(1).TransPowerList[0], 6);
+            foreach (BeltRecommend r in Main.Recommend.GetList())
+            {
+                Assert.True(r.RecommendWidth >= r.CalcWidth);
+                Assert.True(r.BeltLength > 400 && r.BeltLength < 800);
+            }
+        }
+
+        [Fact]
+        public void TabRunsThroughTheInputGridsPastReadOnlyCellsAndStopsAtTheLast()
+        {
+            main.grdLayout.CurrentCell = main.grdLayout.Rows[0].Cells[4];
+            main.grdLayout.ProcessRightKey(Keys.Tab);
+            Assert.Equal(1, main.grdLayout.CurrentCell.RowIndex);
+            main.grdLayout.CurrentCell = main.grdLayout.Rows[1].Cells[4];
+            main.grdLayout.ProcessRightKey(Keys.Tab);
+            Assert.Equal(4, main.grdLayout.CurrentCell.ColumnIndex);
+            main.grdTransmission.CurrentCell = main.grdTransmission.Rows[0].Cells[3];
+            main.grdTransmission.ProcessEnterKey(Keys.Tab);
+            Assert.Equal(2, main.grdTransmission.CurrentCell.RowIndex);
         }
 
         [Theory]
@@ -293,7 +312,13 @@ namespace GarneLor.Tests
         public void SaveThenOpenRestoresEveryTab()
         {
             CalculateAndSelect(1);
-            main.cboStdBelt.SelectedIndex = main.cboStdBelt.Items.Count - 1;
+            main.cboStdBelt.SelectedIndex = 0;
+            main.optRotational.Checked = true;
+            main.txtArmX.Text = "200";
+            main.txtArmY.Text = "-60";
+            main.chkSpring.Checked = true;
+            main.txtSpringLength.Text = "40";
+            main.txtSpringTension.Text = "50";
             Run("btnAdjust_Click");
             string file = Path.GetTempFileName();
             try
@@ -309,6 +334,8 @@ namespace GarneLor.Tests
                 }
                 Assert.Equal(id, Main.Recommend.RecommendID);
                 Assert.Equal(length, Main.Adjust.CalcLength, 3);
+                Assert.Equal(2, Main.Adjust.RotationalMove.No);
+                Assert.Equal(40, Main.Adjust.SpringMove.DLength, 3);
                 Assert.Equal("40", main.grdLayout.Rows[1].Cells[4].Value);
                 Assert.Equal(1450f, Main.Input.GetDrive(1).Rpm);
                 Assert.Equal(2.0, Main.Input.GetDrive(1).TransPowerList[1]);
@@ -320,8 +347,8 @@ namespace GarneLor.Tests
 
         [Theory]
         [InlineData("<UIArea>1</UIArea>", "<UIArea>2</UIArea>", "AreaDifferent")]
-        [InlineData("<InputMode>0</InputMode>", "", "Input/TransmissionPower/InputMode is missing")]
-        [InlineData("<InputMode>0</InputMode>", "<InputMode>7</InputMode>", "Input/TransmissionPower/InputMode has an invalid value")]
+        [InlineData("<InputMode>0</InputMode>", "", "\nElement Input/TransmissionPower/InputMode is missing")]
+        [InlineData("<InputMode>0</InputMode>", "<InputMode>7</InputMode>", "\nElement Input/TransmissionPower/InputMode has an invalid value")]
         [InlineData("<TimingBelt>", "<TimingBelt", "could not be read")]
         public void OpenOfAnotherAreaOrBrokenFileShowsItsMessage(string find, string replace, string expected)
         {

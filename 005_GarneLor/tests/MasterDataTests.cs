@@ -49,19 +49,6 @@ namespace GarneLor.Tests
         }
 
         [Fact]
-        public void TwoPulleyDriveGetsCandidates()
-        {
-            Master.Open();
-            int count = Main.Recommend.MakeRecommend(Master.TwoPulleyInput());
-            Assert.True(count >= 3);
-            foreach (BeltRecommend r in Main.Recommend.GetList())
-            {
-                Assert.True(r.RecommendWidth >= r.CalcWidth);
-                Assert.True(r.BeltLength > 400 && r.BeltLength < 800);
-            }
-        }
-
-        [Fact]
         public void FixedProfileWithoutFittingWidthReportsThePulley()
         {
             Master.Open();

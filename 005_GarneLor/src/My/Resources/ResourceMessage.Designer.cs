@@ -68,7 +68,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Element $1 is missing.
+        ///   [Hand:Ok]Element $1 is missing.
         /// </summary>
         internal static string MSG_007 {
             get {
@@ -77,7 +77,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Element $1 has no value.
+        ///   [Hand:Ok]Element $1 has no value.
         /// </summary>
         internal static string MSG_008 {
             get {
@@ -86,7 +86,7 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
-        ///   Element $1 has an invalid value.
+        ///   [Hand:Ok]Element $1 has an invalid value.
         /// </summary>
         internal static string MSG_009 {
             get {
@@ -127,15 +127,6 @@ namespace GarneLor.My.Resources {
         internal static string MSG_013 {
             get {
                 return ResourceManager.GetString("MSG_013", resourceCulture);
-            }
-        }
-
-        /// <summary>
-        ///   [Hand:Ok]Choose a belt from the recommended belts first.
-        /// </summary>
-        internal static string MSG_014 {
-            get {
-                return ResourceManager.GetString("MSG_014", resourceCulture);
             }
         }
 
