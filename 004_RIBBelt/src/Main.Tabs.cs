@@ -767,7 +767,7 @@ namespace RIB_Belt
             }
             if (moved.No == 0)
             {
-                string msg = ResourceMessage.MSG_107;
+                string msg = ResourceMessage.MSG_039;
                 Message.MeaageShow(ref msg);
                 return;
             }
@@ -1025,13 +1025,19 @@ namespace RIB_Belt
                 BeltRecommend r = Recommend.GetRecommend();
                 Adjust.RecommendID = Recommend.RecommendID;
                 Adjust.LayoutList = new List<Layout>(r.LayoutList);
-                Adjust.LayoutListW = new List<Layout>(r.LayoutList);
-                Adjust.CalcLength = r.CalcLength;
+                RecalcLength();
+                Recommend.SaveLayout();
                 Adjust.crtStdBeltList(r);
                 if (Adjust.SpringChk == 1)
                     CalcSpringForces();
                 _BeforeTab = 2;
                 SelectAdjust();
+                bool arm = Adjust.MoveType == (int)AdjustMove.OptionEnum.RotationMove;
+                optLinear.Checked = !arm;
+                optRotational.Checked = arm;
+                txtDirection.Text = Adjust.LinearMove.FDirection.ToString();
+                txtArmX.Text = arm ? Adjust.RotationalMove.DX.ToString() : "";
+                txtArmY.Text = arm ? Adjust.RotationalMove.DY.ToString() : "";
                 Adjust.Renew = true;
                 InitResult();
                 SetSettingCondView();

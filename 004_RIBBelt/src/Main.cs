@@ -597,7 +597,7 @@ namespace RIB_Belt
                 var withBlock5 = withBlock1.Rows[3];
                 withBlock5.Cells[0] = new ClearBorderRight();
                 withBlock5.Cells[0].Value = My.Resources.ResourceNames1.grdTransmission_04;
-                // Row 3 shows connection number 3 from the constant, and the loop below labels
+                // Row 3 shows connection number 1 from the constant, and the loop below labels
                 // rows 4 to 22 with connections 2 to 20.
                 withBlock5.Cells[1].Value = ClsConst.TR_GRD_RIB.ToStringConNo(ClsConst.TR_GRD_RIB.COL.CON01);
 

@@ -231,6 +231,13 @@ namespace RIB_Belt.Tests
                 Assert.Contains(ResourceText("MSG_061"), m.TxtWarningMessage.Text);
                 Assert.Same(m.pctAdjust.Image, m.pctResult.Image);
                 Assert.Equal("", messages.All);
+
+                // A shorter length is out of reach moving on in the same direction.
+                m.tabCtrl.SelectedIndex = 2;
+                m.cboStdBelt.SelectedIndex = pick - 1;
+                m.btnAdjust.PerformClick();
+                Pump();
+                Assert.Contains("did not reach", messages.All);
             });
         }
 
@@ -389,7 +396,11 @@ namespace RIB_Belt.Tests
                 t.Start();
                 m.btnPrint.PerformClick();
                 Assert.Contains("not a standard size", messages.All);
-                Assert.Contains("ACME", Setup.PdfText(pdf));
+                string text = Setup.PdfText(pdf);
+                Assert.Contains("ACME", text);
+                Assert.Contains("Table PrintResult", text);
+                Assert.Contains(Main.Recommend.GetRecommend().SpecName, text);
+                Assert.Contains("Table PrintTension", text);
                 for (int i = 0; i < 50 && !File.Exists(log); i++) Pump(100);
                 Assert.Contains("rib_window_print.pdf", File.ReadAllText(log));
             }));
@@ -399,7 +410,7 @@ namespace RIB_Belt.Tests
         public void SavedDesignReadsBackIntoEveryTab()
         {
             string file = Path.Combine(Path.GetTempPath(), "rib_design.xml");
-            double x2, length, tension;
+            double x2, length, tension, arc;
             int id;
             WithWindow((m, messages) =>
             {
@@ -418,6 +429,7 @@ namespace RIB_Belt.Tests
             });
             id = Main.Recommend.RecommendID;
             x2 = Main.Adjust.LayoutList[1].Xcoord;
+            arc = Main.Adjust.LayoutList[1].ArcContact;
             length = Main.Adjust.CalcLength;
             tension = Main.Result.DInitialTension;
             WithWindow((m, messages) =>
@@ -426,6 +438,8 @@ namespace RIB_Belt.Tests
                 Assert.Equal("400", Convert.ToString(m.grdLayout.Rows[1].Cells[1].Value));
                 Assert.Equal(id, Main.Recommend.RecommendID);
                 Assert.Equal(x2, Main.Adjust.LayoutList[1].Xcoord, 3);
+                Assert.Equal(arc, Main.Adjust.LayoutList[1].ArcContact, 2);
+                Assert.Equal("0", m.txtDirection.Text);
                 Assert.Equal(length, Main.Recommend.GetRecommend().CalcLength, 2);
                 Assert.True(m.optwithoutSpring.Checked);
                 Assert.Equal(tension.ToString("0.0"), m.txtInitTension.Text);

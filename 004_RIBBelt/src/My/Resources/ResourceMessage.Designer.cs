@@ -282,6 +282,14 @@ namespace RIB_Belt.My.Resources
         }
 
         /// <summary>
+        ///   [Hand:Ok]The move did not reach the target length.
+        /// </summary>
+        internal static string MSG_039
+        {
+            get { return ResourceManager.GetString("MSG_039", resourceCulture); }
+        }
+
+        /// <summary>
         ///   [Hand:Ok]The pulleys cannot carry a belt (check positions and diameters).
         /// </summary>
         internal static string MSG_107
