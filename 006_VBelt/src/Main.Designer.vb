@@ -162,11 +162,12 @@ Partial Class Main
         Me.btnLCPrint = Btn(tabLayoutDesign, 540, 8, 110)
         Me.grdLCLayout = New UserDataGridView()
         Me.grdLCLayout.Location = New System.Drawing.Point(10, 40)
-        Me.grdLCLayout.Size = New System.Drawing.Size(440, 250)
+        Me.grdLCLayout.Size = New System.Drawing.Size(310, 250)
+        Me.grdLCLayout.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Grid(Me.grdLCLayout, tabLayoutDesign)
         Me.pctLCAdjust = New System.Windows.Forms.PictureBox()
-        Me.pctLCAdjust.Location = New System.Drawing.Point(460, 40)
-        Me.pctLCAdjust.Size = New System.Drawing.Size(320, 300)
+        Me.pctLCAdjust.Location = New System.Drawing.Point(330, 36)
+        Me.pctLCAdjust.Size = New System.Drawing.Size(450, 256)
         Me.pctLCAdjust.BackColor = System.Drawing.Color.White
         Me.pctLCAdjust.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.tabLayoutDesign.Controls.Add(Me.pctLCAdjust)

@@ -315,14 +315,18 @@ Public Class Main
     End Sub
 
     Private Shared Sub SetRows(ByVal grd As DataGridView, ByVal count As Integer)
-        While grd.Rows.Count < count
+        ' UserDataGridView never enters its last row (a new-row line): a hidden row closes the grid.
+        While grd.Rows.Count < count + 1
             Dim i As Integer = grd.Rows.Add()
             grd.Rows(i).Cells(0).Value = (i + 1).ToString()
             grd.Rows(i).Cells(3).Value = ResourceNames1.grdLayout_03_1
         End While
-        While grd.Rows.Count > count
+        While grd.Rows.Count > count + 1
             grd.Rows.RemoveAt(grd.Rows.Count - 1)
         End While
+        For Each r As DataGridViewRow In grd.Rows
+            r.Visible = r.Index < count
+        Next
     End Sub
 
     Private Sub nudPulleyCount_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles nudPulleyCount.ValueChanged
@@ -370,12 +374,15 @@ Public Class Main
             grd.Columns(0).ReadOnly = True
             grd.Columns(2).ReadOnly = True
         End If
-        While grd.Rows.Count < pulleys + 1
+        While grd.Rows.Count < pulleys + 2
             grd.Rows.Add()
         End While
-        While grd.Rows.Count > pulleys + 1
+        While grd.Rows.Count > pulleys + 2
             grd.Rows.RemoveAt(grd.Rows.Count - 1)
         End While
+        For Each r As DataGridViewRow In grd.Rows
+            r.Visible = r.Index <= pulleys
+        Next
         grd.Rows(0).Cells(0).Value = ResourceNames1.grdTransmission_02
         grd.Rows(0).Cells(2).Value = "rpm"
         grd.Rows(0).Cells(1).ReadOnly = True
@@ -430,7 +437,7 @@ Public Class Main
         End If
         wInput.AddDrive(New GarneLor.Drive With {.Cond = 1, .Rpm = CSng(rpm)})
         Dim total As Double = 0
-        For i As Integer = 1 To grd.Rows.Count - 1
+        For i As Integer = 1 To grd.Rows.Count - 2
             Dim power As Double = 0
             If Not grd.Rows(i).Cells(3).ReadOnly AndAlso Not CellValue(grd, i, 3, 1, power) Then
                 Return Nothing
@@ -439,7 +446,7 @@ Public Class Main
             wInput.AddTransPower(power, 1)
         Next
         Dim loads As Integer = 0
-        For i As Integer = 1 To grd.Rows.Count - 1
+        For i As Integer = 1 To grd.Rows.Count - 2
             Dim load As Boolean = optActual.Checked OrElse CBool(If(grd.Rows(i).Cells(1).Value, False))
             If load AndAlso i > 1 Then
                 loads += 1
@@ -457,7 +464,7 @@ Public Class Main
 
     ''' <summary>Reads a layout grid into AddLayout: X, Y, inside/outside and diameter.</summary>
     Private Function ReadLayouts(ByVal grd As DataGridView, ByVal wInput As Input) As Boolean
-        For i As Integer = 0 To grd.Rows.Count - 1
+        For i As Integer = 0 To grd.Rows.Count - 2
             Dim x, y, d As Double
             If Not CellValue(grd, i, 1, 0, x) OrElse Not CellValue(grd, i, 2, 0, y) _
                 OrElse Not Coordinate(grd, i, 1, x) OrElse Not Coordinate(grd, i, 2, y) _
@@ -615,7 +622,7 @@ Public Class Main
         grd.Columns.Add("Speed", ResourceNames1.grdRecommnd_5 & vbCrLf & config.Unit4)
         grd.Columns.Add("Tension", ResourceNames1.grdRecommnd_6 & vbCrLf & config.Unit3)
         For Each c As DataGridViewColumn In grd.Columns
-            c.SortMode = DataGridViewColumnSortMode.Automatic
+            c.SortMode = DataGridViewColumnSortMode.Programmatic
         Next
     End Sub
 
@@ -630,21 +637,50 @@ Public Class Main
         Next
     End Sub
 
-    ''' <summary>Numeric columns sort by value, ties by candidate number.</summary>
-    Private Sub grdRecommend_SortCompare(ByVal sender As Object, ByVal e As DataGridViewSortCompareEventArgs) Handles grdRecommend.SortCompare
-        Dim a As String = Convert.ToString(e.CellValue1)
-        Dim b As String = Convert.ToString(e.CellValue2)
-        If IsNumeric(a) AndAlso IsNumeric(b) Then
-            e.SortResult = Utils.ToDouble(a).CompareTo(Utils.ToDouble(b))
-        Else
-            e.SortResult = String.CompareOrdinal(a, b)
-        End If
-        If e.SortResult = 0 Then
-            e.SortResult = Utils.ToInt(Convert.ToString(grdRecommend.Rows(e.RowIndex1).Cells(0).Value)).CompareTo(
-                Utils.ToInt(Convert.ToString(grdRecommend.Rows(e.RowIndex2).Cells(0).Value)))
-        End If
-        e.Handled = True
+    ''' <summary>
+    ''' A header click sorts by that column, ascending first, then toggling (Mono's own column sort
+    ''' compares decimals as whole numbers and raises no SortCompare).
+    ''' </summary>
+    Private Sub grdRecommend_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles grdRecommend.ColumnHeaderMouseClick
+        SortRecommend(e.ColumnIndex)
     End Sub
+
+    Friend Sub SortRecommend(ByVal col As Integer)
+        Dim desc As Boolean = (grdRecommend.Columns(col).HeaderCell.SortGlyphDirection = SortOrder.Ascending)
+        For Each c As DataGridViewColumn In grdRecommend.Columns
+            c.HeaderCell.SortGlyphDirection = SortOrder.None
+        Next
+        grdRecommend.Sort(New RowComparer(col, If(desc, -1, 1)))
+        grdRecommend.Columns(col).HeaderCell.SortGlyphDirection = If(desc, SortOrder.Descending, SortOrder.Ascending)
+    End Sub
+
+    ''' <summary>Numeric columns sort by value, ties by candidate number.</summary>
+    Private Class RowComparer
+        Implements IComparer
+        Private ReadOnly col, sign As Integer
+
+        Public Sub New(ByVal col As Integer, ByVal sign As Integer)
+            Me.col = col
+            Me.sign = sign
+        End Sub
+
+        Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
+            Dim r1 As DataGridViewRow = CType(x, DataGridViewRow)
+            Dim r2 As DataGridViewRow = CType(y, DataGridViewRow)
+            Dim a As String = Convert.ToString(r1.Cells(col).Value)
+            Dim b As String = Convert.ToString(r2.Cells(col).Value)
+            Dim result As Integer
+            If IsNumeric(a) AndAlso IsNumeric(b) Then
+                result = Utils.ToDouble(a).CompareTo(Utils.ToDouble(b))
+            Else
+                result = String.CompareOrdinal(a, b)
+            End If
+            If result = 0 Then
+                result = Utils.ToInt(Convert.ToString(r1.Cells(0).Value)).CompareTo(Utils.ToInt(Convert.ToString(r2.Cells(0).Value)))
+            End If
+            Return sign * result
+        End Function
+    End Class
 
     Private Sub grdRecommend_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles grdRecommend.CellDoubleClick
         If e.RowIndex >= 0 Then
@@ -1311,6 +1347,8 @@ Public Class Main
             Result.FNumber = readResult.FNumber
         End If
         filling = True
+        optRotational.Checked = (Adjust.MoveType = 1)
+        txtDirection.Text = Adjust.LinearMove.Direction.ToString()
         optTension0.Checked = (Result.SelectTension = 0)
         optTension1.Checked = (Result.SelectTension = 1)
         optTension2.Checked = (Result.SelectTension = 2)
@@ -1341,7 +1379,7 @@ Public Class Main
 
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSave.Click
         If Recommend.RecommendID < 0 OrElse Recommend.GetCount() = 0 Then
-            MeaageShow(ResourceMessage.MSG_030)
+            MeaageShow(If(Recommend.GetCount() = 0, ResourceMessage.MSG_030, ResourceMessage.MSG_032))
             Return
         End If
         If saveFileDialog.ShowDialog(Me) = DialogResult.OK Then

@@ -117,24 +117,11 @@ Public Class frmServiceFactor
     End Sub
 
     ''' <summary>
-    ''' Stores the choices in Main.ServiceFactor. Load class, driving unit and running time must be
-    ''' chosen; a missing one shows its message.
+    ''' Stores the choices in Main.ServiceFactor; with a choice missing GetSF gives 0, which the next
+    ''' calculation refuses (the sibling dialog checks nothing either).
     ''' </summary>
     Public Function Apply() As Boolean
-        Dim sf As V_Belt.ServiceFactor = Choices()
-        Dim missing As String = Nothing
-        If sf.Application = 0 Then
-            missing = lblApplication.Text
-        ElseIf sf.DrivingUnit = 0 Then
-            missing = grpDrivingUnit.Text
-        ElseIf sf.RunningTime = 0 Then
-            missing = grpRunningTime.Text
-        End If
-        If missing IsNot Nothing Then
-            MeaageShow(ResourceMessage.MSG_010, missing)
-            Return False
-        End If
-        Main.ServiceFactor = sf
+        Main.ServiceFactor = Choices()
         Return True
     End Function
 

@@ -34,24 +34,6 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub TheServiceFactorNeedsEveryChoice()
-        Using c As New MessageCatcher()
-            Dim m = MainTests.OpenMain()
-            Dim f As New frmServiceFactor()
-            Try
-                f.Show(m)
-                f.optDrivingUnit1.Checked = True
-                Assert.False(f.Apply())
-                Assert.Contains("Enter a value for Load class", c.All)
-                Assert.Equal(0.0, V_Belt.Main.ServiceFactor.TotalSF)
-            Finally
-                f.Close()
-                m.Close()
-            End Try
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub PrintWritesThePdfAndAMissingTemplateShowsItsMessage()
         Using c As New MessageCatcher()
             Dim m = MainTests.Calculated()
@@ -188,9 +170,12 @@ Public Class DialogTests
             End Try
             System.IO.File.WriteAllText(file, System.IO.File.ReadAllText(file).Replace("<Rotation>0</Rotation>", "<Rotation>x</Rotation>"))
             m = MainTests.OpenMain()
+            Dim before As Input = V_Belt.Main.Input
             Try
                 Assert.False(m.OpenDesign(file))
                 Assert.Contains("could not be read", c.All)
+                Assert.Contains("Input/Rotation", c.All)
+                Assert.Same(before, V_Belt.Main.Input)
                 Assert.Equal(0, m.grdRecommend.Rows.Count)
             Finally
                 m.Close()

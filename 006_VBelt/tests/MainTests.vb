@@ -47,6 +47,9 @@ Public Class MainTests
                 Assert.True(config.BeltDesignConfig.IsShow)
                 Assert.Equal(20, V_Belt.Main.VBelt.GetSpecs().Values.Sum(Function(s) s.Forms.Count))
                 Assert.Equal(19, m.grdRecommend.Rows.Count)
+                ' Form B needs a 125 mm pulley, so the 100 mm driver drops it.
+                Assert.DoesNotContain(V_Belt.Main.Recommend.GetList(), Function(r) r.FormName = "B")
+                Assert.All(V_Belt.Main.Recommend.GetList(), Sub(r) Assert.InRange(r.CalcLength, 1470.0, 1480.0))
                 Assert.Equal(ClsConst.TABIDX.RCMMND, m.tabCtrl.SelectedIndex)
                 Assert.Equal(2.2, V_Belt.Main.Input.GetDrive(1).TransPowerList(1), 6)
                 Assert.Equal("", c.All)
@@ -91,17 +94,39 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub EnterWalksTheInputGridsAndStopsAtTheirLastCell()
+        Dim m = OpenMain()
+        Try
+            m.grdLayout.CurrentCell = m.grdLayout.Rows(0).Cells(4)
+            m.grdLayout.ProcessRightKey(Keys.Enter)
+            Assert.Equal(1, m.grdLayout.CurrentCell.RowIndex)
+            m.grdLayout.CurrentCell = m.grdLayout.Rows(1).Cells(4)
+            Assert.True(m.grdLayout.ProcessRightKey(Keys.Enter))
+            Assert.Equal(1, m.grdLayout.CurrentCell.RowIndex)
+            m.grdTransmission.CurrentCell = m.grdTransmission.Rows(0).Cells(3)
+            m.grdTransmission.ProcessEnterKey(Keys.Enter)
+            Assert.Equal(2, m.grdTransmission.CurrentCell.RowIndex)
+            Assert.True(m.grdTransmission.ProcessEnterKey(Keys.Enter))
+            Assert.Equal(2, m.grdTransmission.CurrentCell.RowIndex)
+        Finally
+            m.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheCandidateGridSortsAndChoosingOneMovesToTheLayout()
         Using c As New MessageCatcher()
             Dim m = Calculated()
             Try
-                m.grdRecommend.Sort(m.grdRecommend.Columns(1), System.ComponentModel.ListSortDirection.Descending)
-                Dim first As String = CStr(m.grdRecommend.Rows(0).Cells(1).Value)
-                Assert.Equal("Triplex", first)
+                m.SortRecommend(5)
+                Dim mins = m.grdRecommend.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CDbl(r.Cells(5).Value)).ToList()
+                Assert.Equal(mins.OrderBy(Function(v) v).ToList(), mins)
+                Assert.True(mins.First() < mins.Last())
+                Dim first As Integer = CInt(m.grdRecommend.Rows(0).Cells(0).Value)
                 m.SelectCandidate(0)
                 Assert.Equal(ClsConst.TABIDX.LAYOUT, m.tabCtrl.SelectedIndex)
-                Assert.Equal(11, V_Belt.Main.Recommend.GetRecommend().SpecID)
-                Assert.Equal(11, V_Belt.Main.Result.SpecID)
+                Assert.Equal(first - 1, V_Belt.Main.Recommend.RecommendID)
+                Assert.Equal(V_Belt.Main.Recommend.GetRecommend().SpecID, V_Belt.Main.Result.SpecID)
                 Assert.NotNull(m.pctAdjust.Image)
             Finally
                 m.Close()
