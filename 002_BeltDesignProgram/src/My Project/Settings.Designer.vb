@@ -118,7 +118,7 @@ Namespace My
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("東京都千代田区丸の内1-1-1")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("belt-design@example.co.jp")>  _
         Public ReadOnly Property Address_J() As String
             Get
                 Return CType(Me("Address_J"),String)
@@ -127,7 +127,7 @@ Namespace My
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("1-1-1 Marunouchi, Chiyoda-ku, Tokyo, Japan")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("belt-design@example.com")>  _
         Public ReadOnly Property Address_E() As String
             Get
                 Return CType(Me("Address_E"),String)
