@@ -373,15 +373,20 @@ namespace GarneLor
 
         private static void SetRows(DataGridView grd, int count)
         {
-            while (grd.Rows.Count < count)
+            // UserDataGridView never enters its last row (a new-row line): a hidden row closes the grid.
+            while (grd.Rows.Count < count + 1)
             {
                 int i = grd.Rows.Add();
                 grd.Rows[i].Cells[0].Value = (i + 1).ToString();
                 grd.Rows[i].Cells[3].Value = ResourceNames1.grdLayout_8;
             }
-            while (grd.Rows.Count > count)
+            while (grd.Rows.Count > count + 1)
             {
                 grd.Rows.RemoveAt(grd.Rows.Count - 1);
+            }
+            foreach (DataGridViewRow r in grd.Rows)
+            {
+                r.Visible = r.Index < count;
             }
         }
 
@@ -447,13 +452,17 @@ namespace GarneLor
                 }
                 grd.Rows.Clear();
             }
-            while (grd.Rows.Count < pulleys + 1)
+            while (grd.Rows.Count < pulleys + 2)
             {
                 grd.Rows.Add();
             }
-            while (grd.Rows.Count > pulleys + 1)
+            while (grd.Rows.Count > pulleys + 2)
             {
                 grd.Rows.RemoveAt(grd.Rows.Count - 1);
+            }
+            foreach (DataGridViewRow r in grd.Rows)
+            {
+                r.Visible = r.Index <= pulleys;
             }
             grd.Rows[0].Cells[0].Value = ResourceNames1.grdTransmission_01;
             grd.Rows[0].Cells[2].Value = "rpm";
@@ -463,7 +472,7 @@ namespace GarneLor
                 grd.Rows[i].Cells[0].Value = ResourceNames1.grdTransmission_1 + i;
                 grd.Rows[i].Cells[2].Value = cboPowerUnit.Text;
             }
-            grdTransmission.GridMaxRows = grd.Rows.Count + 1;
+            grdTransmission.GridMaxRows = grd.Rows.Count;
             grd.Columns[0].ReadOnly = true;
             grd.Columns[2].ReadOnly = true;
             SetTransmissionReadOnly();
@@ -520,7 +529,7 @@ namespace GarneLor
                     return null;
                 }
                 input.AddDrive(new Drive { Cond = c - 2, Rpm = (float)rpm });
-                for (int i = 1; i < grd.Rows.Count; i++)
+                for (int i = 1; i < grd.Rows.Count - 1; i++)
                 {
                     double power = 0;
                     if (!grd.Rows[i].Cells[c].ReadOnly && !CellValue(grd, i, c, 1, out power))
@@ -530,7 +539,7 @@ namespace GarneLor
                     input.AddTransPower(power, c - 2);
                 }
             }
-            for (int i = 1; i < grd.Rows.Count; i++)
+            for (int i = 1; i < grd.Rows.Count - 1; i++)
             {
                 bool load = optActual.Checked || Convert.ToBoolean(grd.Rows[i].Cells[1].Value ?? false);
                 input.AddLoadList(new Load { No = i, LoadChk = load ? 1 : 0 });
@@ -541,7 +550,7 @@ namespace GarneLor
         /// <summary>Reads the layout grid into AddLayout: X, Y, inside/outside and teeth or diameter.</summary>
         private bool ReadLayouts(DataGridView grd, Input input, bool diameter)
         {
-            for (int i = 0; i < grd.Rows.Count; i++)
+            for (int i = 0; i < grd.Rows.Count - 1; i++)
             {
                 double x, y, v;
                 if (!CellValue(grd, i, 1, 0, out x) || !CellValue(grd, i, 2, 0, out y)

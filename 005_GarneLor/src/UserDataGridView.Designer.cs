@@ -98,9 +98,6 @@ namespace GarneLor
             return base.ProcessCmdKey(ref msg, keyData);
         }
 
-        // The key handling counts the new-row placeholder as the last row; a grid without one counts it here.
-        private new int RowCount => base.RowCount + (AllowUserToAddRows ? 0 : 1);
-
         //return, tap 키에 대한 이펙트 재정의.
         public bool ProcessRightKey(Keys keyData, bool flag = false)
         {

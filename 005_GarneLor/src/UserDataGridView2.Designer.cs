@@ -107,9 +107,6 @@ namespace GarneLor
         }
 
 
-        // The key handling counts the new-row placeholder as the last row; a grid without one counts it here.
-        private new int RowCount => base.RowCount + (AllowUserToAddRows ? 0 : 1);
-
         public bool ProcessEnterKey(Keys keyData, bool flag = false)
         {
 

@@ -120,6 +120,8 @@ namespace GarneLor.Tests
             main.grdTransmission.CurrentCell = main.grdTransmission.Rows[0].Cells[3];
             main.grdTransmission.ProcessEnterKey(Keys.Tab);
             Assert.Equal(2, main.grdTransmission.CurrentCell.RowIndex);
+            main.grdTransmission.ProcessEnterKey(Keys.Tab);
+            Assert.Equal(2, main.grdTransmission.CurrentCell.RowIndex);
         }
 
         [Theory]
