@@ -1349,6 +1349,13 @@ Public Class Main
         filling = True
         optRotational.Checked = (Adjust.MoveType = 1)
         txtDirection.Text = Adjust.LinearMove.Direction.ToString()
+        nudMovePulley.Value = Math.Max(1, If(Adjust.MoveType = 1, Adjust.RotationalMove.FNo, Adjust.LinearMove.FNo))
+        cboArmRotation.SelectedIndex = If(Adjust.RotationalMove.Rotation = 1, 0, 1)
+        txtArmX.Text = Adjust.RotationalMove.DX.ToString()
+        txtArmY.Text = Adjust.RotationalMove.DY.ToString()
+        chkSpring.Checked = (Adjust.SpringChk = 1)
+        txtSpringLength.Text = Adjust.SpringMove.DLength.ToString()
+        txtSpringTension.Text = Adjust.SpringMove.DTension.ToString()
         optTension0.Checked = (Result.SelectTension = 0)
         optTension1.Checked = (Result.SelectTension = 1)
         optTension2.Checked = (Result.SelectTension = 2)
@@ -1362,6 +1369,10 @@ Public Class Main
             End If
         Next
         filling = False
+        If Adjust.SpringChk = 1 Then
+            ' The spring's tension line, angles and forces are not in the file: worked out again.
+            SetSpring()
+        End If
         RefreshLayout()
         tabCtrl.SelectedIndex = ClsConst.TABIDX.LAYOUT
         Return True

@@ -122,9 +122,27 @@ Public Class DialogTests
     Public Sub SaveThenOpenRestoresEveryTab()
         Using c As New MessageCatcher()
             Dim file As String = Path.Combine(Path.GetTempPath(), "vbelt_design.xml")
-            Dim m = MainTests.Calculated()
+            Dim m = MainTests.OpenMain()
+            Dim arm As String() = {"3", "1", "500", "-350", "True", "100", "200"}
+            Dim shown As String
             Try
+                m.nudPulleyCount.Value = 3
+                MainTests.TypeDrive(m)
+                m.grdLayout.Rows(2).Cells(1).Value = "250"
+                m.grdLayout.Rows(2).Cells(2).Value = "-200"
+                m.grdLayout.Rows(2).Cells(4).Value = "100"
+                m.grdTransmission.Rows(3).Cells(3).Value = "0"
+                m.btnCalculation.PerformClick()
                 m.SelectCandidate(2)
+                m.optRotational.Checked = True
+                m.cboArmRotation.SelectedIndex = 1
+                m.txtArmX.Text = arm(2)
+                m.txtArmY.Text = arm(3)
+                m.chkSpring.Checked = True
+                m.txtSpringLength.Text = arm(5)
+                m.txtSpringTension.Text = arm(6)
+                m.btnAdjust.PerformClick()
+                shown = LayoutTab(m)
                 m.optTension1.Checked = True
                 m.txtInitTension.Text = "250"
                 m.txtNumber.Text = "3"
@@ -137,6 +155,8 @@ Public Class DialogTests
             m = MainTests.OpenMain()
             Try
                 Assert.True(m.OpenDesign(file))
+                Assert.Equal(arm, {m.nudMovePulley.Value.ToString(), m.cboArmRotation.SelectedIndex.ToString(), m.txtArmX.Text, m.txtArmY.Text, m.chkSpring.Checked.ToString(), m.txtSpringLength.Text, m.txtSpringTension.Text})
+                Assert.Equal(shown, LayoutTab(m))
                 Assert.Equal("500", CStr(m.grdLayout.Rows(1).Cells(1).Value))
                 Assert.Equal("1450", CStr(m.grdTransmission.Rows(0).Cells(3).Value))
                 Assert.Equal(19, m.grdRecommend.Rows.Count)
@@ -152,6 +172,13 @@ Public Class DialogTests
             End Try
         End Using
     End Sub
+
+    ''' <summary>The layout tab's result: lengths, arcs, spans and the spring's forces.</summary>
+    Private Shared Function LayoutTab(ByVal m As V_Belt.Main) As String
+        Dim a As V_Belt.Adjust = V_Belt.Main.Adjust
+        Return String.Join(" ", m.grdLayoutResult.Rows.Cast(Of DataGridViewRow)().SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)().Select(Function(x) CStr(x.Value)))) &
+            " " & m.lblAdjustInfo.Text & " " & a.BeltForce.ToString("0.00") & " " & a.SpringForce.ToString("0.00")
+    End Function
 
     <Fact>
     Public Sub AFileOfAnotherAreaOrABrokenFileIsRefused()
