@@ -570,13 +570,15 @@ namespace RIB_Belt
             for (int c = 1; c <= Input.GetDriveCount(); c++)
             {
                 GarneLor.Drive d = Input.GetDrive(c);
-                grdTransmission.Rows[0].Cells[c + 2].Value = d.Rpm;
-                grdTransmission.Rows[1].Cells[c + 2].Value = d.Rate;
+                // Texts as typed: the result tab copies these cells, and its number format
+                // would show a number 1500 as 1500.0.
+                grdTransmission.Rows[0].Cells[c + 2].Value = d.Rpm.ToString();
+                grdTransmission.Rows[1].Cells[c + 2].Value = d.Rate.ToString();
                 for (int p = 0; p < d.TransPowerList.Count; p++)
-                    grdTransmission.Rows[p + 3].Cells[c + 2].Value = d.TransPowerList[p];
+                    grdTransmission.Rows[p + 3].Cells[c + 2].Value = d.TransPowerList[p].ToString();
             }
             for (int p = 1; p <= Input.GetLayoutCount(); p++)
-                grdTransmission.Rows[p + 2].Cells[2].Value = Input.GetLoadChk(p).ToString();
+                grdTransmission.Rows[p + 2].Cells[2].Value = Input.GetLoadChk(p) == 1 ? "1" : null;
             SetLayoutRows();
             ShowServiceFactor();
             filling = false;
@@ -1042,6 +1044,7 @@ namespace RIB_Belt
                 InitResult();
                 SetSettingCondView();
                 _BeforeTab = 3;
+                RecalcRead();
                 SelectResults();
                 Picture.DrawCopy(pctAdjust, pctResult);
                 SetResult();
@@ -1051,6 +1054,23 @@ namespace RIB_Belt
             {
                 ReadFlg = false;
             }
+        }
+
+        /// <summary>
+        /// A design saved after Recalculate gets btnRecalc_Click's design study again (saved rib
+        /// count, adjusted layout, saved tension choice); SelectResults only redoes the tensions.
+        /// </summary>
+        private void RecalcRead()
+        {
+            BeltRecommend r = Recommend.GetRecommend();
+            if (!r.ReCalc || Result.FNumber == 0)
+                return;
+            r.SelMaxNum = checked((int)Math.Round(Result.FNumber));
+            r.LayoutList = Adjust.LayoutList;
+            r.CondList = new List<Conds>(); // empty: CalcResult runs the design study
+            r.CondList = Result.CalcResult(r);
+            r.MaxInitTension = Recommend.GetRecommend().MaxInitTension;
+            Recommend.SetRecommend(r);
         }
 
         /// <summary>The recommendation of the design just read, keeping its Adjust and Result.</summary>

@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
 using System.Threading;
@@ -412,6 +413,7 @@ namespace RIB_Belt.Tests
             string file = Path.Combine(Path.GetTempPath(), "rib_design.xml");
             double x2, length, tension, arc;
             int id;
+            string sf = "", calc = "", conds = "";
             WithWindow((m, messages) =>
             {
                 Setup.TypeTwoPulleys(m);
@@ -424,6 +426,9 @@ namespace RIB_Belt.Tests
                 m.optwithoutSpring.Checked = true;
                 m.txtInitTension.Text = Math.Ceiling(Main.Recommend.GetRecommend().MaxInitTension + 10).ToString();
                 m.btnRecalc.PerformClick();
+                sf = m.lblSFResult.Text;
+                calc = GridText(CalcGrid(m));
+                conds = GridText(m.grdTransmissionResult);
                 Assert.True(m.SaveDesign(file));
                 Assert.Equal("", messages.All);
             });
@@ -444,8 +449,20 @@ namespace RIB_Belt.Tests
                 Assert.True(m.optwithoutSpring.Checked);
                 Assert.Equal(tension.ToString("0.0"), m.txtInitTension.Text);
                 Assert.Equal(1, Main.Result.SelectTension);
+                Assert.Equal(sf, m.lblSFResult.Text);
+                Assert.Equal(calc, GridText(CalcGrid(m)));
+                Assert.Equal(conds, GridText(m.grdTransmissionResult));
                 Assert.Equal("", messages.All);
             });
+        }
+
+        private static string GridText(DataGridView grid)
+        {
+            var cells = new List<string>();
+            foreach (DataGridViewRow row in grid.Rows)
+                for (int c = 0; c < grid.ColumnCount; c++)
+                    cells.Add(Convert.ToString(row.Cells[c].FormattedValue));
+            return string.Join("|", cells);
         }
 
         /// <summary>As the menu does: ShowDialog, then the window's Menu or Exit button.</summary>
