@@ -220,7 +220,6 @@ namespace RIB_Belt
                 _Adjustments.SpringMove.FDLength = _Adjustments.SpringMove.DLength;
                 _Adjustments.SpringMove.DTension = config.FromTension(_Adjustments.SpringMove.Tension);
                 _Adjustments.SpringMove.FDTension = _Adjustments.SpringMove.DTension;
-                _Adjustments.TargetLength = config.FromLength(_Adjustments.TargetLength);
             }
             catch (InvaildDataException)
             {

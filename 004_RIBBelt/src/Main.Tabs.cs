@@ -923,10 +923,12 @@ namespace RIB_Belt
         {
             if (Result.SelectTension != (int)SelectTension.Without && Result.SelectTension != (int)SelectTension.SpringTypeWithFreeTension)
                 return true;
-            if (initTension >= needTension)
+            // Compared and shown in display units: Main.3.cs hands mode 3's need already converted.
+            double needShown = Result.SelectTension == (int)SelectTension.Without ? config.FromTension(needTension) : needTension;
+            if (config.FromTension(initTension) >= needShown)
                 return true;
             string msg = ResourceMessage.MSG_108;
-            string need = Utils.Round(new decimal(needTension), 1, MidpointRounding.AwayFromZero).ToString("0.0");
+            string need = Utils.Round(new decimal(needShown), 1, MidpointRounding.AwayFromZero).ToString("0.0");
             string unit = config.Unit3;
             Message.MeaageShow(ref msg, ref need, ref unit);
             return false;
@@ -1040,6 +1042,9 @@ namespace RIB_Belt
                 txtDirection.Text = Adjust.LinearMove.FDirection.ToString();
                 txtArmX.Text = arm ? Adjust.RotationalMove.DX.ToString() : "";
                 txtArmY.Text = arm ? Adjust.RotationalMove.DY.ToString() : "";
+                chkSpring.Checked = Adjust.SpringChk == 1;
+                txtSpringLength.Text = Adjust.SpringChk == 1 ? Adjust.SpringMove.DLength.ToString() : "";
+                txtSpringTension.Text = Adjust.SpringChk == 1 ? Adjust.SpringMove.DTension.ToString() : "";
                 Adjust.Renew = true;
                 InitResult();
                 SetSettingCondView();

@@ -327,6 +327,42 @@ namespace RIB_Belt.Tests
         }
 
         [Fact]
+        public void InchAndPoundTensionCheckSpeaksPounds()
+        {
+            using (MessageCatcher messages = new MessageCatcher())
+            {
+                Setup.Config();
+                config.UILength = "2";
+                config.UIForce = "2";
+                Main m = new Main();
+                m.Show();
+                try
+                {
+                    Setup.TypeTwoPulleys(m);
+                    m.grdLayout.Rows[0].Cells[4].Value = "4";
+                    m.grdLayout.Rows[1].Cells[1].Value = "16";
+                    m.grdLayout.Rows[1].Cells[4].Value = "8";
+                    Setup.ToResult(m);
+                    double need = config.FromTension(Main.Recommend.GetRecommend().MaxInitTension);
+                    m.optwithoutSpring.Checked = true;
+                    m.txtInitTension.Text = Math.Floor(need + 1).ToString();
+                    m.btnRecalc.PerformClick();
+                    Pump();
+                    Assert.Equal("", messages.All);
+                    Assert.Equal(1, Main.Result.FSelectTension);
+                    m.txtInitTension.Text = "1";
+                    m.btnRecalc.PerformClick();
+                    Pump();
+                    Assert.Contains("at least " + need.ToString("0.0") + " lb", messages.All);
+                }
+                finally
+                {
+                    m.Close();
+                }
+            }
+        }
+
+        [Fact]
         public void ProductTabOpensTheProductPdf()
         {
             string log = Path.Combine(Path.GetTempPath(), "rib_reader.log");
