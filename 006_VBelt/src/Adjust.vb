@@ -321,7 +321,7 @@ Imports ClassLibrary
         Dim Converge As Double
         Converge = config.GetConverge_V()
         Dim _targetLength As Double
-        _targetLength = config.FromLength(Main.Recommend.GetRecommend(RecommendID).BeltLength)
+        _targetLength = Main.Recommend.GetRecommend(RecommendID).BeltLength
         Dim intCnt As Integer
         ' Scans from the last entry down and stops at the first entry that is no longer than the
         ' target, or that lies within Converge of it. For example, with entries 1000, 1050 and

@@ -261,7 +261,9 @@ Partial Class Main
         g.AllowUserToAddRows = False
         g.AllowUserToDeleteRows = False
         g.RowHeadersVisible = False
-        g.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        ' Mono's AutoSize keeps one text line: the second line of a header holds its unit.
+        g.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        g.ColumnHeadersHeight = 34
         parent.Controls.Add(g)
     End Sub
 

@@ -729,8 +729,8 @@ Public Class Main
         Adjust.FMoveType = 0
         Adjust.crtStdBeltList(r)
         Dim std As StdBeltNames = Adjust.NearlyStdBeltLength()
-        Adjust.TargetLength = config.ToLength(std.StdBeltLength)
-        Adjust.FTargetLength = Adjust.TargetLength
+        Adjust.TargetLength = config.FromLength(std.StdBeltLength)
+        Adjust.FTargetLength = std.StdBeltLength
         Adjust.Renew = True
 
         Result = New Result()
@@ -739,7 +739,7 @@ Public Class Main
         filling = True
         cboStdBelt.Items.Clear()
         For Each s As StdBeltNames In Adjust.StdBeltList
-            cboStdBelt.Items.Add(s.StdBeltName & " (" & s.StdBeltLength & ")")
+            cboStdBelt.Items.Add(s.StdBeltName & " (" & config.FromLength(s.StdBeltLength).ToString("0.##") & ")")
             If s.StdBeltLength = std.StdBeltLength Then
                 cboStdBelt.SelectedIndex = cboStdBelt.Items.Count - 1
             End If
@@ -768,8 +768,8 @@ Public Class Main
 
     Private Sub cboStdBelt_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboStdBelt.SelectedIndexChanged
         If Not filling AndAlso cboStdBelt.SelectedIndex >= 0 Then
-            Adjust.TargetLength = config.ToLength(Adjust.StdBeltList(cboStdBelt.SelectedIndex).StdBeltLength)
-            Adjust.FTargetLength = Adjust.TargetLength
+            Adjust.FTargetLength = Adjust.StdBeltList(cboStdBelt.SelectedIndex).StdBeltLength
+            Adjust.TargetLength = config.FromLength(Adjust.FTargetLength)
         End If
     End Sub
 
@@ -818,7 +818,7 @@ Public Class Main
             arm.Length = Math.Sqrt((l.Xcoord - arm.X) ^ 2 + (l.Ycoord - arm.Y) ^ 2)
             arm.DLength = config.FromLength(arm.Length)
             arm.FDLength = arm.DLength
-            arm.Rotation = If(cboArmRotation.SelectedIndex = 0, 1, 0)
+            arm.Rotation = cboArmRotation.SelectedIndex
             arm.FRotation = cboArmRotation.SelectedIndex
             arm.ArmView = 1
             Adjust.RotationalMove = arm
@@ -1143,7 +1143,7 @@ Public Class Main
         ' The target starts at the longest standard belt not longer than the calculated one.
         Dim std As StdBeltNames = LCAdjust.StdBeltList(0)
         For Each s As StdBeltNames In LCAdjust.StdBeltList
-            If s.StdBeltLength <= config.FromLength(r.CalcLength) Then
+            If s.StdBeltLength <= r.CalcLength Then
                 std = s
             End If
         Next
@@ -1171,8 +1171,8 @@ Public Class Main
         Dim b As New VBeltBean()
         b.SpecID = r.SpecID
         b.FormID = r.FormID
-        LCAdjust.TargetLength = config.ToLength(target)
-        LCAdjust.FTargetLength = LCAdjust.TargetLength
+        LCAdjust.TargetLength = target
+        LCAdjust.FTargetLength = config.ToLength(target)
         LCAdjust.LayoutListW = New List(Of Layout)(LCAdjust.LayoutList)
         Dim moved As Layout
         If optLCLinear.Checked Then
@@ -1202,7 +1202,7 @@ Public Class Main
             arm.Length = Math.Sqrt((l.Xcoord - arm.X) ^ 2 + (l.Ycoord - arm.Y) ^ 2)
             arm.DLength = config.FromLength(arm.Length)
             arm.FDLength = arm.DLength
-            arm.Rotation = If(cboLCArmRotation.SelectedIndex = 0, 1, 0)
+            arm.Rotation = cboLCArmRotation.SelectedIndex
             arm.FRotation = cboLCArmRotation.SelectedIndex
             arm.ArmView = 1
             LCAdjust.RotationalMove = arm
@@ -1324,7 +1324,7 @@ Public Class Main
         ' The saved adjustment (target length, move and spring) and tension choice come back.
         If readAdjust.TargetLength > 0 Then
             Adjust.TargetLength = readAdjust.TargetLength
-            Adjust.FTargetLength = readAdjust.TargetLength
+            Adjust.FTargetLength = config.ToLength(readAdjust.TargetLength)
         End If
         Adjust.LinearMove = readAdjust.LinearMove
         Adjust.RotationalMove = readAdjust.RotationalMove
@@ -1350,7 +1350,7 @@ Public Class Main
         optRotational.Checked = (Adjust.MoveType = 1)
         txtDirection.Text = Adjust.LinearMove.Direction.ToString()
         nudMovePulley.Value = Math.Max(1, If(Adjust.MoveType = 1, Adjust.RotationalMove.FNo, Adjust.LinearMove.FNo))
-        cboArmRotation.SelectedIndex = If(Adjust.RotationalMove.Rotation = 1, 0, 1)
+        cboArmRotation.SelectedIndex = If(Adjust.RotationalMove.Rotation = 1, 1, 0)
         txtArmX.Text = Adjust.RotationalMove.DX.ToString()
         txtArmY.Text = Adjust.RotationalMove.DY.ToString()
         chkSpring.Checked = (Adjust.SpringChk = 1)
@@ -1364,7 +1364,7 @@ Public Class Main
         txtSpringNo.Text = If(Result.SpringNo > 0, Result.SpringNo.ToString(), "")
         txtNumber.Text = Result.FNumber.ToString()
         For i As Integer = 0 To Adjust.StdBeltList.Count - 1
-            If config.ToLength(Adjust.StdBeltList(i).StdBeltLength) = Adjust.TargetLength Then
+            If Math.Abs(Adjust.StdBeltList(i).StdBeltLength - Adjust.FTargetLength) < config.GetConverge_V() Then
                 cboStdBelt.SelectedIndex = i
             End If
         Next

@@ -173,6 +173,44 @@ Public Class DialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ADesignMadeInInchAndLbfOpensInMmAsTheSameDrive()
+        Using c As New MessageCatcher()
+            Dim file As String = Path.Combine(Path.GetTempPath(), "vbelt_inch.xml")
+            Dim m = MainTests.OpenMain(units:="2")
+            Dim target, x As Double
+            Try
+                ' 4 in driving 8 in at 20 in, pulled back to the standard belt next below.
+                MainTests.TypeDrive(m)
+                m.grdLayout.Rows(0).Cells(4).Value = "4"
+                m.grdLayout.Rows(1).Cells(1).Value = "20"
+                m.grdLayout.Rows(1).Cells(4).Value = "8"
+                m.btnCalculation.PerformClick()
+                m.SelectCandidate(0)
+                m.txtDirection.Text = "180"
+                m.btnAdjust.PerformClick()
+                target = V_Belt.Main.Adjust.FTargetLength
+                Assert.InRange(target, V_Belt.Main.Recommend.GetRecommend().BeltLength - 100, V_Belt.Main.Recommend.GetRecommend().BeltLength)
+                Assert.Equal(target, V_Belt.Main.Adjust.CalcLength, 1)
+                x = V_Belt.Main.Adjust.LayoutList(1).Xcoord
+                Assert.True(m.SaveDesign(file))
+            Finally
+                m.Close()
+            End Try
+            m = MainTests.OpenMain()
+            Try
+                Assert.True(m.OpenDesign(file))
+                Assert.Equal("508", CStr(m.grdLayout.Rows(1).Cells(1).Value))
+                Assert.Equal(target, V_Belt.Main.Adjust.FTargetLength, 2)
+                Assert.Equal(x, V_Belt.Main.Adjust.LayoutList(1).Xcoord, 1)
+                Assert.EndsWith(target.ToString("0.00") & " mm", m.lblAdjustInfo.Text)
+                Assert.Equal("", c.All)
+            Finally
+                m.Close()
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>The layout tab's result: lengths, arcs, spans and the spring's forces.</summary>
     Private Shared Function LayoutTab(ByVal m As V_Belt.Main) As String
         Dim a As V_Belt.Adjust = V_Belt.Main.Adjust

@@ -4,12 +4,12 @@
 ''' </summary>
 Public Class MainTests
 
-    Friend Shared Function OpenMain(Optional ByVal area As String = "1", Optional ByVal standard As Integer = 0) As V_Belt.Main
+    Friend Shared Function OpenMain(Optional ByVal area As String = "1", Optional ByVal standard As Integer = 0, Optional ByVal units As String = "1") As V_Belt.Main
         config.UIArea = area
         config.UIStandard = standard
         config.UILanguage = "2"
-        config.UILength = "1"
-        config.UIForce = "1"
+        config.UILength = units
+        config.UIForce = units
         config.Power = "1"
         config.BeltDesignConfig.InitIsShow()
         Dim m As New V_Belt.Main()
