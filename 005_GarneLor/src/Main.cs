@@ -232,7 +232,7 @@ namespace GarneLor
             FillSpecs(Input.TypeID, Input.SpecID, Input.ProfileID);
             filling = true;
             cboRotation.SelectedIndex = Input.Rotation == 1 ? 1 : 0;
-            cboPulleyInput.SelectedIndex = 0;
+            cboPulleyInput.SelectedIndex = Input.GetLayoutList().Exists(l => l.Teeth == 0 && l.OutSide == 0 && l.Pitch > 0) ? 1 : 0;
             cboPowerUnit.SelectedIndex = Math.Max(0, Input.PowerUnit - 1);
             optMotor.Checked = Input.InputMode == 1;
             optActual.Checked = !optMotor.Checked;
@@ -245,8 +245,8 @@ namespace GarneLor
             {
                 Layout l = Input.GetLayout(i);
                 DataGridViewRow row = grdLayout.Rows[i - 1];
-                row.Cells[1].Value = config.FromLength(l.Xcoord).ToString();
-                row.Cells[2].Value = config.FromLength(l.Ycoord).ToString();
+                row.Cells[1].Value = l.Xcoord.ToString();
+                row.Cells[2].Value = l.Ycoord.ToString();
                 row.Cells[3].Value = l.InOut == 1 ? ResourceNames1.grdLayout_9 : ResourceNames1.grdLayout_8;
                 row.Cells[4].Value = PulleyValue(l);
             }
@@ -275,7 +275,7 @@ namespace GarneLor
             {
                 return l.Teeth.ToString();
             }
-            return config.FromLength(l.InOut == 1 ? l.OutSide : l.Pitch).ToString();
+            return (l.InOut == 1 ? l.OutSide : l.Pitch).ToString();
         }
 
         private void cboType_SelectedIndexChanged(object sender, EventArgs e)
@@ -558,7 +558,7 @@ namespace GarneLor
                 {
                     return false;
                 }
-                Layout l = new Layout { No = i + 1, Xcoord = config.ToLength(x), Ycoord = config.ToLength(y) };
+                Layout l = new Layout { No = i + 1, Xcoord = x, Ycoord = y };
                 l.InOut = Convert.ToString(grd.Rows[i].Cells[3].Value) == ResourceNames1.grdLayout_9 ? 1 : 0;
                 bool outside = l.InOut == 1 && input.TypeID == 0;
                 if (!CellValue(grd, i, 4, diameter || outside ? 1 : 2, out v) || !Positive(grd, i, 4, v))
@@ -567,11 +567,11 @@ namespace GarneLor
                 }
                 if (outside)
                 {
-                    l.OutSide = config.ToLength(v);
+                    l.OutSide = v;
                 }
                 else if (diameter)
                 {
-                    l.Pitch = config.ToLength(v);
+                    l.Pitch = v;
                 }
                 else
                 {
@@ -1367,6 +1367,17 @@ namespace GarneLor
                 }
             }
             nudMovePulley.Maximum = r.LayoutList.Count;
+            // The move boxes show the design's saved values (Adjust.FromXML gives them in the current units).
+            optRotational.Checked = Adjust.MoveType == 1;
+            optLinear.Checked = !optRotational.Checked;
+            nudMovePulley.Value = Math.Max(1, Adjust.MoveType == 1 ? Adjust.RotationalMove.FNo : Adjust.LinearMove.FNo);
+            txtDirection.Text = Adjust.LinearMove.FDirection.ToString();
+            cboArmRotation.SelectedIndex = Adjust.RotationalMove.FRotation == 1 ? 0 : 1;
+            txtArmX.Text = Adjust.RotationalMove.FDX.ToString();
+            txtArmY.Text = Adjust.RotationalMove.FDY.ToString();
+            chkSpring.Checked = Adjust.SpringChk == 1;
+            txtSpringLength.Text = Adjust.SpringMove.FDLength.ToString();
+            txtSpringTension.Text = Adjust.SpringMove.FDTension.ToString();
             filling = false;
             RefreshLayout();
             tabCtrl.SelectedIndex = ClsConst.TABIDX_TG.LAYOUT;

@@ -347,6 +347,34 @@ namespace GarneLor.Tests
             finally { File.Delete(file); }
         }
 
+        [Fact]
+        public void InchDesignIsCalculatedInMmAndOpensInMmAsTheSameDrive()
+        {
+            config.UILength = "2";
+            TypeDrive("7.874");   // 200 mm
+            Run("btnCalculation_Click");
+            Assert.Equal(200, Main.Inputc.GetLayout(2).Xcoord, 2);
+            main.grdRecommend.CurrentCell = main.grdRecommend.Rows[1].Cells[0];
+            Run("btnSelect_Click");
+            main.cboStdBelt.SelectedIndex = 0;
+            main.optRotational.Checked = true;
+            main.txtArmX.Text = "7.874";
+            main.txtArmY.Text = "-2.362";
+            Run("btnAdjust_Click");
+            double length = Main.Adjust.CalcLength;
+            string file = Path.GetTempFileName();
+            try
+            {
+                Assert.True(Invoke("SaveDesign", file));
+                Master.Open();   // mm
+                Assert.True(Invoke("OpenDesign", file));
+                Assert.Equal(length, Main.Adjust.CalcLength, 3);
+                Assert.Equal(200, Utils.ToDouble(Convert.ToString(main.grdLayout.Rows[1].Cells[1].Value)), 2);
+                Assert.Equal(200, Utils.ToDouble(main.txtArmX.Text), 2);
+            }
+            finally { File.Delete(file); config.UILength = "1"; }
+        }
+
         [Theory]
         [InlineData("<UIArea>1</UIArea>", "<UIArea>2</UIArea>", "AreaDifferent")]
         [InlineData("<InputMode>0</InputMode>", "", "\nElement Input/TransmissionPower/InputMode is missing")]
