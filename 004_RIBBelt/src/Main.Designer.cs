@@ -304,7 +304,8 @@ namespace RIB_Belt
             g.AllowUserToAddRows = false;
             g.AllowUserToDeleteRows = false;
             g.RowHeadersVisible = false;
-            g.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize;
+            g.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing;
+            g.ColumnHeadersHeight = 34;
             parent.Controls.Add(g);
         }
 

@@ -205,7 +205,8 @@ namespace GarneLor
             g.AllowUserToAddRows = false;
             g.AllowUserToDeleteRows = false;
             g.RowHeadersVisible = false;
-            g.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize;
+            g.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing;
+            g.ColumnHeadersHeight = 34;
             parent.Controls.Add(g);
         }
 
