@@ -55,7 +55,7 @@ Imports ClassLibrary
     Public ReadOnly Property GetForms(ByVal wSpecID As Integer) As Dictionary(Of Integer, Form)
         Get
             ' This getter has a side effect. It sets SpecID, which throws for an unknown ID, and
-            ' later calls to GetSpec and GetForm(wFormID) then use that spec.
+            ' later calls to CurrentSpec and GetForm(wFormID) then use that spec.
             SpecID = wSpecID
             Return Me(SpecID).Forms
         End Get

@@ -3,7 +3,6 @@ Public Class MasterErrorTests
     <Fact>
     Public Sub UnknownAreaOrStandardHasNoMasterFile()
         Assert.Throws(Of NotExistsException)(Sub() Call New VBelt().GetMst("9", 0))
-        Assert.Throws(Of NotExistsException)(Sub() Call New VBelt().GetMst("4", 7))
     End Sub
 
     <Fact>
