@@ -655,7 +655,7 @@ namespace GarneLor
         }
 
         /// <summary>Input.CalcData and Recommend.MakeRecommend on Main.Input; shows the candidates.</summary>
-        private bool Calculate()
+        private void Calculate()
         {
             Recommend.AllReset();
             Adjust = new Adjust();
@@ -668,14 +668,14 @@ namespace GarneLor
                 string msg = Convert.ToString(ex.ErrMsg);
                 Message.MeaageShow(ref msg);
                 ShowRecommend();
-                return false;
+                return;
             }
             catch (NoAvailableBeltException)
             {
                 string msg = ResourceMessage.MSG_010;
                 Message.MeaageShow(ref msg);
                 ShowRecommend();
-                return false;
+                return;
             }
             // The widths shown are recalculated per candidate (ReCalcWidth writes them to Main.Recommend
             // while chkRecommendBelt walks a copy of the list).
@@ -684,7 +684,6 @@ namespace GarneLor
             btnCalculation.Text = ResourceNames1.btnCalculation_2;
             ShowRecommend();
             tabCtrl.SelectedIndex = ClsConst.TABIDX_TG.RCMMND;
-            return true;
         }
 
         #endregion

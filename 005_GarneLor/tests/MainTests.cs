@@ -105,7 +105,11 @@ namespace GarneLor.Tests
             {
                 Assert.True(r.RecommendWidth >= r.CalcWidth);
                 Assert.True(r.BeltLength > 400 && r.BeltLength < 800);
+                // the widths shown are recalculated per candidate (ReCalcWidth)
+                Assert.True(r.CalcWidthRslt > 0);
+                Assert.Equal(r.CalcWidth, r.CalcWidthRslt, 6);
             }
+            Assert.Equal(Main.Recommend.GetRecommend(0).RecommendWidthRslt.ToString("0.0"), main.grdRecommend.Rows[0].Cells[3].Value);
         }
 
         [Fact]
@@ -270,19 +274,6 @@ namespace GarneLor.Tests
             Assert.NotEqual("", main.lblBeltSize.Text);
             Assert.NotNull(main.pctBelt.Image);
             Assert.Contains(Main.Result.WarningMessage, w => w.Contains("sold by the piece"));
-        }
-
-        [Fact]
-        public void CandidateWidthsAreRecalculatedForDisplay()
-        {
-            TypeDrive();
-            Run("btnCalculation_Click");
-            foreach (var r in Main.Recommend.GetList())
-            {
-                Assert.True(r.CalcWidthRslt > 0);
-                Assert.Equal(r.CalcWidth, r.CalcWidthRslt, 6);
-            }
-            Assert.Equal(Main.Recommend.GetRecommend(0).RecommendWidthRslt.ToString("0.0"), main.grdRecommend.Rows[0].Cells[3].Value);
         }
 
         [Fact]

@@ -1,14 +1,11 @@
-using System.Globalization;
 using System.IO;
-using System.Threading;
 
 [assembly: System.Runtime.CompilerServices.InternalsVisibleTo("GarneLor.Tests")]
 
 namespace GarneLor.My
 {
     /// <summary>
-    /// The My objects that the C# files call: the program folder, the UI culture and the running
-    /// Main window.
+    /// The My objects that the C# files call: the program folder and the running Main window.
     /// </summary>
     internal static class MyProject
     {
@@ -21,11 +18,6 @@ namespace GarneLor.My
                 {
                     get { return Path.GetDirectoryName(typeof(MyProject).Assembly.Location); }
                 }
-            }
-
-            internal static void ChangeUICulture(string cultureName)
-            {
-                Thread.CurrentThread.CurrentUICulture = new CultureInfo(cultureName);
             }
         }
 
