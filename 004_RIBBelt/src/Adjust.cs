@@ -13,22 +13,13 @@ namespace RIB_Belt
     {
         private Adjustments _Adjustments;
         private List<StdBeltNames> _StdBeltList = new List<StdBeltNames>();
-        private InputData _InputData;
 
         public Adjust()
         {
             _Adjustments.LayoutList = new List<Layout>();
             _Adjustments.LayoutListW = new List<Layout>();
-            _Adjustments.LayoutListB = new List<Layout>();
-            _Adjustments.LayoutListF = new List<Layout>();
             RecommendID = -1;
             Renew = false;
-        }
-
-        public new InputData InputData
-        {
-            get { return _InputData; }
-            set { _InputData = value; }
         }
 
         public override int FLinearMove
@@ -77,18 +68,6 @@ namespace RIB_Belt
             set { _Adjustments.LayoutListW = value; }
         }
 
-        public new List<Layout> LayoutListB
-        {
-            get { return _Adjustments.LayoutListB; }
-            set { _Adjustments.LayoutListB = value; }
-        }
-
-        public new List<Layout> LayoutListF
-        {
-            get { return _Adjustments.LayoutListF; }
-            set { _Adjustments.LayoutListF = value; }
-        }
-
         /// <summary>標準ベルト長さ一覧 of the chosen recommendation (crtStdBeltList)</summary>
         public new List<StdBeltNames> StdBeltList
         {
@@ -118,12 +97,6 @@ namespace RIB_Belt
         {
             get { return _Adjustments.RotationalMove.ArmView; }
             set { _Adjustments.RotationalMove.ArmView = value; }
-        }
-
-        public override int ArmViewB
-        {
-            get { return _Adjustments.RotationalMove.ArmViewB; }
-            set { _Adjustments.RotationalMove.ArmViewB = value; }
         }
 
         public override GarneLor.SpringMove SpringMove

@@ -38,7 +38,6 @@ namespace RIB_Belt
     public enum E_Dir
     {
         Right = 0,
-        Left = 1,
     }
 
     /// <summary>
@@ -46,7 +45,6 @@ namespace RIB_Belt
     /// </summary>
     public enum E_InOut
     {
-        In = 0,
         Out = 1,
     }
 }

@@ -16,12 +16,6 @@ namespace RIB_Belt
         private int _SelSpecID;
         private int _SelFormID;
 
-        /// <summary>入力データ</summary>
-        public new InputData InputData
-        {
-            get { return _InputData; }
-        }
-
         /// <summary>地域ID</summary>
         public int AreaID
         {
@@ -121,11 +115,6 @@ namespace RIB_Belt
         public new List<Layout> GetLayoutList()
         {
             return _LayoutList;
-        }
-
-        public void UpdateLayoutList(int No, Layout Layout)
-        {
-            _LayoutList[No - 1] = Layout;
         }
 
         /// <summary>

@@ -8,7 +8,7 @@ namespace RIB_Belt
     [System.Serializable()]
     public struct Layout
     {
-        public enum InOutEnum { Inside = 0, Outside = 1 }
+        public enum InOutEnum { Inside = 0 }
 
         public int No; // 識別Ｎｏ
 

@@ -596,7 +596,6 @@ namespace RIB_Belt
                 tabCtrl.SelectedIndex = 0;
                 return;
             }
-            int before = _BeforeTab;
             _BeforeTab = idx;
             switch (idx)
             {
