@@ -11,7 +11,7 @@ rc=0
 rm -rf TestResults && mkdir TestResults
 for t in "${tests[@]}"; do
   # One runner process an assembly: Mono fails to load Xunit.Assert when several share a run.
-  xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$t" -noshadow -xml "TestResults/$(basename "$t" .dll).xml" || rc=1
+  timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$t" -noshadow -xml "TestResults/$(basename "$t" .dll).xml" || rc=1
 done
 passed=$(cat TestResults/*.xml | grep -o 'result="Pass"' | wc -l || true)
 failed=$(cat TestResults/*.xml | grep -o 'result="Fail"' | wc -l || true)
