@@ -773,6 +773,28 @@ Public Class Main
         End If
     End Sub
 
+    ''' <summary>
+    ''' The arm of pulley no turning about the pivot (ax, ay), typed in display units; its length runs
+    ''' from the pivot to the pulley's centre in layout l.
+    ''' </summary>
+    Private Shared Function ArmMove(ByVal arm As GarneLor.RotationalMove, ByVal l As Layout, ByVal no As Integer, ByVal ax As Double, ByVal ay As Double, ByVal rotation As Integer) As GarneLor.RotationalMove
+        arm.No = no
+        arm.FNo = no
+        arm.X = config.ToLength(ax)
+        arm.Y = config.ToLength(ay)
+        arm.DX = ax
+        arm.DY = ay
+        arm.FDX = ax
+        arm.FDY = ay
+        arm.Length = Math.Sqrt((l.Xcoord - arm.X) ^ 2 + (l.Ycoord - arm.Y) ^ 2)
+        arm.DLength = config.FromLength(arm.Length)
+        arm.FDLength = arm.DLength
+        arm.Rotation = rotation
+        arm.FRotation = rotation
+        arm.ArmView = 1
+        Return arm
+    End Function
+
     Private Function Bean() As VBeltBean
         Dim r As BeltRecommend = Recommend.GetRecommend()
         Dim b As New VBeltBean()
@@ -805,23 +827,7 @@ Public Class Main
             If Not TextValue(txtArmX, optRotational.Text & " X", 0, ax) OrElse Not TextValue(txtArmY, optRotational.Text & " Y", 0, ay) Then
                 Return
             End If
-            Dim l As Layout = Adjust.LayoutList(no - 1)
-            Dim arm As GarneLor.RotationalMove = Adjust.RotationalMove
-            arm.No = no
-            arm.FNo = no
-            arm.X = config.ToLength(ax)
-            arm.Y = config.ToLength(ay)
-            arm.DX = ax
-            arm.DY = ay
-            arm.FDX = ax
-            arm.FDY = ay
-            arm.Length = Math.Sqrt((l.Xcoord - arm.X) ^ 2 + (l.Ycoord - arm.Y) ^ 2)
-            arm.DLength = config.FromLength(arm.Length)
-            arm.FDLength = arm.DLength
-            arm.Rotation = cboArmRotation.SelectedIndex
-            arm.FRotation = cboArmRotation.SelectedIndex
-            arm.ArmView = 1
-            Adjust.RotationalMove = arm
+            Adjust.RotationalMove = ArmMove(Adjust.RotationalMove, Adjust.LayoutList(no - 1), no, ax, ay, cboArmRotation.SelectedIndex)
             Adjust.MoveType = 1
             moved = Calc.RotationalCal(Adjust.Adjustments, Bean())
         End If
@@ -1189,23 +1195,7 @@ Public Class Main
             If Not TextValue(txtLCArmX, optLCRotational.Text & " X", 0, ax) OrElse Not TextValue(txtLCArmY, optLCRotational.Text & " Y", 0, ay) Then
                 Return
             End If
-            Dim l As Layout = LCAdjust.LayoutList(no - 1)
-            Dim arm As GarneLor.RotationalMove = LCAdjust.RotationalMove
-            arm.No = no
-            arm.FNo = no
-            arm.X = config.ToLength(ax)
-            arm.Y = config.ToLength(ay)
-            arm.DX = ax
-            arm.DY = ay
-            arm.FDX = ax
-            arm.FDY = ay
-            arm.Length = Math.Sqrt((l.Xcoord - arm.X) ^ 2 + (l.Ycoord - arm.Y) ^ 2)
-            arm.DLength = config.FromLength(arm.Length)
-            arm.FDLength = arm.DLength
-            arm.Rotation = cboLCArmRotation.SelectedIndex
-            arm.FRotation = cboLCArmRotation.SelectedIndex
-            arm.ArmView = 1
-            LCAdjust.RotationalMove = arm
+            LCAdjust.RotationalMove = ArmMove(LCAdjust.RotationalMove, LCAdjust.LayoutList(no - 1), no, ax, ay, cboLCArmRotation.SelectedIndex)
             LCAdjust.MoveType = 1
             LCAdjust.FMoveType = 1
             moved = LCCalc.RotationalCal(LCAdjust.Adjustments, b)
