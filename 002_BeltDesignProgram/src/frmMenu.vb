@@ -348,12 +348,13 @@ Public Class frmMenu
         Dim strPrintSize As String = ""
         Dim intBeltDesineProgram As Integer = 0     'Belt Design区分（基本はV－ベルト）
 
-        ' This is the per-user file that My.Settings writes. If it is missing, this is treated as
-        ' a first run and defaults are set instead of being read.
+        ' This is the per-user file that My.Settings writes (Mono writes another, so a value read from it,
+        ' empty or not, counts too; Mono tells that only once the value is read). If neither, this is a first
+        ' run and defaults are set instead of being read.
         Dim config As System.Configuration.Configuration = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.PerUserRoamingAndLocal)
 
         ' 実体が無いとき
-        Dim exists As Boolean = System.IO.File.Exists(config.FilePath) OrElse CStr(My.Settings("UILanguage")) <> ""
+        Dim exists As Boolean = System.IO.File.Exists(config.FilePath) OrElse (My.Settings("UILanguage") IsNot Nothing AndAlso Not My.Settings.PropertyValues("UILanguage").UsingDefaultValue)
 
         If Not exists Then
             ' On first run, OS_Type "1" selects Japanese for both the UI and print language. Any

@@ -114,12 +114,17 @@ Public Class FrmMenuTests
     End Sub
 
     <Fact>
-    Public Sub ChkUserConfig_RejectsSavedValueOutOfRange()
+    Public Sub ChkUserConfig_RejectsSavedValueOutOfRangeOrEmpty()
         SetUser("1", "1", "1", "5", "0", "1")
         Using f As New frmMenu()
             Dim ex = Assert.Throws(Of InvaildDataException)(Sub() Run(f, "chkUserConfig"))
             Assert.Equal("user.config", ex.FileNM)
             Assert.Equal("UIArea", ex.ItemNM)
+        End Using
+        ' A saved empty value is not a first run.
+        SetUser("", "9", "1", "1", "0", "1")
+        Using f As New frmMenu()
+            Assert.Equal("UILanguage", Assert.Throws(Of ValueNothingException)(Sub() Run(f, "chkUserConfig")).ItemNM)
         End Using
     End Sub
 
