@@ -408,5 +408,27 @@ namespace GarneLor.Tests
                 }
             }
         }
+
+        [Fact]
+        public void WindowShowsTheLanguageChosenInTheMenu()
+        {
+            var culture = System.Threading.Thread.CurrentThread.CurrentUICulture;
+            try
+            {
+                // The menu's Start sets UILanguage and then calls My.Application.ChangeUICulture.
+                foreach (var (language, name, caption) in new[] { ("1", "ja-JP", "入力"), ("2", "en-US", "Input") })
+                {
+                    config.UILanguage = language;
+                    new Microsoft.VisualBasic.ApplicationServices.ApplicationBase().ChangeUICulture(name);
+                    using (Main window = new Main())
+                    {
+                        window.Show();
+                        Application.DoEvents();
+                        Assert.Equal(caption, window.tabInput.Text);
+                    }
+                }
+            }
+            finally { System.Threading.Thread.CurrentThread.CurrentUICulture = culture; }
+        }
     }
 }

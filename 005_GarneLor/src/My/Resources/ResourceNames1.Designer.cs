@@ -47,6 +47,12 @@ namespace GarneLor.My.Resources {
             }
         }
         
+        internal static string btnAdjust {
+            get {
+                return ResourceManager.GetString("btnAdjust", resourceCulture);
+            }
+        }
+        
         internal static string btnCalculation_1 {
             get {
                 return ResourceManager.GetString("btnCalculation_1", resourceCulture);
@@ -56,6 +62,36 @@ namespace GarneLor.My.Resources {
         internal static string btnCalculation_2 {
             get {
                 return ResourceManager.GetString("btnCalculation_2", resourceCulture);
+            }
+        }
+        
+        internal static string btnExit {
+            get {
+                return ResourceManager.GetString("btnExit", resourceCulture);
+            }
+        }
+        
+        internal static string btnOpen {
+            get {
+                return ResourceManager.GetString("btnOpen", resourceCulture);
+            }
+        }
+        
+        internal static string btnReturn {
+            get {
+                return ResourceManager.GetString("btnReturn", resourceCulture);
+            }
+        }
+        
+        internal static string btnSave {
+            get {
+                return ResourceManager.GetString("btnSave", resourceCulture);
+            }
+        }
+        
+        internal static string btnSelect {
+            get {
+                return ResourceManager.GetString("btnSelect", resourceCulture);
             }
         }
         
@@ -104,6 +140,12 @@ namespace GarneLor.My.Resources {
         internal static string cboType_2 {
             get {
                 return ResourceManager.GetString("cboType_2", resourceCulture);
+            }
+        }
+        
+        internal static string chkSpring {
+            get {
+                return ResourceManager.GetString("chkSpring", resourceCulture);
             }
         }
         
@@ -497,9 +539,105 @@ namespace GarneLor.My.Resources {
             }
         }
         
+        internal static string Layout_ToolTip_02 {
+            get {
+                return ResourceManager.GetString("Layout_ToolTip_02", resourceCulture);
+            }
+        }
+        
+        internal static string Layout_ToolTip_03 {
+            get {
+                return ResourceManager.GetString("Layout_ToolTip_03", resourceCulture);
+            }
+        }
+        
+        internal static string Layout_ToolTip_04 {
+            get {
+                return ResourceManager.GetString("Layout_ToolTip_04", resourceCulture);
+            }
+        }
+        
+        internal static string Layout_ToolTip_05 {
+            get {
+                return ResourceManager.GetString("Layout_ToolTip_05", resourceCulture);
+            }
+        }
+        
+        internal static string Layout_ToolTip_06 {
+            get {
+                return ResourceManager.GetString("Layout_ToolTip_06", resourceCulture);
+            }
+        }
+        
+        internal static string lblCondCount {
+            get {
+                return ResourceManager.GetString("lblCondCount", resourceCulture);
+            }
+        }
+        
+        internal static string lblMovePulley {
+            get {
+                return ResourceManager.GetString("lblMovePulley", resourceCulture);
+            }
+        }
+        
+        internal static string lblPowerUnit {
+            get {
+                return ResourceManager.GetString("lblPowerUnit", resourceCulture);
+            }
+        }
+        
+        internal static string lblPulleyCount {
+            get {
+                return ResourceManager.GetString("lblPulleyCount", resourceCulture);
+            }
+        }
+        
+        internal static string lblPulleyInput {
+            get {
+                return ResourceManager.GetString("lblPulleyInput", resourceCulture);
+            }
+        }
+        
+        internal static string lblRotation {
+            get {
+                return ResourceManager.GetString("lblRotation", resourceCulture);
+            }
+        }
+        
+        internal static string lblStdBelt {
+            get {
+                return ResourceManager.GetString("lblStdBelt", resourceCulture);
+            }
+        }
+        
+        internal static string lblType {
+            get {
+                return ResourceManager.GetString("lblType", resourceCulture);
+            }
+        }
+        
+        internal static string Main_Title {
+            get {
+                return ResourceManager.GetString("Main_Title", resourceCulture);
+            }
+        }
+        
         internal static string ManualPDF {
             get {
                 return ResourceManager.GetString("ManualPDF", resourceCulture);
+            }
+        }
+        
+        internal static string optLinear {
+            get {
+                return ResourceManager.GetString("optLinear", resourceCulture);
+            }
+        }
+        
+        internal static string optRotational {
+            get {
+                return ResourceManager.GetString("optRotational", resourceCulture);
             }
         }
         
@@ -776,6 +914,36 @@ namespace GarneLor.My.Resources {
         internal static string SpecName {
             get {
                 return ResourceManager.GetString("SpecName", resourceCulture);
+            }
+        }
+        
+        internal static string tabInput {
+            get {
+                return ResourceManager.GetString("tabInput", resourceCulture);
+            }
+        }
+        
+        internal static string tabLayout {
+            get {
+                return ResourceManager.GetString("tabLayout", resourceCulture);
+            }
+        }
+        
+        internal static string tabLayoutDesign {
+            get {
+                return ResourceManager.GetString("tabLayoutDesign", resourceCulture);
+            }
+        }
+        
+        internal static string tabRecommend {
+            get {
+                return ResourceManager.GetString("tabRecommend", resourceCulture);
+            }
+        }
+        
+        internal static string tabResult {
+            get {
+                return ResourceManager.GetString("tabResult", resourceCulture);
             }
         }
         
