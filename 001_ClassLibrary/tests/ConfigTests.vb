@@ -30,10 +30,21 @@ Public Class ConfigTests
 
     <Fact>
     Public Sub UIAreaTxt_NamesRegionAndOtherStandard()
-        Assert.Equal("日本", config.UIAreaTxt("1", "0"))
-        Assert.Equal("その他(DIN)", config.UIAreaTxt("4", "1"))
-        Assert.Equal("その他()", config.UIAreaTxt("4", "9"))
-        Assert.Equal("", config.UIAreaTxt("5", "0"))
+        Dim keep = Threading.Thread.CurrentThread.CurrentUICulture
+        Try
+            config.UILanguage = "1"
+            config.ReSetChangeUICulture()
+            Assert.Equal("日本", config.UIAreaTxt("1", "0"))
+            Assert.Equal("その他(DIN)", config.UIAreaTxt("4", "1"))
+            Assert.Equal("その他()", config.UIAreaTxt("4", "9"))
+            Assert.Equal("", config.UIAreaTxt("5", "0"))
+            ' English: the en satellite gives the region names.
+            config.UILanguage = "2"
+            config.ReSetChangeUICulture()
+            Assert.Equal("North America", config.UIAreaTxt("3", "0"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentUICulture = keep
+        End Try
     End Sub
 
 End Class
