@@ -118,48 +118,48 @@ Public Class Main
 
     Private Sub InitControls()
         filling = True
-        Text = "V-Belt"
-        tabInput.Text = "Input"
-        tabRecommend.Text = "Recommend"
-        tabLayout.Text = "Layout"
-        tabResult.Text = "Result"
-        tabLayoutDesign.Text = "Layout design"
-        btnOpen.Text = "Open"
-        btnSave.Text = "Save"
-        btnHelp.Text = "Help"
-        btnReturn.Text = "Menu"
-        btnExit.Text = "Exit"
-        lblSpec.Text = "Spec"
-        lblForm.Text = "Form"
-        lblRotation.Text = "Rotation"
-        lblPulleyCount.Text = "Pulleys"
-        lblPowerUnit.Text = "Power unit"
-        lblSF.Text = "Service factor"
-        btnServiceFactor.Text = "Service factor..."
+        Text = ResourceNames1.VBeltTitle
+        tabInput.Text = ResourceNames1.tabInput
+        tabRecommend.Text = ResourceNames1.tabRecommend
+        tabLayout.Text = ResourceNames1.tabLayout
+        tabResult.Text = ResourceNames1.tabResult
+        tabLayoutDesign.Text = ResourceNames1.tabLayoutDesign
+        btnOpen.Text = ResourceNames1.btnOpen
+        btnSave.Text = ResourceNames1.btnSave
+        btnHelp.Text = ResourceNames1.btnHelp
+        btnReturn.Text = ResourceNames1.btnMenu
+        btnExit.Text = ResourceNames1.btnExit
+        lblSpec.Text = ResourceNames1.grdRecommnd_0
+        lblForm.Text = ResourceNames1.lblForm
+        lblRotation.Text = ResourceNames1.lblRotation
+        lblPulleyCount.Text = ResourceNames1.lblPulleyCount
+        lblPowerUnit.Text = ResourceNames1.lblPowerUnit
+        lblSF.Text = ResourceNames1.ServiceFactor
+        btnServiceFactor.Text = ResourceNames1.btnServiceFactor
         btnCalculation.Text = ResourceNames1.btnCalculation_1
-        btnSelect.Text = "Select"
-        lblStdBelt.Text = "Standard belt"
-        lblMovePulley.Text = "Moved pulley"
-        optLinear.Text = "Linear"
-        optRotational.Text = "Arm"
-        chkSpring.Text = "Spring"
-        btnAdjust.Text = "Adjust"
-        btnGoToResult.Text = "Result"
+        btnSelect.Text = ResourceNames1.btnSelect
+        lblStdBelt.Text = ResourceNames1.lblStdBelt
+        lblMovePulley.Text = ResourceNames1.lblMovePulley
+        optLinear.Text = ResourceNames1.optLinear
+        optRotational.Text = ResourceNames1.optRotational
+        chkSpring.Text = ResourceNames1.chkSpring
+        btnAdjust.Text = ResourceNames1.btnAdjust
+        btnGoToResult.Text = ResourceNames1.tabResult
         optTension0.Text = ResourcePrint.Calculated
         optTension1.Text = ResourcePrint.WithoutSpring.Trim()
         optTension2.Text = ResourcePrint.CalculatedWith.Trim()
-        optTension3.Text = ResourcePrint.InitialWith.Trim() & " + spring"
-        lblInitTension.Text = "Initial tension " & config.Unit3
+        optTension3.Text = ResourcePrint.InitialWith.Trim() & ResourceNames1.PlusSpring
+        lblInitTension.Text = ResourceNames1.lblInitTension & " " & config.Unit3
         lblSpringNo.Text = ResourcePrint.SpringNo.Trim()
         lblNumber.Text = ResourceNames1.grdRecommnd_3
         btnRecalc.Text = ResourceNames1.btnCalculation_2
-        btnPrint.Text = "Print"
+        btnPrint.Text = ResourceNames1.btnPrint
         btnLCCalc.Text = ResourceNames1.btnCalculation_1
-        btnLCPrint.Text = "Print"
-        lblLCMove.Text = "Moved pulley"
-        optLCLinear.Text = "Linear"
-        optLCRotational.Text = "Arm"
-        btnLCAdjust.Text = "Adjust"
+        btnLCPrint.Text = ResourceNames1.btnPrint
+        lblLCMove.Text = ResourceNames1.lblMovePulley
+        optLCLinear.Text = ResourceNames1.optLinear
+        optLCRotational.Text = ResourceNames1.optRotational
+        btnLCAdjust.Text = ResourceNames1.btnAdjust
         optActual.Text = ResourceNames1.InputMode_Actual
         optMotor.Text = ResourceNames1.InputMode_Motor
         toolTip.SetToolTip(pctAdjust, ResourceNames1.Layout_ToolTip_01)
@@ -612,7 +612,7 @@ Public Class Main
     Private Sub InitRecommendGrid()
         Dim grd As DataGridView = grdRecommend
         grd.Columns.Clear()
-        grd.Columns.Add("No", "No.")
+        grd.Columns.Add("No", ResourceNames1.grdLayout_00)
         grd.Columns.Add("Spec", ResourceNames1.grdRecommnd_0)
         grd.Columns.Add("Form", ResourceNames1.grdRecommnd_1)
         grd.Columns.Add("Length", ResourceNames1.grdRecommnd_2 & vbCrLf & config.Unit1)
@@ -1228,7 +1228,7 @@ Public Class Main
         text.Append(r.SpecName).Append(" ").Append(LCResult.BeltSize).Append(vbCrLf)
         text.Append(ResourceNames1.grdRecommnd_2).Append(" ").Append(config.FromLength(LCAdjust.CalcLength).ToString("0.00")).Append(" ").Append(config.Unit1).Append(vbCrLf)
         If LCAdjust.Agriculture.InstalAllow <> 0 Then
-            text.Append("Installation allowance ").Append(config.FromLength(LCAdjust.Agriculture.InstalAllow).ToString("0.00")).Append(" ").Append(config.Unit1).Append(vbCrLf)
+            text.Append(ResourceNames1.InstalAllow).Append(" ").Append(config.FromLength(LCAdjust.Agriculture.InstalAllow).ToString("0.00")).Append(" ").Append(config.Unit1).Append(vbCrLf)
         End If
         If LCAdjust.Agriculture.ArmRotationAngle <> 0 Then
             text.Append(ResourceNames1.LCAngle).Append(" ").Append(LCAdjust.Agriculture.ArmRotationAngle.ToString("0.0")).Append(vbCrLf)

@@ -24,7 +24,7 @@ Partial Class frmPleaseWait
         '
         Me.lblWait.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lblWait.Name = "lblWait"
-        Me.lblWait.Text = "Please wait..."
+        Me.lblWait.Text = Global.V_Belt.My.Resources.ResourceNames1.PleaseWait
         Me.lblWait.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'frmPleaseWait

@@ -7,15 +7,15 @@ Imports V_Belt.My.Resources
 Public Class frmPrint
 
     Private Sub frmPrint_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Text = "Print"
+        Text = ResourceNames1.btnPrint
         lblPaperSize.Text = ResourceNames1.PaperSize
         lblLanguage.Text = ResourceNames1.PrintLanguage
-        lblCustomer.Text = "Customer"
-        lblTitle.Text = "Title"
-        lblDocNumber.Text = "Document No."
-        btnPrint.Text = "Print"
-        btnClear.Text = "Clear"
-        btnReturn.Text = "Return"
+        lblCustomer.Text = ResourceNames1.lblCustomer
+        lblTitle.Text = ResourceNames1.lblTitle
+        lblDocNumber.Text = ResourceNames1.lblDocNumber
+        btnPrint.Text = ResourceNames1.btnPrint
+        btnClear.Text = ResourceNames1.btnClear
+        btnReturn.Text = ResourceNames1.btnReturn
         cboPaperSize.Items.Clear()
         cboPaperSize.Items.Add(New Main.CmbItem(1, ResourceNames1.PaperSize_1))
         cboPaperSize.Items.Add(New Main.CmbItem(2, ResourceNames1.PaperSize_2))

@@ -10,15 +10,15 @@ Public Class frmServiceFactor
     Private ReadOnly _Machines As New List(Of Integer)
 
     Private Sub frmServiceFactor_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Text = "Service factor"
-        lblUseMachine.Text = "Use machine"
-        lblApplication.Text = "Load class"
-        grpDrivingUnit.Text = "Driving unit"
+        Text = ResourceNames1.ServiceFactor
+        lblUseMachine.Text = ResourceNames1.lblUseMachine
+        lblApplication.Text = ResourceNames1.lblApplication
+        grpDrivingUnit.Text = ResourceNames1.grpDrivingUnit
         grpRunningTime.Text = ResourcePrint.RunningTime
         grpUseEnv.Text = ResourcePrint.UseEnv
-        grpIdlers.Text = "Idlers"
-        btnOK.Text = "OK"
-        btnCancel.Text = "Cancel"
+        grpIdlers.Text = ResourceNames1.grpIdlers
+        btnOK.Text = ResourceNames1.btnOK
+        btnCancel.Text = ResourceNames1.btnCancel
         optDrivingUnit1.Text = ResourcePrint.DrivingUnit01
         optDrivingUnit2.Text = ResourcePrint.DrivingUnit02
         optRunningTime1.Text = ResourcePrint.RunningTime01

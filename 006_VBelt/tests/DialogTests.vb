@@ -47,6 +47,7 @@ Public Class DialogTests
                 Using d As New DialogDriver(Of frmPrint)(
                     Sub(f)
                         f.txtCustomer.Text = "Customer One"
+                        f.cboLanguage.SelectedIndex = 0
                         If f.Store() Then
                             Environment.CurrentDirectory = Master.Dir
                             ret = f.PrintTo(file)
@@ -58,6 +59,8 @@ Public Class DialogTests
                 Assert.Equal(0, ret)
                 Assert.Equal("Customer One", V_Belt.Main.PreparePrint.Customer)
                 Assert.Contains("Customer One", System.IO.File.ReadAllText(file))
+                ' Printed in Japanese: ResourcePrint's Japanese load input text, as the PDF writes it (\uXXXX).
+                Assert.Contains(String.Concat("実負荷入力".Select(Function(ch) "\\u" & AscW(ch).ToString("X4"))), System.IO.File.ReadAllText(file))
 
                 Environment.CurrentDirectory = Path.GetTempPath()
                 Dim p As New frmPrint()

@@ -4,10 +4,12 @@
 ''' </summary>
 Public Class MainTests
 
-    Friend Shared Function OpenMain(Optional ByVal area As String = "1", Optional ByVal standard As Integer = 0, Optional ByVal units As String = "1") As V_Belt.Main
+    Friend Shared Function OpenMain(Optional ByVal area As String = "1", Optional ByVal standard As Integer = 0, Optional ByVal units As String = "1", Optional ByVal language As String = "2") As V_Belt.Main
         config.UIArea = area
         config.UIStandard = standard
-        config.UILanguage = "2"
+        config.UILanguage = language
+        ' The menu sets the chosen language's culture before it creates the window.
+        config.ReSetChangeUICulture()
         config.UILength = units
         config.UIForce = units
         config.Power = "1"
@@ -57,6 +59,20 @@ Public Class MainTests
                 m.Close()
             End Try
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub EachLanguageGivesTheWindowItsCaptions()
+        For Each l In {New String() {"1", "Vベルト", "入力", "回転方向"}, New String() {"2", "V-Belt", "Input", "Rotation"}}
+            Dim m = OpenMain(language:=l(0))
+            Try
+                Assert.Equal(l(1), m.Text)
+                Assert.Equal(l(2), m.tabInput.Text)
+                Assert.Equal(l(3), m.lblRotation.Text)
+            Finally
+                m.Close()
+            End Try
+        Next
     End Sub
 
     <Fact>

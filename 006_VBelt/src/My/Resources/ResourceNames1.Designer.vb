@@ -625,5 +625,245 @@ Namespace My.Resources
                 Return ResourceManager.GetString("V_Fact", resourceCulture)
             End Get
         End Property
+
+        Friend Shared ReadOnly Property VBeltTitle() As String
+            Get
+                Return ResourceManager.GetString("VBeltTitle", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property tabInput() As String
+            Get
+                Return ResourceManager.GetString("tabInput", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property tabRecommend() As String
+            Get
+                Return ResourceManager.GetString("tabRecommend", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property tabLayout() As String
+            Get
+                Return ResourceManager.GetString("tabLayout", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property tabResult() As String
+            Get
+                Return ResourceManager.GetString("tabResult", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property tabLayoutDesign() As String
+            Get
+                Return ResourceManager.GetString("tabLayoutDesign", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnOpen() As String
+            Get
+                Return ResourceManager.GetString("btnOpen", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnSave() As String
+            Get
+                Return ResourceManager.GetString("btnSave", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnHelp() As String
+            Get
+                Return ResourceManager.GetString("btnHelp", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnMenu() As String
+            Get
+                Return ResourceManager.GetString("btnMenu", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnExit() As String
+            Get
+                Return ResourceManager.GetString("btnExit", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property lblForm() As String
+            Get
+                Return ResourceManager.GetString("lblForm", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property lblRotation() As String
+            Get
+                Return ResourceManager.GetString("lblRotation", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property lblPulleyCount() As String
+            Get
+                Return ResourceManager.GetString("lblPulleyCount", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property lblPowerUnit() As String
+            Get
+                Return ResourceManager.GetString("lblPowerUnit", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property ServiceFactor() As String
+            Get
+                Return ResourceManager.GetString("ServiceFactor", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnServiceFactor() As String
+            Get
+                Return ResourceManager.GetString("btnServiceFactor", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnSelect() As String
+            Get
+                Return ResourceManager.GetString("btnSelect", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property lblStdBelt() As String
+            Get
+                Return ResourceManager.GetString("lblStdBelt", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property lblMovePulley() As String
+            Get
+                Return ResourceManager.GetString("lblMovePulley", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property optLinear() As String
+            Get
+                Return ResourceManager.GetString("optLinear", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property optRotational() As String
+            Get
+                Return ResourceManager.GetString("optRotational", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property chkSpring() As String
+            Get
+                Return ResourceManager.GetString("chkSpring", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnAdjust() As String
+            Get
+                Return ResourceManager.GetString("btnAdjust", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property PlusSpring() As String
+            Get
+                Return ResourceManager.GetString("PlusSpring", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property lblInitTension() As String
+            Get
+                Return ResourceManager.GetString("lblInitTension", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnPrint() As String
+            Get
+                Return ResourceManager.GetString("btnPrint", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property InstalAllow() As String
+            Get
+                Return ResourceManager.GetString("InstalAllow", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property lblUseMachine() As String
+            Get
+                Return ResourceManager.GetString("lblUseMachine", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property lblApplication() As String
+            Get
+                Return ResourceManager.GetString("lblApplication", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property grpDrivingUnit() As String
+            Get
+                Return ResourceManager.GetString("grpDrivingUnit", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property grpIdlers() As String
+            Get
+                Return ResourceManager.GetString("grpIdlers", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnOK() As String
+            Get
+                Return ResourceManager.GetString("btnOK", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnCancel() As String
+            Get
+                Return ResourceManager.GetString("btnCancel", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property lblCustomer() As String
+            Get
+                Return ResourceManager.GetString("lblCustomer", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property lblTitle() As String
+            Get
+                Return ResourceManager.GetString("lblTitle", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property lblDocNumber() As String
+            Get
+                Return ResourceManager.GetString("lblDocNumber", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnClear() As String
+            Get
+                Return ResourceManager.GetString("btnClear", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property btnReturn() As String
+            Get
+                Return ResourceManager.GetString("btnReturn", resourceCulture)
+            End Get
+        End Property
+
+        Friend Shared ReadOnly Property PleaseWait() As String
+            Get
+                Return ResourceManager.GetString("PleaseWait", resourceCulture)
+            End Get
+        End Property
     End Class
 End Namespace
