@@ -136,7 +136,7 @@ Namespace My
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("設計検討プログラムの内容はお断りなく変更する場合があります。")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.example.co.jp/belt/disclaimer.html")>  _
         Public ReadOnly Property Disclaimer_J() As String
             Get
                 Return CType(Me("Disclaimer_J"),String)
@@ -145,7 +145,7 @@ Namespace My
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("Contents of belt design program are subject to change without notice.")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.example.com/belt/disclaimer.html")>  _
         Public ReadOnly Property Disclaimer_E() As String
             Get
                 Return CType(Me("Disclaimer_E"),String)
