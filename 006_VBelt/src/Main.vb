@@ -999,6 +999,8 @@ Public Class Main
             r.CondList = New List(Of Conds)
         End If
         Dim conds As List(Of Conds) = Result.CalcResult(r)
+        ' CalcResult stored the new maximum initial tension in the candidate: taken again.
+        r = Recommend.GetRecommend()
         r.CondList = conds
         Recommend.SetRecommend(r)
         Adjust.Renew = False
@@ -1327,6 +1329,7 @@ Public Class Main
         Result.DInitialTension = readResult.DInitialTension
         Result.FDInitialTension = readResult.FDInitialTension
         Result.SpringNo = readResult.SpringNo
+        Result.FSpringNo = readResult.FSpringNo
         Dim r As BeltRecommend = Recommend.GetRecommend()
         If r.ReCalc <> Reculc.Notdone AndAlso readResult.FNumber > 0 Then
             ' A recalculated design keeps its belt count.

@@ -34,7 +34,7 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub PrintWritesThePdfAndAMissingTemplateShowsItsMessage()
+    Public Sub PrintAfterAMoveWritesThePdfAndAMissingTemplateShowsItsMessage()
         Using c As New MessageCatcher()
             Dim m = MainTests.Calculated()
             Dim file As String = Path.Combine(Path.GetTempPath(), "vbelt_print.pdf")
@@ -43,6 +43,8 @@ Public Class DialogTests
             Try
                 System.IO.File.Delete(file)
                 m.SelectCandidate(0)
+                m.txtDirection.Text = "180"
+                m.btnAdjust.PerformClick()
                 m.tabCtrl.SelectedIndex = ClsConst.TABIDX.RESULT
                 Using d As New DialogDriver(Of frmPrint)(
                     Sub(f)
@@ -57,7 +59,11 @@ Public Class DialogTests
                 End Using
                 Assert.Equal(0, ret)
                 Assert.Equal("Customer One", V_Belt.Main.PreparePrint.Customer)
-                Assert.Contains("Customer One", System.IO.File.ReadAllText(file))
+                Dim pdf As String = System.IO.File.ReadAllText(file)
+                Assert.Contains("Customer One", pdf)
+                ' The tension table holds the moved drive's condition.
+                Dim tension As String = pdf.Substring(pdf.IndexOf("(Table PrintTension)"))
+                Assert.Contains("Row 1: 1 | 1 |", tension.Substring(0, tension.IndexOf("(Table ", 1)))
 
                 Environment.CurrentDirectory = Path.GetTempPath()
                 Dim p As New frmPrint()
