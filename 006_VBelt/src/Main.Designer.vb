@@ -56,6 +56,13 @@ Partial Class Main
         Me.btnServiceFactor = Btn(tabInput, 546, 160, 150)
         Me.lblSF = Lbl(tabInput, 546, 198, 90)
         Me.txtSF = Txt(tabInput, 640, 194, 60)
+        Me.lblCondCount = Lbl(tabInput, 546, 232, 90)
+        Me.nudCondCount = New System.Windows.Forms.NumericUpDown()
+        Me.nudCondCount.Location = New System.Drawing.Point(640, 228)
+        Me.nudCondCount.Size = New System.Drawing.Size(60, 22)
+        Me.nudCondCount.Minimum = 1
+        Me.nudCondCount.Maximum = 10
+        Me.tabInput.Controls.Add(Me.nudCondCount)
         Me.btnCalculation = Btn(tabInput, 546, 290, 150)
         Me.grdTransmission = New UserDataGridView2()
         Me.grdTransmission.Location = New System.Drawing.Point(10, 330)
@@ -273,9 +280,9 @@ Partial Class Main
     Friend WithEvents btnOpen, btnSave, btnHelp, btnReturn, btnExit As System.Windows.Forms.Button
     Friend WithEvents openFileDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents saveFileDialog As System.Windows.Forms.SaveFileDialog
-    Friend WithEvents lblSpec, lblForm, lblRotation, lblPulleyCount, lblPowerUnit, lblSF As System.Windows.Forms.Label
+    Friend WithEvents lblSpec, lblForm, lblRotation, lblPulleyCount, lblPowerUnit, lblSF, lblCondCount As System.Windows.Forms.Label
     Friend WithEvents cboSpec, cboForm, cboRotation, cboPowerUnit As System.Windows.Forms.ComboBox
-    Friend WithEvents nudPulleyCount As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudPulleyCount, nudCondCount As System.Windows.Forms.NumericUpDown
     Friend WithEvents grdLayout As UserDataGridView
     Friend WithEvents grdTransmission As UserDataGridView2
     Friend WithEvents optActual, optMotor As System.Windows.Forms.RadioButton

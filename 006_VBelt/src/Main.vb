@@ -135,6 +135,7 @@ Public Class Main
         lblPulleyCount.Text = "Pulleys"
         lblPowerUnit.Text = "Power unit"
         lblSF.Text = "Service factor"
+        lblCondCount.Text = ResourceNames1.lblCondCount
         btnServiceFactor.Text = "Service factor..."
         btnCalculation.Text = ResourceNames1.btnCalculation_1
         btnSelect.Text = "Select"
@@ -236,14 +237,15 @@ Public Class Main
             row.Cells(3).Value = If(l.InOut = 1, ResourceNames1.grdLayout_03_2, ResourceNames1.grdLayout_03_1)
             row.Cells(4).Value = l.PulleyDia.ToString()
         Next
+        nudCondCount.Value = Math.Max(1, Input.GetDriveCount())
         SetTransmissionGrid(pulleys)
-        If Input.GetDriveCount() > 0 Then
-            Dim d As GarneLor.Drive = Input.GetDrive(1)
-            grdTransmission.Rows(0).Cells(3).Value = d.Rpm.ToString()
+        For c As Integer = 1 To Input.GetDriveCount()
+            Dim d As GarneLor.Drive = Input.GetDrive(c)
+            grdTransmission.Rows(0).Cells(c + 2).Value = d.Rpm.ToString()
             For i As Integer = 1 To Math.Min(d.TransPowerList.Count, pulleys)
-                grdTransmission.Rows(i).Cells(3).Value = d.TransPowerList(i - 1).ToString()
+                grdTransmission.Rows(i).Cells(c + 2).Value = d.TransPowerList(i - 1).ToString()
             Next
-        End If
+        Next
         For i As Integer = 1 To pulleys
             grdTransmission.Rows(i).Cells(1).Value = (Input.GetLoadChk(i) = 1)
         Next
@@ -336,6 +338,12 @@ Public Class Main
         End If
     End Sub
 
+    Private Sub nudCondCount_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles nudCondCount.ValueChanged
+        If Not filling Then
+            SetTransmissionGrid(CInt(nudPulleyCount.Value))
+        End If
+    End Sub
+
     Private Sub nudLCPulleyCount_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles nudLCPulleyCount.ValueChanged
         If Not filling Then
             SetRows(grdLCLayout, CInt(nudLCPulleyCount.Value))
@@ -356,7 +364,7 @@ Public Class Main
 
     ''' <summary>
     ''' Drive-condition grid: row 0 holds the driver's rpm, row i the power of pulley i; column 1
-    ''' flags the loaded pulleys (motor input), column 3 holds the values.
+    ''' flags the loaded pulleys (motor input), columns 3.. hold the values of conditions 1..
     ''' </summary>
     Private Sub SetTransmissionGrid(ByVal pulleys As Integer)
         Dim grd As DataGridView = grdTransmission
@@ -367,13 +375,19 @@ Public Class Main
             load.HeaderText = ResourceNames1.grdTransmission_05
             grd.Columns.Add(load)
             grd.Columns.Add("Unit", "")
-            grd.Columns.Add("Value", ResourceNames1.grdTransmission_03)
-            For Each c As DataGridViewColumn In grd.Columns
-                c.SortMode = DataGridViewColumnSortMode.NotSortable
-            Next
             grd.Columns(0).ReadOnly = True
             grd.Columns(2).ReadOnly = True
         End If
+        While grd.Columns.Count < nudCondCount.Value + 3
+            Dim cond As Integer = grd.Columns.Count - 2
+            grd.Columns.Add("Cond" & cond, ResourceNames1.grdTransmission_01 & " " & cond)
+        End While
+        While grd.Columns.Count > nudCondCount.Value + 3
+            grd.Columns.RemoveAt(grd.Columns.Count - 1)
+        End While
+        For Each c As DataGridViewColumn In grd.Columns
+            c.SortMode = DataGridViewColumnSortMode.NotSortable
+        Next
         While grd.Rows.Count < pulleys + 2
             grd.Rows.Add()
         End While
@@ -403,8 +417,10 @@ Public Class Main
         For i As Integer = 1 To grd.Rows.Count - 1
             grd.Rows(i).Cells(1).ReadOnly = optActual.Checked
             Dim ro As Boolean = If(optActual.Checked, i = 1, i <> 1)
-            grd.Rows(i).Cells(3).ReadOnly = ro
-            grd.Rows(i).Cells(3).Style.BackColor = If(ro, SystemColors.Control, SystemColors.Window)
+            For c As Integer = 3 To grd.Columns.Count - 1
+                grd.Rows(i).Cells(c).ReadOnly = ro
+                grd.Rows(i).Cells(c).Style.BackColor = If(ro, SystemColors.Control, SystemColors.Window)
+            Next
         Next
     End Sub
 
@@ -431,19 +447,24 @@ Public Class Main
             Return Nothing
         End If
         Dim grd As DataGridView = grdTransmission
-        Dim rpm As Double
-        If Not CellValue(grd, 0, 3, 1, rpm) OrElse Not Positive(grd, 0, 3, rpm) Then
-            Return Nothing
-        End If
-        wInput.AddDrive(New GarneLor.Drive With {.Cond = 1, .Rpm = CSng(rpm)})
-        Dim total As Double = 0
-        For i As Integer = 1 To grd.Rows.Count - 2
-            Dim power As Double = 0
-            If Not grd.Rows(i).Cells(3).ReadOnly AndAlso Not CellValue(grd, i, 3, 1, power) Then
+        For c As Integer = 3 To grd.Columns.Count - 1
+            Dim rpm As Double
+            If Not CellValue(grd, 0, c, 1, rpm) OrElse Not Positive(grd, 0, c, rpm) Then
                 Return Nothing
             End If
-            total += power
-            wInput.AddTransPower(power, 1)
+            wInput.AddDrive(New GarneLor.Drive With {.Cond = c - 2, .Rpm = CSng(rpm)})
+            Dim total As Double = 0
+            For i As Integer = 1 To grd.Rows.Count - 2
+                Dim power As Double = 0
+                If Not grd.Rows(i).Cells(c).ReadOnly AndAlso Not CellValue(grd, i, c, 1, power) Then
+                    Return Nothing
+                End If
+                total += power
+                wInput.AddTransPower(power, c - 2)
+            Next
+            If total <= 0 Then
+                Return CellError(grd, If(optActual.Checked, 2, 1), c, ResourceMessage.MSG_019)
+            End If
         Next
         Dim loads As Integer = 0
         For i As Integer = 1 To grd.Rows.Count - 2
@@ -453,9 +474,6 @@ Public Class Main
             End If
             wInput.AddLoadList(New GarneLor.Load With {.No = i, .LoadChk = If(load, 1, 0)})
         Next
-        If total <= 0 Then
-            Return CellError(grd, If(optActual.Checked, 2, 1), 3, ResourceMessage.MSG_019)
-        End If
         If loads = 0 Then
             Return CellError(grd, 2, 1, ResourceMessage.MSG_020)
         End If

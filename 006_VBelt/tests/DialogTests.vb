@@ -180,6 +180,39 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub ATwoConditionDesignKeepsBothConditionsThroughSaveAndOpen()
+        Using c As New MessageCatcher()
+            Dim file As String = Path.Combine(Path.GetTempPath(), "vbelt_conds.xml")
+            Dim m = MainTests.OpenMain()
+            Try
+                MainTests.TypeDrive(m)
+                m.nudCondCount.Value = 2
+                m.grdTransmission.Rows(0).Cells(4).Value = "960"
+                m.grdTransmission.Rows(2).Cells(4).Value = "3.7"
+                m.btnCalculation.PerformClick()
+                m.SelectCandidate(0)
+                ' Item column, then condition 1 and 2 for each of the two pulleys.
+                Assert.Equal(5, m.DataGridView6.Columns.Count)
+                Assert.True(m.SaveDesign(file))
+            Finally
+                m.Close()
+            End Try
+            m = MainTests.OpenMain()
+            Try
+                Assert.True(m.OpenDesign(file))
+                Assert.Equal(2D, m.nudCondCount.Value)
+                Assert.Equal("Condition 2", m.grdTransmission.Columns(4).HeaderText)
+                Assert.Equal("960", CStr(m.grdTransmission.Rows(0).Cells(4).Value))
+                m.btnCalculation.PerformClick()
+                Assert.Equal(3.7, V_Belt.Main.Input.GetDrive(2).TransPowerList(1), 6)
+                Assert.Equal("", c.All)
+            Finally
+                m.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ADesignMadeInInchAndLbfOpensInMmAsTheSameDrive()
         Using c As New MessageCatcher()
             Dim file As String = Path.Combine(Path.GetTempPath(), "vbelt_inch.xml")

@@ -452,6 +452,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend Shared ReadOnly Property lblCondCount() As String
+            Get
+                Return ResourceManager.GetString("lblCondCount", resourceCulture)
+            End Get
+        End Property
+
         Friend Shared ReadOnly Property LCAngle() As String
             Get
                 Return ResourceManager.GetString("LCAngle", resourceCulture)
