@@ -34,7 +34,7 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub PrintWritesThePdfAndAMissingTemplateShowsItsMessage()
+    Public Sub PrintAfterAMoveWritesThePdfAndAMissingTemplateShowsItsMessage()
         Using c As New MessageCatcher()
             Dim m = MainTests.Calculated()
             Dim file As String = Path.Combine(Path.GetTempPath(), "vbelt_print.pdf")
@@ -43,6 +43,8 @@ Public Class DialogTests
             Try
                 System.IO.File.Delete(file)
                 m.SelectCandidate(0)
+                m.txtDirection.Text = "180"
+                m.btnAdjust.PerformClick()
                 m.tabCtrl.SelectedIndex = ClsConst.TABIDX.RESULT
                 Using d As New DialogDriver(Of frmPrint)(
                     Sub(f)
@@ -58,9 +60,13 @@ Public Class DialogTests
                 End Using
                 Assert.Equal(0, ret)
                 Assert.Equal("Customer One", V_Belt.Main.PreparePrint.Customer)
-                Assert.Contains("Customer One", System.IO.File.ReadAllText(file))
+                Dim pdf As String = System.IO.File.ReadAllText(file)
+                Assert.Contains("Customer One", pdf)
+                ' The tension table holds the moved drive's condition.
+                Dim tension As String = pdf.Substring(pdf.IndexOf("(Table PrintTension)"))
+                Assert.Contains("Row 1: 1 | 1 |", tension.Substring(0, tension.IndexOf("(Table ", 1)))
                 ' Printed in Japanese: ResourcePrint's Japanese load input text, as the PDF writes it (\uXXXX).
-                Assert.Contains(String.Concat("実負荷入力".Select(Function(ch) "\\u" & AscW(ch).ToString("X4"))), System.IO.File.ReadAllText(file))
+                Assert.Contains(String.Concat("実負荷入力".Select(Function(ch) "\\u" & AscW(ch).ToString("X4"))), pdf)
 
                 Environment.CurrentDirectory = Path.GetTempPath()
                 Dim p As New frmPrint()
@@ -169,6 +175,39 @@ Public Class DialogTests
                 Assert.Equal(1, V_Belt.Main.Result.SelectTension)
                 Assert.Equal(3, V_Belt.Main.Recommend.GetRecommend().SelNum)
                 Assert.Equal("3", CStr(m.DataGridView6.Rows(5).Cells(1).Value))
+                Assert.Equal("", c.All)
+            Finally
+                m.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ATwoConditionDesignKeepsBothConditionsThroughSaveAndOpen()
+        Using c As New MessageCatcher()
+            Dim file As String = Path.Combine(Path.GetTempPath(), "vbelt_conds.xml")
+            Dim m = MainTests.OpenMain()
+            Try
+                MainTests.TypeDrive(m)
+                m.nudCondCount.Value = 2
+                m.grdTransmission.Rows(0).Cells(4).Value = "960"
+                m.grdTransmission.Rows(2).Cells(4).Value = "3.7"
+                m.btnCalculation.PerformClick()
+                m.SelectCandidate(0)
+                ' Item column, then condition 1 and 2 for each of the two pulleys.
+                Assert.Equal(5, m.DataGridView6.Columns.Count)
+                Assert.True(m.SaveDesign(file))
+            Finally
+                m.Close()
+            End Try
+            m = MainTests.OpenMain()
+            Try
+                Assert.True(m.OpenDesign(file))
+                Assert.Equal(2D, m.nudCondCount.Value)
+                Assert.Equal("Condition 2", m.grdTransmission.Columns(4).HeaderText)
+                Assert.Equal("960", CStr(m.grdTransmission.Rows(0).Cells(4).Value))
+                m.btnCalculation.PerformClick()
+                Assert.Equal(3.7, V_Belt.Main.Input.GetDrive(2).TransPowerList(1), 6)
                 Assert.Equal("", c.All)
             Finally
                 m.Close()
