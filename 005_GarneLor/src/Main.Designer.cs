@@ -94,7 +94,7 @@ namespace GarneLor
             this.txtSpringTension = Txt(tabLayout, 628, 124, 60);
             this.btnAdjust = Btn(tabLayout, 564, 154, 120);
             this.lblAdjustInfo = Lbl(tabLayout, 460, 186, 320);
-            this.lblAdjustInfo.Size = new Size(320, 60);
+            this.lblAdjustInfo.Size = new Size(320, 120);
             this.grdLayoutResult = new DataGridView { Location = new Point(10, 400), Size = new Size(770, 150) };
             Grid(this.grdLayoutResult, tabLayout);
             this.grdLayoutResult.ReadOnly = true;
@@ -116,11 +116,25 @@ namespace GarneLor
             this.nudLCPulleyCount = new NumericUpDown { Location = new Point(390, 10), Size = new Size(60, 22), Minimum = 2, Maximum = 20, Value = 2 };
             this.tabLayoutDesign.Controls.Add(this.nudLCPulleyCount);
             this.btnLCCalc = Btn(tabLayoutDesign, 460, 8, 120);
-            this.grdLCLayout = new UserDataGridView { Location = new Point(10, 40), Size = new Size(320, 300) };
+            this.cboLCPulleyInput = Cbo(tabLayoutDesign, 590, 10, 190);
+            this.grdLCLayout = new UserDataGridView { Location = new Point(10, 40), Size = new Size(320, 250) };
             Grid(this.grdLCLayout, tabLayoutDesign);
             this.grdLCLayout.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill;
-            this.pctLCAdjust = new PictureBox { Location = new Point(335, 40), Size = new Size(450, 260), BackColor = Color.White, BorderStyle = BorderStyle.FixedSingle };
+            this.pctLCAdjust = new PictureBox { Location = new Point(335, 40), Size = new Size(450, 250), BackColor = Color.White, BorderStyle = BorderStyle.FixedSingle };
             this.tabLayoutDesign.Controls.Add(this.pctLCAdjust);
+            this.lblLCMove = Lbl(tabLayoutDesign, 10, 300, 90);
+            this.nudLCMovePulley = new NumericUpDown { Location = new Point(104, 296), Size = new Size(60, 22), Minimum = 1, Maximum = 20, Value = 2 };
+            this.tabLayoutDesign.Controls.Add(this.nudLCMovePulley);
+            this.optLCLinear = new RadioButton { Location = new Point(174, 296), Size = new Size(90, 22), Checked = true };
+            this.optLCRotational = new RadioButton { Location = new Point(174, 320), Size = new Size(90, 22) };
+            this.tabLayoutDesign.Controls.Add(this.optLCLinear);
+            this.tabLayoutDesign.Controls.Add(this.optLCRotational);
+            this.txtLCDirection = Txt(tabLayoutDesign, 268, 296, 50);
+            this.txtLCArmX = Txt(tabLayoutDesign, 268, 320, 50);
+            this.txtLCArmY = Txt(tabLayoutDesign, 322, 320, 50);
+            this.cboLCArmRotation = Cbo(tabLayoutDesign, 376, 320, 82);
+            this.cboLCStdBelt = Cbo(tabLayoutDesign, 468, 296, 190);
+            this.btnLCAdjust = Btn(tabLayoutDesign, 668, 292, 112);
             this.txtLCResult = new TextBox { Location = new Point(10, 350), Size = new Size(770, 190), Multiline = true, ReadOnly = true };
             this.tabLayoutDesign.Controls.Add(this.txtLCResult);
 
@@ -165,6 +179,9 @@ namespace GarneLor
             this.cboLCSpec.SelectedIndexChanged += new System.EventHandler(this.cboLCSpec_SelectedIndexChanged);
             this.nudLCPulleyCount.ValueChanged += new System.EventHandler(this.nudLCPulleyCount_ValueChanged);
             this.btnLCCalc.Click += new System.EventHandler(this.btnLCCalc_Click);
+            this.cboLCPulleyInput.SelectedIndexChanged += new System.EventHandler(this.cboLCPulleyInput_SelectedIndexChanged);
+            this.cboLCStdBelt.SelectedIndexChanged += new System.EventHandler(this.cboLCStdBelt_SelectedIndexChanged);
+            this.btnLCAdjust.Click += new System.EventHandler(this.btnLCAdjust_Click);
             this.btnOpen.Click += new System.EventHandler(this.btnOpen_Click);
             this.btnSave.Click += new System.EventHandler(this.btnSave_Click);
             this.btnReturn.Click += new System.EventHandler(this.btnReturn_Click);
@@ -244,5 +261,11 @@ namespace GarneLor
         internal UserDataGridView grdLCLayout;
         internal PictureBox pctLCAdjust;
         internal TextBox txtLCResult;
+        internal ComboBox cboLCPulleyInput, cboLCStdBelt, cboLCArmRotation;
+        internal Label lblLCMove;
+        internal NumericUpDown nudLCMovePulley;
+        internal RadioButton optLCLinear, optLCRotational;
+        internal TextBox txtLCDirection, txtLCArmX, txtLCArmY;
+        internal Button btnLCAdjust;
     }
 }

@@ -69,9 +69,9 @@ namespace GarneLor
             // The running window registers itself; a Main built elsewhere (frmServiceFactor's Return
             // key) is never shown and so never replaces it.
             My.MyProject.Forms.Main = this;
+            config.BeltDesignConfig.IsShow = true;
             if (!OpenMaster())
             {
-                config.BeltDesignConfig.IsShow = true;
                 Close();
                 return;
             }
@@ -196,6 +196,20 @@ namespace GarneLor
             filling = false;
             ShowInput();
             FillLCSpecs();
+            // The layout design's move takes the captions of the layout tab's move.
+            lblLCMove.Text = lblMovePulley.Text;
+            optLCLinear.Text = optLinear.Text;
+            optLCRotational.Text = optRotational.Text;
+            btnLCAdjust.Text = btnAdjust.Text;
+            toolTip.SetToolTip(cboLCPulleyInput, lblPulleyInput.Text);
+            toolTip.SetToolTip(cboLCStdBelt, lblStdBelt.Text);
+            toolTip.SetToolTip(txtLCDirection, toolTip.GetToolTip(txtDirection));
+            toolTip.SetToolTip(txtLCArmX, toolTip.GetToolTip(txtArmX));
+            toolTip.SetToolTip(txtLCArmY, toolTip.GetToolTip(txtArmY));
+            cboLCPulleyInput.Items.AddRange(new object[] { ResourceNames1.cboPulleyInput_1, ResourceNames1.cboPulleyInput_2 });
+            cboLCPulleyInput.SelectedIndex = 0;
+            cboLCArmRotation.Items.AddRange(new object[] { ResourceNames1.cboRotation_1, ResourceNames1.cboRotation_2 });
+            cboLCArmRotation.SelectedIndex = 0;
             nudLCPulleyCount_ValueChanged(null, EventArgs.Empty);
         }
 
@@ -723,6 +737,18 @@ namespace GarneLor
                     config.FromVelocity(r.MaxVelocity).ToString("0.00"), config.FromLength(r.Pitch).ToString("0.000"),
                     config.FromLength(r.DrivePully).ToString("0.00"));
             }
+            // A sorted grid stays sorted; the chosen candidate's row is the current one.
+            if (grdRecommend.Tag is int col)
+            {
+                grdRecommend.Sort(new RowComparer(grdRecommend.Columns[col], (SortOrder)grdRecommend.Columns[col].Tag));
+            }
+            foreach (DataGridViewRow row in grdRecommend.Rows)
+            {
+                if (Convert.ToString(row.Cells[0].Value) == (Recommend.RecommendID + 1).ToString())
+                {
+                    grdRecommend.CurrentCell = row.Cells[0];
+                }
+            }
         }
 
         /// <summary>
@@ -919,16 +945,7 @@ namespace GarneLor
                 {
                     return;
                 }
-                Layout l = Adjust.LayoutList[no - 1];
-                RotationalMove arm = Adjust.RotationalMove;
-                arm.No = no;
-                arm.X = config.ToLength(ax);
-                arm.Y = config.ToLength(ay);
-                arm.Length = Math.Sqrt(Math.Pow(l.Xcoord - arm.X, 2) + Math.Pow(l.Ycoord - arm.Y, 2));
-                arm.Rotation = cboArmRotation.SelectedIndex == 0 ? 1 : 0;
-                arm.ArmView = 1;
-                arm.FNo = no; arm.FDX = ax; arm.FDY = ay; arm.FDLength = config.FromLength(arm.Length); arm.FRotation = arm.Rotation;
-                Adjust.RotationalMove = arm;
+                Adjust.RotationalMove = ArmMove(Adjust.RotationalMove, Adjust.LayoutList[no - 1], no, ax, ay, cboArmRotation.SelectedIndex);
                 Adjust.MoveType = 1;
                 moved = Calc.RotationalCal(Adjust.Adjustments, Adjust.LayoutList, ref profile);
             }
@@ -955,6 +972,22 @@ namespace GarneLor
             RefreshLayout();
         }
 
+        /// <summary>
+        /// The arm of pulley no turning about the pivot (ax, ay), typed in display units, in the
+        /// direction chosen by index; its length runs from the pivot to the pulley's centre in l.
+        /// </summary>
+        private static RotationalMove ArmMove(RotationalMove arm, Layout l, int no, double ax, double ay, int index)
+        {
+            arm.No = no;
+            arm.X = config.ToLength(ax);
+            arm.Y = config.ToLength(ay);
+            arm.Length = Math.Sqrt(Math.Pow(l.Xcoord - arm.X, 2) + Math.Pow(l.Ycoord - arm.Y, 2));
+            arm.Rotation = index == 0 ? 1 : 0;
+            arm.ArmView = 1;
+            arm.FNo = no; arm.FDX = ax; arm.FDY = ay; arm.FDLength = config.FromLength(arm.Length); arm.FRotation = arm.Rotation;
+            return arm;
+        }
+
         /// <summary>Spring idler on the arm: tension line, spring line and forces (Calc.CalcSpring, CalcForth).</summary>
         private bool SetSpring()
         {
@@ -976,10 +1009,17 @@ namespace GarneLor
             s.Tensiony = t.qy;
             Adjust.SpringMove = s;
             CalcSpring sp = Calc.CalcSpring(Adjust.Adjustments);
-            Calc.SpringCheck((float)Adjust.RotationalMove.X, (float)Adjust.RotationalMove.Y, sp.sx1, sp.sy1, t.qx, t.qy);
+            s.Springx = sp.sx1;
+            s.Springy = sp.sy1;
+            s.FSpringx = sp.sx1;
+            s.FSpringy = sp.sy1;
+            Adjust.SpringMove = s;
             CalcForth f = Calc.CalcForth(Adjust.Adjustments);
             Adjust.AngleTension = t.degTension;
-            Adjust.AngleSpring = sp.degSpring;
+            // A spring point on the other side of the arm from the tension line: its angle is
+            // measured from the opposite direction, so 180 is added (as Calc.CalcSpring does).
+            Adjust.AngleSpring = sp.degSpring
+                + (Calc.SpringCheck((float)Adjust.RotationalMove.X, (float)Adjust.RotationalMove.Y, sp.sx1, sp.sy1, t.qx, t.qy) > 0 ? 180 : 0);
             Adjust.BeltForce = f.TensionForth;
             Adjust.SpringForce = f.SpringForth;
             return true;
@@ -1026,8 +1066,8 @@ namespace GarneLor
         }
 
         /// <summary>
-        /// Recomputes the adjusted drive, stores it in the candidate (Recommend.SaveLayout), draws it
-        /// and works out the result.
+        /// Recomputes the adjusted drive, stores it in the candidate (Recommend.SaveLayout), checks
+        /// its widths again, draws it and works out the result.
         /// </summary>
         private void RefreshLayout()
         {
@@ -1035,7 +1075,15 @@ namespace GarneLor
             Recommend.SaveLayout();
             BeltRecommend r = Recommend.GetRecommend(Recommend.RecommendID);
             r.LayoutList = new List<Layout>(Adjust.LayoutList);
+            // The needed widths follow the moved layout: the chosen belt is checked again as
+            // Calculate does (ReCalcWidth stores them in Main.Recommend).
+            Recommend chosen = new Recommend();
+            chosen.AddList(r);
+            Recommend.chkRecommendBelt(chosen, Adjust);
+            r = Recommend.GetRecommend(Recommend.RecommendID);
+            r.LayoutList = new List<Layout>(Adjust.LayoutList);
             Adjust.BeltRecommend = r;
+            ShowRecommend();
             PictureBox pcb = pctAdjust;
             Picture.DrawPicture(ref pcb, Input.InputData, Adjust.LayoutList, Adjust.RotationalMove);
             if (Adjust.SpringChk == 1)
@@ -1045,6 +1093,13 @@ namespace GarneLor
             }
             lblAdjustInfo.Text = ResourceNames1.DataGridView3_4 + " " + config.FromLength(Adjust.CalcLength).ToString("0.00") + " " + config.Unit1
                 + "\r\n" + ResourceNames1.DataGridView3_5 + " " + Adjust.CalcTeeth.ToString("0.00") + " / " + Adjust.TargetTeeth;
+            if (Adjust.SpringChk == 1)
+            {
+                lblAdjustInfo.Text += "\r\n" + ResourceNames1.Layout_BeltForce + " " + config.FromTension(Adjust.BeltForce).ToString("0.00") + " " + config.Unit3
+                    + "\r\n" + ResourceNames1.Layout_SpringForce + " " + config.FromTension(Adjust.SpringForce).ToString("0.00") + " " + config.Unit3
+                    + "\r\n" + ResourceNames1.Layout_AngleTension + " " + Adjust.AngleTension.ToString("0.00")
+                    + "\r\n" + ResourceNames1.Layout_AngleSpring + " " + Adjust.AngleSpring.ToString("0.00");
+            }
             ShowLayoutResult();
             ShowResult();
         }
@@ -1093,7 +1148,8 @@ namespace GarneLor
 
         /// <summary>
         /// Recalculates the needed width of the candidate in Adjust with its adjusted layout (as
-        /// Recommend.chkRecommendBelt asks) and stores it in the candidate list.
+        /// Recommend.chkRecommendBelt asks) and stores it, with the needed width per pulley and
+        /// condition, in the candidate list.
         /// </summary>
         public bool ReCalcWidth(ref BeltRecommend recommend)
         {
@@ -1116,6 +1172,7 @@ namespace GarneLor
                     {
                         Recommend.set_CalcWidthRslt(i, r.CalcWidth);
                         Recommend.set_RecommendWidthRslt(i, r.RecommendWidth);
+                        Recommend.set_CondInfoList(i, r.CondInfoList);
                     }
                 }
                 recommend = r;
@@ -1260,9 +1317,24 @@ namespace GarneLor
             SetRows(grdLCLayout, (int)nudLCPulleyCount.Value);
         }
 
+        private void cboLCPulleyInput_SelectedIndexChanged(object sender, EventArgs e)
+        {
+            grdLCLayout.Columns[4].HeaderText = cboLCPulleyInput.SelectedIndex == 1
+                ? ResourceNames1.grdLCLayout_3 + "\r\n" + config.Unit1 : ResourceNames1.grdLCLayout_2;
+        }
+
+        private void cboLCStdBelt_SelectedIndexChanged(object sender, EventArgs e)
+        {
+            if (cboLCStdBelt.SelectedIndex >= 0)
+            {
+                LCAdjust.TargetTeeth = LCAdjust.StdBeltList[cboLCStdBelt.SelectedIndex].StdBeltTeeth;
+            }
+        }
+
         /// <summary>
-        /// The layout design: belt length and teeth of the typed layout for the chosen spec and
-        /// profile (LCRecommend), the teeth check (LCResult) and its picture (LCPicture).
+        /// The layout design: belt length and teeth of the typed layout (teeth or diameters) for the
+        /// chosen spec and profile (LCRecommend), its standard belts, the teeth check (LCResult) and
+        /// its picture (LCPicture).
         /// </summary>
         private void btnLCCalc_Click(object sender, EventArgs e)
         {
@@ -1270,13 +1342,16 @@ namespace GarneLor
             input.TypeID = 0;
             input.SpecID = SelectBelts.SpecID(((CmbItem)cboLCSpec.SelectedItem).Id);
             input.ProfileID = SelectBelts.ProfileID(((CmbItem)cboLCProfile.SelectedItem).Id);
+            input.PulleyInputID = cboLCPulleyInput.SelectedIndex;
             ClearMarks(grdLCLayout);
-            if (!ReadLayouts(grdLCLayout, input, false))
+            if (!ReadLayouts(grdLCLayout, input, input.PulleyInputID == 1))
             {
                 return;
             }
             LCInput = input;
             LCTimingBelt = (TimingBelt)BeltList.GetBelt(input.SpecID);
+            LCAdjust = new LCAdjust();
+            cboLCStdBelt.Items.Clear();
             LCRecommend.MakeRecommend(input);
             BeltRecommend r = LCRecommend.GetRecommend(0);
             LCRecommend.RecommendID = 0;
@@ -1286,17 +1361,102 @@ namespace GarneLor
                 Message.MeaageShow(ref msg);
                 return;
             }
+            LCAdjust.BeltRecommend = r;
             LCAdjust.LayoutList = Main.LCCalc.CopyLayout(r.LayoutList);
             LCAdjust.CalcLength = r.BeltLength;
             LCAdjust.CalcTeeth = r.CalcTeeth;
             LCResult.SpecID = input.SpecID;
             LCResult.ProfileID = input.ProfileID;
+            // The standard belts of the spec and profile; the target starts at the one the layout
+            // reaches (Adjust.TargetTeeth_StdBelt).
+            LCAdjust.StdBeltList = LCTimingBelt.GetStdBeltNames(input.TypeID, input.SpecID, input.ProfileID);
+            foreach (TimingBelt.StdBeltNames s in LCAdjust.StdBeltList)
+            {
+                cboLCStdBelt.Items.Add(s.StdBeltName + " (" + s.StdBeltTeeth + ")");
+            }
+            if (LCAdjust.StdBeltList.Count > 0)
+            {
+                int target = LCAdjust.TargetTeeth_StdBelt;
+                cboLCStdBelt.SelectedIndex = LCAdjust.StdBeltList.FindIndex(s => s.StdBeltTeeth == target);
+            }
+            nudLCMovePulley.Maximum = r.LayoutList.Count;
+            nudLCMovePulley.Value = r.LayoutList.Count;
+            ShowLC();
+        }
+
+        /// <summary>
+        /// Moves a pulley of the layout design linearly (LCCalc.LinearCal) or on its arm
+        /// (LCCalc.RotationalCal) so that the belt has the chosen standard belt's teeth, and keeps
+        /// the moved layout in the design (LCRecommend.SaveLayout).
+        /// </summary>
+        private void btnLCAdjust_Click(object sender, EventArgs e)
+        {
+            if (cboLCStdBelt.SelectedIndex < 0)
+            {
+                return;
+            }
+            int no = (int)nudLCMovePulley.Value;
+            Profile profile = LCTimingBelt.GetProfile(LCResult.ProfileID);
+            LCAdjust.LayoutListW = new List<Layout>(LCAdjust.LayoutList);
+            Layout moved;
+            if (optLCLinear.Checked)
+            {
+                if (!TextValue(txtLCDirection, 0, out double direction))
+                {
+                    return;
+                }
+                LCAdjust.MoveType = 0;
+                LCAdjust.LinearMove = new LinearMove { No = no, Direction = direction, FNo = no, FDirection = direction };
+                moved = LCCalc.LinearCal(LCAdjust.Adjustments, LCAdjust.LayoutList, ref profile);
+            }
+            else
+            {
+                if (!TextValue(txtLCArmX, 0, out double ax) || !TextValue(txtLCArmY, 0, out double ay))
+                {
+                    return;
+                }
+                LCAdjust.RotationalMove = ArmMove(LCAdjust.RotationalMove, LCAdjust.LayoutList[no - 1], no, ax, ay, cboLCArmRotation.SelectedIndex);
+                LCAdjust.MoveType = 1;
+                moved = LCCalc.RotationalCal(LCAdjust.Adjustments, LCAdjust.LayoutList, ref profile);
+            }
+            if (moved.No == 0)
+            {
+                string msg = ResourceMessage.MSG_013;
+                Message.MeaageShow(ref msg);
+                return;
+            }
+            Layout target = LCAdjust.LayoutList[no - 1];
+            target.Xcoord = moved.Xcoord;
+            target.Ycoord = moved.Ycoord;
+            LCAdjust.LayoutList[no - 1] = target;
+            LCAdjust.FMoveType = LCAdjust.MoveType;
+            Layout[] pls = new Layout[23];
+            for (int i = 0; i < LCAdjust.LayoutList.Count; i++)
+            {
+                pls[i + 1] = LCAdjust.LayoutList[i];
+            }
+            BeltLength length = LCCalc.CalcBelt(LCInput.TypeID, profile, LCAdjust.LayoutList.Count, pls);
+            LCAdjust.CalcLength = length.Length;
+            LCAdjust.CalcTeeth = length.Teeth;
+            LCAdjust.LayoutList = LCCalc.CopyLayout(LCAdjust.LayoutList);
+            LCRecommend.SaveLayout();
+            ShowLC();
+        }
+
+        /// <summary>Length, teeth and pulley positions of the layout design, the teeth check (LCResult) and its picture (LCPicture).</summary>
+        private void ShowLC()
+        {
             string warning = LCResult.CheckTeeth(LCAdjust.LayoutList);
-            txtLCResult.Text = ResourceNames1.DataGridView3_4 + " " + config.FromLength(r.BeltLength).ToString("0.00") + " " + config.Unit1
-                + "\r\n" + ResourceNames1.DataGridView3_5 + " " + r.CalcTeeth.ToString("0.00")
-                + (warning == "" ? "" : "\r\n" + Message.GetMessageOnly(warning));
+            string text = ResourceNames1.DataGridView3_4 + " " + config.FromLength(LCAdjust.CalcLength).ToString("0.00") + " " + config.Unit1
+                + "\r\n" + ResourceNames1.DataGridView3_5 + " " + LCAdjust.CalcTeeth.ToString("0.00") + " / " + LCAdjust.TargetTeeth;
+            foreach (Layout l in LCAdjust.LayoutList)
+            {
+                text += "\r\n" + l.No + ": " + ResourceNames1.grdLCLayout_01 + " " + config.FromLength(l.Xcoord).ToString("0.00")
+                    + " " + ResourceNames1.grdLCLayout_02 + " " + config.FromLength(l.Ycoord).ToString("0.00");
+            }
+            txtLCResult.Text = text + (warning == "" ? "" : "\r\n" + Message.GetMessageOnly(warning));
             PictureBox pcb = pctLCAdjust;
-            LCPicture.DrawPicture(ref pcb, input.InputData, LCAdjust.LayoutList, LCAdjust.RotationalMove);
+            LCPicture.DrawPicture(ref pcb, LCInput.InputData, LCAdjust.LayoutList, LCAdjust.RotationalMove);
         }
 
         #endregion
@@ -1325,9 +1485,10 @@ namespace GarneLor
             {
                 ret = io.Read();
             }
-            catch (AreaDifferentException ex)
+            catch (AreaDifferentException)
             {
-                MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error);
+                string msg = ResourceMessage.MSG_005_1;
+                Message.MeaageShow(ref msg);
                 return false;
             }
             if (ret != 0)
@@ -1377,7 +1538,19 @@ namespace GarneLor
             chkSpring.Checked = Adjust.SpringChk == 1;
             txtSpringLength.Text = Adjust.SpringMove.FDLength.ToString();
             txtSpringTension.Text = Adjust.SpringMove.FDTension.ToString();
+            btnCalculation.Text = ResourceNames1.btnCalculation_2;
             filling = false;
+            if (Adjust.MoveType == 1 && Adjust.RotationalMove.No > 0)
+            {
+                // The arm's angle is not in the file: the arm move is done again at the saved
+                // position (Calc.RotationalClic), then the spring on it.
+                int no = Adjust.RotationalMove.No;
+                Adjust.LayoutList[no - 1] = Calc.RotationalClic((float)Adjust.LayoutList[no - 1].Xcoord, (float)Adjust.LayoutList[no - 1].Ycoord, Adjust.RotationalMove, Adjust.LayoutList[no - 1]);
+                if (Adjust.SpringChk == 1)
+                {
+                    SetSpring();
+                }
+            }
             RefreshLayout();
             tabCtrl.SelectedIndex = ClsConst.TABIDX_TG.LAYOUT;
             return true;

@@ -246,6 +246,54 @@ namespace GarneLor.Tests
         }
 
         [Fact]
+        public void NeededWidthsFollowAMovedPulley()
+        {
+            TypeDrive();
+            main.nudPulleyCount.Value = 3;   // an idler at (100,-100)
+            main.grdLayout.Rows[2].Cells[1].Value = "100";
+            main.grdLayout.Rows[2].Cells[2].Value = "-100";
+            main.grdLayout.Rows[2].Cells[4].Value = "20";
+            main.grdTransmission.Rows[3].Cells[3].Value = "0";
+            Run("btnCalculation_Click");
+            main.grdRecommend.CurrentCell = main.grdRecommend.Rows[0].Cells[0];
+            Run("btnSelect_Click");
+            double before = Main.Result.CondList[0].ResultList[0].NeedWidth;
+            // the idler moves down to the longest belt: pulley 1 meshes fewer than 6 teeth
+            main.cboStdBelt.SelectedIndex = main.cboStdBelt.Items.Count - 1;
+            main.nudMovePulley.Value = 3;
+            main.txtDirection.Text = "270";
+            Run("btnAdjust_Click");
+            Assert.True(Main.Adjust.LayoutList[0].Meshing < 6);
+            BeltRecommend r = Main.Recommend.GetRecommend(0);
+            double after = r.CondInfoList[0].DriveInfoList[0].NeedWidth;
+            Assert.True(after > before);
+            Assert.Equal(after, Main.Result.CondList[0].ResultList[0].NeedWidth);
+            Assert.Equal(config.FromLength(r.CalcWidthRslt).ToString("0.00"), main.grdRecommend.Rows[0].Cells[4].Value);
+        }
+
+        [Fact]
+        public void LayoutDesignMovesAPulleyToTheChosenStandardBelt()
+        {
+            main.cboLCSpec.SelectedIndex = 0;
+            main.cboLCPulleyInput.SelectedIndex = 1;
+            string[,] cells = { { "0", "0", "31.83" }, { "150", "0", "31.83" } };
+            for (int i = 0; i < 2; i++)
+            {
+                main.grdLCLayout.Rows[i].Cells[1].Value = cells[i, 0];
+                main.grdLCLayout.Rows[i].Cells[2].Value = cells[i, 1];
+                main.grdLCLayout.Rows[i].Cells[4].Value = cells[i, 2];
+            }
+            Run("btnLCCalc_Click");
+            Assert.Equal(80, Main.LCAdjust.CalcTeeth, 1);   // diameters 31.83 give 20 teeth of 5 mm
+            main.cboLCStdBelt.SelectedIndex++;
+            int target = Main.LCAdjust.TargetTeeth;
+            main.txtLCDirection.Text = "0";
+            Run("btnLCAdjust_Click");
+            Assert.Equal(target, Main.LCAdjust.CalcTeeth, 3);
+            Assert.True(Main.LCAdjust.LayoutList[1].Xcoord > 150);
+        }
+
+        [Fact]
         public void MoveThatCannotReachTheTargetOrBadValueIsRefused()
         {
             CalculateAndSelect();
@@ -313,12 +361,17 @@ namespace GarneLor.Tests
             main.txtSpringLength.Text = "40";
             main.txtSpringTension.Text = "50";
             Run("btnAdjust_Click");
+            SpringMove spring = Main.Adjust.SpringMove;
+            double force = Main.Adjust.SpringForce;
             string file = Path.GetTempFileName();
             try
             {
                 Assert.True(Invoke("SaveDesign", file));
                 var id = Main.Recommend.RecommendID;
                 var length = Main.Adjust.CalcLength;
+                // the spring point is saved
+                Assert.NotEqual(0f, spring.FSpringx);
+                Assert.Contains("X=\"" + spring.FSpringx.ToString("0.####################") + "\" Y=\"" + spring.FSpringy.ToString("0.####################") + "\"", File.ReadAllText(file));
                 Master.Open();
                 using (var box = new MessageCatcher())
                 {
@@ -329,6 +382,13 @@ namespace GarneLor.Tests
                 Assert.Equal(length, Main.Adjust.CalcLength, 3);
                 Assert.Equal(2, Main.Adjust.RotationalMove.No);
                 Assert.Equal(40, Main.Adjust.SpringMove.DLength, 3);
+                // the arm move and the spring are done again: the spring line and forces are back
+                CalcSpring line = Main.Calc.CalcSpring(Main.Adjust.Adjustments);
+                Assert.Equal(spring.Springx, line.sx1, 1);
+                Assert.Equal(spring.Springy, line.sy1, 1);
+                Assert.Equal(force, Main.Adjust.SpringForce, 3);
+                Assert.Equal((id + 1).ToString(), main.grdRecommend.CurrentRow.Cells[0].Value);
+                Assert.Equal(GarneLor.My.Resources.ResourceNames1.btnCalculation_2, main.btnCalculation.Text);
                 Assert.Equal("40", main.grdLayout.Rows[1].Cells[4].Value);
                 Assert.Equal(1450f, Main.Input.GetDrive(1).Rpm);
                 Assert.Equal(2.0, Main.Input.GetDrive(1).TransPowerList[1]);
@@ -367,7 +427,7 @@ namespace GarneLor.Tests
         }
 
         [Theory]
-        [InlineData("<UIArea>1</UIArea>", "<UIArea>2</UIArea>", "AreaDifferent")]
+        [InlineData("<UIArea>1</UIArea>", "<UIArea>2</UIArea>", "made for another area")]
         [InlineData("<InputMode>0</InputMode>", "", "\nElement Input/TransmissionPower/InputMode is missing")]
         [InlineData("<InputMode>0</InputMode>", "<InputMode>7</InputMode>", "\nElement Input/TransmissionPower/InputMode has an invalid value")]
         [InlineData("<TimingBelt>", "<TimingBelt", "could not be read")]
@@ -394,16 +454,21 @@ namespace GarneLor.Tests
         public void ReturnShowsTheMenuAgainAndExitDoesNot()
         {
             main.Close();
-            foreach (string button in new[] { "btnReturn", "btnExit" })
+            foreach (string button in new[] { "btnReturn", "btnExit", "close box" })
             {
                 config.BeltDesignConfig.InitIsShow();
                 using (Main dialog = new Main())
                 using (var timer = new Timer { Interval = 200 })
                 {
-                    timer.Tick += (s, e) => { timer.Stop(); ((Button)typeof(Main).GetField(button, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(dialog)).PerformClick(); };
+                    timer.Tick += (s, e) =>
+                    {
+                        timer.Stop();
+                        if (button == "close box") dialog.Close();
+                        else ((Button)typeof(Main).GetField(button, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(dialog)).PerformClick();
+                    };
                     timer.Start();
                     dialog.ShowDialog();
-                    Assert.Equal(button == "btnReturn", config.BeltDesignConfig.IsShow);
+                    Assert.Equal(button != "btnExit", config.BeltDesignConfig.IsShow);
                     Assert.Null(GarneLor.My.MyProject.Forms.Main);
                 }
             }

@@ -59,6 +59,15 @@ namespace GarneLor.My.Resources {
         }
 
         /// <summary>
+        ///   [Hand:Ok]The design file was made for another area or standard.
+        /// </summary>
+        internal static string MSG_005_1 {
+            get {
+                return ResourceManager.GetString("MSG_005_1", resourceCulture);
+            }
+        }
+
+        /// <summary>
         ///   The file could not be loaded.
         /// </summary>
         internal static string MSG_006 {

@@ -497,6 +497,30 @@ namespace GarneLor.My.Resources {
             }
         }
         
+        internal static string Layout_BeltForce {
+            get {
+                return ResourceManager.GetString("Layout_BeltForce", resourceCulture);
+            }
+        }
+        
+        internal static string Layout_SpringForce {
+            get {
+                return ResourceManager.GetString("Layout_SpringForce", resourceCulture);
+            }
+        }
+        
+        internal static string Layout_AngleTension {
+            get {
+                return ResourceManager.GetString("Layout_AngleTension", resourceCulture);
+            }
+        }
+        
+        internal static string Layout_AngleSpring {
+            get {
+                return ResourceManager.GetString("Layout_AngleSpring", resourceCulture);
+            }
+        }
+        
         internal static string ManualPDF {
             get {
                 return ResourceManager.GetString("ManualPDF", resourceCulture);
