@@ -171,6 +171,7 @@ namespace GarneLor
             this.btnCalculation.Click += new System.EventHandler(this.btnCalculation_Click);
             this.grdRecommend.ColumnHeaderMouseClick += new DataGridViewCellMouseEventHandler(this.grdRecommend_ColumnHeaderMouseClick);
             this.grdRecommend.CellDoubleClick += new DataGridViewCellEventHandler(this.grdRecommend_CellDoubleClick);
+            this.grdRecommend.VisibleChanged += new System.EventHandler(this.grdRecommend_VisibleChanged);
             this.btnSelect.Click += new System.EventHandler(this.btnSelect_Click);
             this.cboStdBelt.SelectedIndexChanged += new System.EventHandler(this.cboStdBelt_SelectedIndexChanged);
             this.btnAdjust.Click += new System.EventHandler(this.btnAdjust_Click);

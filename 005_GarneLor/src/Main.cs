@@ -737,11 +737,20 @@ namespace GarneLor
                     config.FromVelocity(r.MaxVelocity).ToString("0.00"), config.FromLength(r.Pitch).ToString("0.000"),
                     config.FromLength(r.DrivePully).ToString("0.00"));
             }
-            // A sorted grid stays sorted; the chosen candidate's row is the current one.
+            // A sorted grid stays sorted.
             if (grdRecommend.Tag is int col)
             {
                 grdRecommend.Sort(new RowComparer(grdRecommend.Columns[col], (SortOrder)grdRecommend.Columns[col].Tag));
             }
+            grdRecommend_VisibleChanged(null, EventArgs.Empty);
+        }
+
+        /// <summary>
+        /// The chosen candidate's row is the current one, also when the grid is first shown (Mono
+        /// then makes the first row current).
+        /// </summary>
+        private void grdRecommend_VisibleChanged(object sender, EventArgs e)
+        {
             foreach (DataGridViewRow row in grdRecommend.Rows)
             {
                 if (Convert.ToString(row.Cells[0].Value) == (Recommend.RecommendID + 1).ToString())

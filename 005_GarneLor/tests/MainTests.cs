@@ -387,13 +387,35 @@ namespace GarneLor.Tests
                 Assert.Equal(spring.Springx, line.sx1, 1);
                 Assert.Equal(spring.Springy, line.sy1, 1);
                 Assert.Equal(force, Main.Adjust.SpringForce, 3);
-                Assert.Equal((id + 1).ToString(), main.grdRecommend.CurrentRow.Cells[0].Value);
-                Assert.Equal(GarneLor.My.Resources.ResourceNames1.btnCalculation_2, main.btnCalculation.Text);
                 Assert.Equal("40", main.grdLayout.Rows[1].Cells[4].Value);
                 Assert.Equal(1450f, Main.Input.GetDrive(1).Rpm);
                 Assert.Equal(2.0, Main.Input.GetDrive(1).TransPowerList[1]);
                 Assert.Equal(1.5, Main.Input.ExceptSF);
                 Assert.Equal(ClsConst.TABIDX_TG.LAYOUT, main.tabCtrl.SelectedIndex);
+            }
+            finally { File.Delete(file); }
+        }
+
+        [Fact]
+        public void OpenInANewWindowShowsTheChosenCandidateAsAfterACalculation()
+        {
+            CalculateAndSelect(1);
+            string file = Path.GetTempFileName();
+            try
+            {
+                Assert.True(Invoke("SaveDesign", file));
+                main.Close();
+                Master.Open();
+                using (Main fresh = new Main())
+                {
+                    fresh.Show();
+                    Application.DoEvents();
+                    Assert.True((bool)typeof(Main).GetMethod("OpenDesign", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(fresh, new object[] { file }));
+                    fresh.tabCtrl.SelectedIndex = ClsConst.TABIDX_TG.RCMMND;
+                    Application.DoEvents();
+                    Assert.Equal(1, fresh.grdRecommend.CurrentRow.Index);
+                    Assert.Equal(GarneLor.My.Resources.ResourceNames1.btnCalculation_2, fresh.btnCalculation.Text);
+                }
             }
             finally { File.Delete(file); }
         }
