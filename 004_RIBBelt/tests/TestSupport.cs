@@ -52,12 +52,14 @@ namespace RIB_Belt.Tests
     {
         public static string Dir => Path.GetDirectoryName(typeof(Setup).Assembly.Location);
 
-        public static void Config(string area = "1")
+        public static void Config(string area = "1", string language = "2")
         {
             Environment.CurrentDirectory = Dir;
             config.UIArea = area;
             config.UIStandard = 0;
-            config.UILanguage = "2";
+            config.UILanguage = language;
+            // The culture the menu's Start sets for its language.
+            System.Threading.Thread.CurrentThread.CurrentUICulture = new System.Globalization.CultureInfo(language == "1" ? "ja-JP" : "en-US");
             config.UILength = "1";
             config.UIForce = "1";
             config.Power = "1";
@@ -108,9 +110,9 @@ namespace RIB_Belt.Tests
         }
     
         /// <summary>The tool's window as the menu opens it (Load runs: master data, tabs).</summary>
-        public static Main Window(string area = "1")
+        public static Main Window(string area = "1", string language = "2")
         {
-            Config(area);
+            Config(area, language);
             Main m = new Main();
             m.Show();
             Application.DoEvents();

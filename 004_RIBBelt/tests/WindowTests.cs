@@ -102,6 +102,31 @@ namespace RIB_Belt.Tests
             }
         }
 
+        [Theory]
+        [InlineData("1", "入力", "数値を入力してください")]
+        [InlineData("2", "Input", "must be a number")]
+        public void WindowSpeaksTheMenuLanguage(string language, string caption, string message)
+        {
+            using (MessageCatcher messages = new MessageCatcher())
+            {
+                Main m = Setup.Window("1", language);
+                try
+                {
+                    Assert.Equal(caption, m.tabInput.Text);
+                    Setup.TypeTwoPulleys(m);
+                    m.grdLayout.Rows[1].Cells[1].Value = "abc";
+                    Assert.False(m.Calculate());
+                    Pump();
+                    Assert.Contains(message, messages.All);
+                }
+                finally
+                {
+                    m.Close();
+                    Setup.Config();
+                }
+            }
+        }
+
         [Fact]
         public void CalculateRecommendsFromTypedInput()
         {
@@ -440,6 +465,32 @@ namespace RIB_Belt.Tests
                 Assert.Contains("Table PrintTension", text);
                 for (int i = 0; i < 50 && !File.Exists(log); i++) Pump(100);
                 Assert.Contains("rib_window_print.pdf", File.ReadAllText(log));
+            }));
+        }
+
+        /// <summary>
+        /// The print dialog's language picks the texts of the PDF: 理論張力 is written as \uXXXX,
+        /// its backslash doubled in the PDF string.
+        /// </summary>
+        [Theory]
+        [InlineData(0, @"\\u7406\\u8AD6\\u5F35\\u529B")]
+        [InlineData(1, "Logical tension")]
+        public void PrintWritesTheChosenLanguage(int language, string tension)
+        {
+            string pdf = Path.Combine(Path.GetTempPath(), "rib_window_print_lang.pdf");
+            File.Delete(pdf);
+            WithReaderLog(Path.Combine(Path.GetTempPath(), "rib_reader_lang.log"), () => WithWindow((m, messages) =>
+            {
+                Setup.TypeTwoPulleys(m);
+                Setup.ToResult(m);
+                using (Print p = new Print())
+                {
+                    p.Show();
+                    p.cboLanguage.SelectedIndex = language;
+                    Assert.True(p.StorePrepare());
+                    p.PrintTo(pdf);
+                }
+                Assert.Contains(tension, Setup.PdfText(pdf));
             }));
         }
 

@@ -584,5 +584,365 @@ namespace RIB_Belt.My.Resources
         {
             get { return ResourceManager.GetString("BeltLength", resourceCulture); }
         }
+
+        /// <summary>
+        ///   Input
+        /// </summary>
+        internal static string tabInput
+        {
+            get { return ResourceManager.GetString("tabInput", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Recommend
+        /// </summary>
+        internal static string tabRecommend
+        {
+            get { return ResourceManager.GetString("tabRecommend", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Layout
+        /// </summary>
+        internal static string tabAdjust
+        {
+            get { return ResourceManager.GetString("tabAdjust", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Result
+        /// </summary>
+        internal static string tabResult
+        {
+            get { return ResourceManager.GetString("tabResult", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Product
+        /// </summary>
+        internal static string tabProduct
+        {
+            get { return ResourceManager.GetString("tabProduct", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Layout design
+        /// </summary>
+        internal static string tabLayoutDesign
+        {
+            get { return ResourceManager.GetString("tabLayoutDesign", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Area
+        /// </summary>
+        internal static string lblArea
+        {
+            get { return ResourceManager.GetString("lblArea", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Rotation
+        /// </summary>
+        internal static string lblRotation
+        {
+            get { return ResourceManager.GetString("lblRotation", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Pulleys
+        /// </summary>
+        internal static string lblPulleyCount
+        {
+            get { return ResourceManager.GetString("lblPulleyCount", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Conditions
+        /// </summary>
+        internal static string lblCondCount
+        {
+            get { return ResourceManager.GetString("lblCondCount", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Power unit
+        /// </summary>
+        internal static string lblPowerUnit
+        {
+            get { return ResourceManager.GetString("lblPowerUnit", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Service factor
+        /// </summary>
+        internal static string lblService
+        {
+            get { return ResourceManager.GetString("lblService", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Service factor...
+        /// </summary>
+        internal static string btnServiceFactor
+        {
+            get { return ResourceManager.GetString("btnServiceFactor", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Calculate
+        /// </summary>
+        internal static string btnCalculation
+        {
+            get { return ResourceManager.GetString("btnCalculation", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Layout &gt;&gt;
+        /// </summary>
+        internal static string btnGoToAdjust
+        {
+            get { return ResourceManager.GetString("btnGoToAdjust", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Standard length
+        /// </summary>
+        internal static string lblStdBelt
+        {
+            get { return ResourceManager.GetString("lblStdBelt", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Move pulley
+        /// </summary>
+        internal static string lblMovePulley
+        {
+            get { return ResourceManager.GetString("lblMovePulley", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Linear
+        /// </summary>
+        internal static string optLinear
+        {
+            get { return ResourceManager.GetString("optLinear", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Arm
+        /// </summary>
+        internal static string optRotational
+        {
+            get { return ResourceManager.GetString("optRotational", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Direction
+        /// </summary>
+        internal static string lblDirection
+        {
+            get { return ResourceManager.GetString("lblDirection", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Spring
+        /// </summary>
+        internal static string chkSpring
+        {
+            get { return ResourceManager.GetString("chkSpring", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Pivot, tension
+        /// </summary>
+        internal static string lblSpring
+        {
+            get { return ResourceManager.GetString("lblSpring", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Adjust
+        /// </summary>
+        internal static string btnAdjust
+        {
+            get { return ResourceManager.GetString("btnAdjust", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Result &gt;&gt;
+        /// </summary>
+        internal static string btnGoToDetails
+        {
+            get { return ResourceManager.GetString("btnGoToDetails", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Size
+        /// </summary>
+        internal static string lblBeltSize
+        {
+            get { return ResourceManager.GetString("lblBeltSize", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Without spring
+        /// </summary>
+        internal static string optwithoutSpring
+        {
+            get { return ResourceManager.GetString("optwithoutSpring", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Spring, logical tension
+        /// </summary>
+        internal static string optWithSpringClogicalTension
+        {
+            get { return ResourceManager.GetString("optWithSpringClogicalTension", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Spring, initial tension
+        /// </summary>
+        internal static string optWithSpringINitTension
+        {
+            get { return ResourceManager.GetString("optWithSpringINitTension", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Initial tension
+        /// </summary>
+        internal static string lblInitTension
+        {
+            get { return ResourceManager.GetString("lblInitTension", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Spring pulley
+        /// </summary>
+        internal static string lblPullyNo
+        {
+            get { return ResourceManager.GetString("lblPullyNo", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Recalculate
+        /// </summary>
+        internal static string btnRecalc
+        {
+            get { return ResourceManager.GetString("btnRecalc", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Print
+        /// </summary>
+        internal static string btnPrint
+        {
+            get { return ResourceManager.GetString("btnPrint", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Product information (PDF)
+        /// </summary>
+        internal static string lblPDF_RIB
+        {
+            get { return ResourceManager.GetString("lblPDF_RIB", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Draw
+        /// </summary>
+        internal static string btnLCCalc
+        {
+            get { return ResourceManager.GetString("btnLCCalc", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Save
+        /// </summary>
+        internal static string btnSave
+        {
+            get { return ResourceManager.GetString("btnSave", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Menu
+        /// </summary>
+        internal static string btnMenu
+        {
+            get { return ResourceManager.GetString("btnMenu", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Exit
+        /// </summary>
+        internal static string btnExit
+        {
+            get { return ResourceManager.GetString("btnExit", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   RIB Belt
+        /// </summary>
+        internal static string MainTitle
+        {
+            get { return ResourceManager.GetString("MainTitle", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Paper size
+        /// </summary>
+        internal static string lblPaperSize
+        {
+            get { return ResourceManager.GetString("lblPaperSize", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Language
+        /// </summary>
+        internal static string lblLanguage
+        {
+            get { return ResourceManager.GetString("lblLanguage", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Customer
+        /// </summary>
+        internal static string lblCustomer
+        {
+            get { return ResourceManager.GetString("lblCustomer", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Title
+        /// </summary>
+        internal static string lblTitle
+        {
+            get { return ResourceManager.GetString("lblTitle", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Document No.
+        /// </summary>
+        internal static string lblDocNumber
+        {
+            get { return ResourceManager.GetString("lblDocNumber", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Clear
+        /// </summary>
+        internal static string btnClear
+        {
+            get { return ResourceManager.GetString("btnClear", resourceCulture); }
+        }
+
+        /// <summary>
+        ///   Return
+        /// </summary>
+        internal static string btnReturn
+        {
+            get { return ResourceManager.GetString("btnReturn", resourceCulture); }
+        }
     }
 }
