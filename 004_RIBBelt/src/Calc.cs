@@ -1338,7 +1338,7 @@ namespace RIB_Belt
             double maxMagL;
             bool flagSP;
 
-            GarneLor.RotationalMove RotationalMove = Main.Adjust.RotationalMove;
+            GarneLor.RotationalMove RotationalMove = Adjust.RotationalMove;
             x = RotationalMove.X;
             y = RotationalMove.Y;
             // 1 searches with positive angle steps and 0 with negative ones. Any other value fails

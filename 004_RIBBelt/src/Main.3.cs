@@ -348,6 +348,10 @@ namespace RIB_Belt
                 Result.FSelectTension =  Result.SelectTension; 
                 Result.FDInitialTension = Result.DInitialTension;
                 Result.FSpringNo = Result.SpringNo;
+                // Every entry passed: no box stays marked red.
+                txtInitTension.BackColor = System.Drawing.Color.Empty;
+                txtPullyNo.BackColor = System.Drawing.Color.Empty;
+                txtInputNumber.BackColor = System.Drawing.Color.Empty;
 
                 grdCalcResult.CurrentCell = null;
 

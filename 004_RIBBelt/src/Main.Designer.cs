@@ -196,8 +196,26 @@ namespace RIB_Belt
             tabLayoutDesign.Controls.Add(pctLCAdjust);
             btnLCCalc = Btn(tabLayoutDesign, 10, 320, 150);
             btnLCCalc.Text = "Draw";
-            txtLCResult = new TextBox { Location = new Point(10, 356), Size = new Size(770, 190), Multiline = true, ReadOnly = true };
+            txtLCResult = new TextBox { Location = new Point(10, 388), Size = new Size(770, 158), Multiline = true, ReadOnly = true };
             tabLayoutDesign.Controls.Add(txtLCResult);
+            // the layout design's move, as on the layout tab (InitControls copies those captions)
+            Lbl(tabLayoutDesign, 170, 326, 40).Text = My.Resources.ResourceNames1.grdRecommnd_0;
+            cboLCStdBelt = Cbo(tabLayoutDesign, 210, 322, 170);
+            Lbl(tabLayoutDesign, 390, 326, 50).Text = My.Resources.ResourceNames1.Pulley;
+            nudLCMovePulley = new NumericUpDown { Location = new Point(440, 323), Size = new Size(50, 22), Minimum = 1, Maximum = 20, Value = 2 };
+            tabLayoutDesign.Controls.Add(nudLCMovePulley);
+            btnLCAdjust = Btn(tabLayoutDesign, 630, 320, 150);
+            optLCLinear = new RadioButton { Location = new Point(10, 356), Size = new Size(80, 22), Checked = true };
+            txtLCDirection = Txt(tabLayoutDesign, 90, 356, 50);
+            optLCRotational = new RadioButton { Location = new Point(150, 356), Size = new Size(60, 22) };
+            tabLayoutDesign.Controls.AddRange(new Control[] { optLCLinear, optLCRotational });
+            txtLCArmX = Txt(tabLayoutDesign, 210, 356, 56);
+            txtLCArmY = Txt(tabLayoutDesign, 270, 356, 56);
+            cboLCArmRotation = Cbo(tabLayoutDesign, 332, 356, 150);
+            chkLCSpring = new CheckBox { Location = new Point(500, 356), Size = new Size(80, 22) };
+            tabLayoutDesign.Controls.Add(chkLCSpring);
+            txtLCSpringLength = Txt(tabLayoutDesign, 580, 356, 56);
+            txtLCSpringTension = Txt(tabLayoutDesign, 640, 356, 56);
 
             btnOpen = Btn(this, 816, 30, 110);
             btnOpen.Text = "Open";
@@ -222,6 +240,7 @@ namespace RIB_Belt
             nudCondCount.ValueChanged += nudCondCount_ValueChanged;
             cboSpec.SelectedIndexChanged += cboSpec_SelectedIndexChanged;
             optMotor.CheckedChanged += optInputMode_CheckedChanged;
+            cboPowerUnit.SelectedIndexChanged += cboPowerUnit_SelectedIndexChanged;
             btnServiceFactor.Click += btnServiceFactor_Click;
             btnCalculation.Click += btnCalculation_Click;
             grdRecommend.CurrentCellChanged += grdRecommend_CurrentCellChanged;
@@ -242,6 +261,7 @@ namespace RIB_Belt
             btnPrint.Click += btnPrint_Click;
             lblPDF_RIB.Click += lblPDF_RIB_Click;
             btnLCCalc.Click += btnLCCalc_Click;
+            btnLCAdjust.Click += btnLCAdjust_Click;
             btnOpen.Click += btnOpen_Click;
             btnSave.Click += btnSave_Click;
             btnReturn.Click += btnReturn_Click;
@@ -323,5 +343,11 @@ namespace RIB_Belt
         internal Button btnServiceFactor, btnCalculation, btnGoToAdjust, btnAdjust, btnGoToDetails, btnRecalc, btnPrint, btnLCCalc;
         internal Button btnOpen, btnSave, btnReturn, btnExit;
         internal LinkLabel lblPDF_RIB;
+        internal ComboBox cboLCStdBelt, cboLCArmRotation;
+        internal NumericUpDown nudLCMovePulley;
+        internal RadioButton optLCLinear, optLCRotational;
+        internal TextBox txtLCDirection, txtLCArmX, txtLCArmY, txtLCSpringLength, txtLCSpringTension;
+        internal CheckBox chkLCSpring;
+        internal Button btnLCAdjust;
     }
 }

@@ -181,9 +181,16 @@ namespace RIB_Belt
                 cboPowerUnit.Items.Add(new CmbItem(i + 1, PowerUnits[i]));
             cboPowerUnit.SelectedIndex = 0;
             cboArmRotation.Items.Clear();
-            cboArmRotation.Items.Add(new CmbItem(1, ResourceNames1.cboRotation_1));
-            cboArmRotation.Items.Add(new CmbItem(0, ResourceNames1.cboRotation_2));
+            cboArmRotation.Items.Add(new CmbItem(0, ResourceNames1.cboRotation_1));
+            cboArmRotation.Items.Add(new CmbItem(1, ResourceNames1.cboRotation_2));
             cboArmRotation.SelectedIndex = 0;
+            cboLCArmRotation.Items.Clear();
+            cboLCArmRotation.Items.AddRange(new object[] { cboArmRotation.Items[0], cboArmRotation.Items[1] });
+            cboLCArmRotation.SelectedIndex = 0;
+            optLCLinear.Text = optLinear.Text;
+            optLCRotational.Text = optRotational.Text;
+            chkLCSpring.Text = chkSpring.Text;
+            btnLCAdjust.Text = btnAdjust.Text;
             grdLayout.Columns[1].HeaderText = ResourceNames1.grdLayout_01 + "\r\n" + config.Unit1;
             grdLayout.Columns[2].HeaderText = ResourceNames1.grdLayout_02 + "\r\n" + config.Unit1;
             grdLayout.Columns[4].HeaderText = ResourceNames1.grdLayout_04 + "\r\n" + config.Unit1;
@@ -286,7 +293,7 @@ namespace RIB_Belt
             for (int p = 1; p <= 20; p++)
             {
                 grd.Rows[p + 2].Cells[0].Value = ResourceNames1.Pulley + " " + p;
-                grd.Rows[p + 2].Cells[1].Value = config.Unit2;
+                grd.Rows[p + 2].Cells[1].Value = cboPowerUnit.Text;
             }
             for (int c = 1; c <= ClsConst.TR_GRD_RIB.CONDCNT; c++)
                 grd.Rows[1].Cells[c + 2].Value = "100";
@@ -320,6 +327,13 @@ namespace RIB_Belt
         private void nudCondCount_ValueChanged(object sender, EventArgs e)
         {
             SetTransmissionVisible();
+        }
+
+        /// <summary>The powers are read in the unit chosen (Input.PowerUnit): their rows say so.</summary>
+        private void cboPowerUnit_SelectedIndexChanged(object sender, EventArgs e)
+        {
+            for (int p = 1; p + 2 < grdTransmission.Rows.Count; p++)
+                grdTransmission.Rows[p + 2].Cells[1].Value = cboPowerUnit.Text;
         }
 
         private void optInputMode_CheckedChanged(object sender, EventArgs e)
@@ -483,12 +497,6 @@ namespace RIB_Belt
                     input.AddTransPower(power, c);
                 }
             }
-            bool anyPower = false;
-            foreach (GarneLor.Drive d in input.GetDriveList())
-                foreach (double power in d.TransPowerList)
-                    anyPower |= power > 0;
-            if (!anyPower)
-                return CellError(grdTransmission, 3, 3, ResourceMessage.MSG_013);
             for (int p = 1; p <= pulleys; p++)
             {
                 GarneLor.Load load = new GarneLor.Load();
@@ -543,6 +551,8 @@ namespace RIB_Belt
             foreach (DataGridViewRow row in grd.Rows)
                 foreach (DataGridViewCell cell in row.Cells)
                     cell.Style.BackColor = Color.Empty;
+            // Mono repaints no cell for a changed style: a mark would stay red on screen.
+            grd.Invalidate();
         }
 
         /// <summary>Shows Input in the input tab (after a design file is read).</summary>
@@ -596,7 +606,6 @@ namespace RIB_Belt
                 tabCtrl.SelectedIndex = 0;
                 return;
             }
-            _BeforeTab = idx;
             switch (idx)
             {
                 case 1:
@@ -614,6 +623,8 @@ namespace RIB_Belt
                         Picture.DrawCopy(pctAdjust, pctResult);
                     break;
             }
+            // Set after the switch: refilling the recommend grid must not count as the user's choice.
+            _BeforeTab = idx;
         }
 
         /// <summary>
@@ -1038,6 +1049,9 @@ namespace RIB_Belt
                 bool arm = Adjust.MoveType == (int)AdjustMove.OptionEnum.RotationMove;
                 optLinear.Checked = !arm;
                 optRotational.Checked = arm;
+                nudMovePulley.Maximum = Adjust.LayoutList.Count;
+                nudMovePulley.Value = Math.Max(1, arm ? Adjust.RotationalMove.No : Adjust.LinearMove.No);
+                SelectItem(cboArmRotation, Adjust.RotationalMove.Rotation);
                 txtDirection.Text = Adjust.LinearMove.FDirection.ToString();
                 txtArmX.Text = arm ? Adjust.RotationalMove.DX.ToString() : "";
                 txtArmY.Text = arm ? Adjust.RotationalMove.DY.ToString() : "";
@@ -1111,6 +1125,11 @@ namespace RIB_Belt
 
         #region "Layout design"
 
+        /// <summary>The layout design's pulleys as drawn last, then as btnLCAdjust_Click moved them.</summary>
+        private List<Layout> LCLayoutList = new List<Layout>();
+        /// <summary>The standard belts cboLCStdBelt lists.</summary>
+        private List<StdBeltNames> LCStdBeltList = new List<StdBeltNames>();
+
         /// <summary>
         /// Draws a free pulley layout (positions and diameters) and shows its belt length and
         /// spans; the cells are checked with IsLCNum.
@@ -1129,7 +1148,8 @@ namespace RIB_Belt
                     continue;
                 if (!IsLCNum(sx, 0)) { CellError(grdLCLayout, i, 1, ResourceMessage.MSG_012); return; }
                 if (!IsLCNum(sy, 0)) { CellError(grdLCLayout, i, 2, ResourceMessage.MSG_012); return; }
-                if (!IsLCNum(sd, 1) || Utils.ToDouble(sd) <= 0) { CellError(grdLCLayout, i, 3, ResourceMessage.MSG_013); return; }
+                if (!IsLCNum(sd, 0)) { CellError(grdLCLayout, i, 3, ResourceMessage.MSG_012); return; }
+                if (Utils.ToDouble(sd) <= 0) { CellError(grdLCLayout, i, 3, ResourceMessage.MSG_013); return; }
                 Layout l = new Layout();
                 l.No = list.Count + 1;
                 l.Xcoord = config.ToLength(Utils.ToDouble(sx));
@@ -1158,15 +1178,138 @@ namespace RIB_Belt
                 Message.MeaageShow(ref msg);
                 return;
             }
-            list = Calc.CopyLayout(list);
+            LCLayoutList = Calc.CopyLayout(list);
+            LCAdjust = new GarneLor.LCAdjust();
+            LCAdjust.CalcLength = length.Length;
+            nudLCMovePulley.Maximum = list.Count;
+            nudLCMovePulley.Value = list.Count;
+            // Every standard belt of the master; the longest not above the drawn length is chosen.
+            LCStdBeltList = new List<StdBeltNames>();
+            cboLCStdBelt.Items.Clear();
+            int pick = -1;
+            foreach (int specID in RibBelt.GetSpecs.Keys)
+            {
+                foreach (int formID in RibBelt[specID].Forms.Keys)
+                {
+                    foreach (StdBeltNames std in RibBelt.GetStdBeltNames(specID, formID.ToString()))
+                    {
+                        if (std.StdBeltLength <= length.Length && (pick < 0 || std.StdBeltLength > LCStdBeltList[pick].StdBeltLength))
+                            pick = LCStdBeltList.Count;
+                        LCStdBeltList.Add(std);
+                        cboLCStdBelt.Items.Add(std.StdBeltName);
+                    }
+                }
+            }
+            if (cboLCStdBelt.Items.Count > 0)
+                cboLCStdBelt.SelectedIndex = Math.Max(0, pick);
+            ShowLC();
+        }
+
+        /// <summary>
+        /// Moves a pulley of the layout design to the chosen standard belt's length, on a line
+        /// (Calc.LinearCal) or on an arm (Calc.RotationalCal) with an optional spring, as the layout
+        /// tab moves its own; the move is kept in LCAdjust, which SelectLCResults reads.
+        /// </summary>
+        private void btnLCAdjust_Click(object sender, EventArgs e)
+        {
+            if (LCLayoutList.Count < 2 || cboLCStdBelt.SelectedIndex < 0)
+                return;
+            int no = (int)nudLCMovePulley.Value;
+            bool arm = optLCRotational.Checked;
+            bool spring = arm && chkLCSpring.Checked;
+            double direction = 0, ax = 0, ay = 0, springLength = 0, springTension = 0;
+            if (!arm && !TextValue(txtLCDirection, ResourceNames1.Direction, 0, out direction))
+                return;
+            if (arm && (!TextValue(txtLCArmX, "X", 0, out ax) || !TextValue(txtLCArmY, "Y", 0, out ay)))
+                return;
+            if (spring && (!TextValue(txtLCSpringLength, ResourceNames1.SpringLength, 1, out springLength) || !TextValue(txtLCSpringTension, ResourceNames1.SpringTension, 1, out springTension)))
+                return;
+            Adjustments move = new Adjustments();
+            move.LayoutListW = new List<Layout>(LCLayoutList);
+            move.CalcLength = LCAdjust.CalcLength;
+            move.FTargetLength = LCStdBeltList[cboLCStdBelt.SelectedIndex].StdBeltLength;
+            GarneLor.LinearMove linear = new GarneLor.LinearMove();
+            GarneLor.RotationalMove rotational = new GarneLor.RotationalMove();
+            Layout moved;
+            if (!arm)
+            {
+                linear.No = no;
+                linear.Direction = direction;
+                linear.FNo = no;
+                linear.FDirection = direction;
+                move.LinearMove = linear;
+                moved = Calc.LinearCal(move, new RibBeltBean());
+            }
+            else
+            {
+                rotational.No = no;
+                rotational.FNo = no;
+                rotational.X = config.ToLength(ax);
+                rotational.Y = config.ToLength(ay);
+                rotational.DX = ax;
+                rotational.DY = ay;
+                move.RotationalMove = rotational;
+                rotational.Length = Calc.CalcArmLength(move, (float)LCLayoutList[no - 1].Xcoord, (float)LCLayoutList[no - 1].Ycoord);
+                rotational.DLength = config.FromLength(rotational.Length);
+                rotational.Rotation = ItemId(cboLCArmRotation);
+                rotational.FRotation = rotational.Rotation;
+                rotational.ArmView = 1;
+                move.RotationalMove = rotational;
+                moved = Calc.RotationalCal(move, new RibBeltBean());
+            }
+            if (moved.No == 0)
+            {
+                string msg = ResourceMessage.MSG_039;
+                Message.MeaageShow(ref msg);
+                return;
+            }
+            Layout target = LCLayoutList[no - 1];
+            target.Xcoord = moved.Xcoord;
+            target.Ycoord = moved.Ycoord;
+            LCLayoutList[no - 1] = target;
+            LCAdjust.CalcLength = Calc.CallCalcBelt(LCLayoutList, new RibBeltBean()).Length;
+            LCLayoutList = Calc.CopyLayout(LCLayoutList);
+            LCAdjust.MoveType = (int)(arm ? AdjustMove.OptionEnum.RotationMove : AdjustMove.OptionEnum.LinearMove);
+            LCAdjust.FMoveType = LCAdjust.MoveType;
+            LCAdjust.LinearMove = linear;
+            LCAdjust.RotationalMove = rotational;
+            GarneLor.SpringMove s = new GarneLor.SpringMove();
+            if (spring)
+            {
+                s.SpringChk = 1;
+                s.SpringView = 1;
+                s.Length = config.ToLength(springLength);
+                s.Tension = config.ToTension(springTension);
+                s.DLength = springLength;
+                s.DTension = springTension;
+                s.FDLength = springLength;
+                s.FDTension = springTension;
+            }
+            LCAdjust.SpringMove = s;
+            ShowLC();
+        }
+
+        /// <summary>
+        /// Draws the layout design with its arm, and shows its length, the pulleys and what
+        /// SelectLCResults sets: the tension choice as the result tab names it, the spring's
+        /// initial tension and the spring pulley.
+        /// </summary>
+        private void ShowLC()
+        {
             PictureBox pcb = pctLCAdjust;
             InputData data = default(InputData);
             data.Rotation = ItemId(cboRotation);
-            Picture.DrawPicture(ref pcb, data, list, default(GarneLor.RotationalMove));
+            Picture.DrawPicture(ref pcb, data, LCLayoutList, LCAdjust.RotationalMove);
             SelectLCResults();
-            string text = ResourceNames1.BeltLength + " " + config.FromLength(length.Length).ToString("0.00") + " " + config.Unit1;
-            foreach (Layout l in list)
-                text += "\r\n" + l.No + ": " + ResourceNames1.grdLayout_06 + " " + config.FromLength(l.SpanLen).ToString("0.00") + " " + config.Unit1 + ", " + ResourceNames1.grdLayout_05 + " " + l.ArcContact.ToString("0.0");
+            string text = ResourceNames1.BeltLength + " " + config.FromLength(LCAdjust.CalcLength).ToString("0.00") + " " + config.Unit1;
+            foreach (Layout l in LCLayoutList)
+                text += "\r\n" + l.No + ": " + ResourceNames1.grdLayout_01 + " " + config.FromLength(l.Xcoord).ToString("0.00") + ", " + ResourceNames1.grdLayout_02 + " " + config.FromLength(l.Ycoord).ToString("0.00") + ", " + ResourceNames1.grdLayout_06 + " " + config.FromLength(l.SpanLen).ToString("0.00") + " " + config.Unit1 + ", " + ResourceNames1.grdLayout_05 + " " + l.ArcContact.ToString("0.0");
+            RadioButton[] modes = { optLogicalTension, optwithoutSpring, optWithSpringClogicalTension, optWithSpringINitTension };
+            text += "\r\n" + modes[LCResult.SelectTension].Text;
+            if (LCResult.InitialTension > 0)
+                text += "\r\n" + lblInitTension.Text + " " + LCResult.DInitialTension.ToString("0.0") + " " + config.Unit3;
+            if (LCResult.SpringNo > 0)
+                text += "\r\n" + lblPullyNo.Text + " " + LCResult.SpringNo;
             txtLCResult.Text = text;
         }
 

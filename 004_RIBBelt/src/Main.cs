@@ -224,7 +224,7 @@ namespace RIB_Belt
 
             // An earlier choice is restored by its list index instead of re-sorting and picking
             // the first row.
-            if (Recommend.RecommendID > 0)
+            if (Recommend.RecommendID >= 0)
             {
                 SelectRecommend(Recommend.RecommendID);
                 return;

@@ -208,6 +208,35 @@ namespace RIB_Belt.Tests
         }
 
         [Fact]
+        public void RevisitingRecommendKeepsTheDesign()
+        {
+            WithWindow((m, messages) =>
+            {
+                Setup.TypeTwoPulleys(m);
+                m.btnCalculation.PerformClick();
+                // The first-listed candidate (list index 0) is the lower row; then the other one.
+                Assert.Equal(0, Convert.ToInt32(m.grdRecommend.Rows[1].Cells[7].Value));
+                foreach (int row in new[] { 1, 0 })
+                {
+                    m.grdRecommend.CurrentCell = m.grdRecommend.Rows[row].Cells[0];
+                    int id = Main.Recommend.RecommendID;
+                    m.btnGoToAdjust.PerformClick();
+                    int pick = Main.Adjust.StdBeltList.FindIndex(s => s.StdBeltLength > Main.Adjust.CalcLength);
+                    m.cboStdBelt.SelectedIndex = pick;
+                    m.btnAdjust.PerformClick();
+                    double length = Main.Adjust.CalcLength;
+                    m.tabCtrl.SelectedIndex = 1;
+                    Assert.Equal(id, Main.Recommend.RecommendID);
+                    m.tabCtrl.SelectedIndex = 2;
+                    Assert.Equal(length, Main.Adjust.CalcLength, 3);
+                    Assert.Equal(Main.Adjust.StdBeltList[pick].StdBeltName, m.lblAdjustInfo.Text);
+                    m.tabCtrl.SelectedIndex = 1;
+                }
+                Assert.Equal("", messages.All);
+            });
+        }
+
+        [Fact]
         public void LinearMoveReachesTheStandardLength()
         {
             WithWindow((m, messages) =>
@@ -396,10 +425,38 @@ namespace RIB_Belt.Tests
                 Assert.Same(m.pctLCAdjust.Image, Main.LCPicture.canvasb);
                 Assert.Equal("", messages.All);
 
-                m.grdLCLayout.Rows[1].Cells[1].Value = "1,000";
+                m.grdLCLayout.Rows[1].Cells[3].Value = "abc";
                 m.btnLCCalc.PerformClick();
                 Pump();
                 Assert.Contains("must be a number", messages.All);
+            });
+        }
+
+        [Fact]
+        public void LayoutDesignMovesAPulleyOnASpringArm()
+        {
+            WithWindow((m, messages) =>
+            {
+                m.tabCtrl.SelectedIndex = 5;
+                string[,] cells = { { "0", "0", "100" }, { "400", "0", "200" }, { "200", "-150", "60" } };
+                for (int r = 0; r < 3; r++)
+                    for (int c = 0; c < 3; c++)
+                        m.grdLCLayout.Rows[r].Cells[c + 1].Value = cells[r, c];
+                m.btnLCCalc.PerformClick();
+                m.cboLCStdBelt.SelectedItem = "PK1400";
+                m.optLCRotational.Checked = true;
+                m.txtLCArmX.Text = "200";
+                m.txtLCArmY.Text = "-250";
+                m.chkLCSpring.Checked = true;
+                m.txtLCSpringLength.Text = "50";
+                m.txtLCSpringTension.Text = "123.47";
+                m.btnLCAdjust.PerformClick();
+                Assert.Equal("", messages.All);
+                Assert.Equal(1400, Main.LCAdjust.CalcLength, 1);
+                Assert.Equal(3, Main.LCResult.SelectTension);
+                Assert.Equal(123.4, Main.LCResult.DInitialTension, 6);
+                Assert.Equal(3, Main.LCResult.SpringNo);
+                Assert.Contains(m.optWithSpringINitTension.Text, m.txtLCResult.Text);
             });
         }
 

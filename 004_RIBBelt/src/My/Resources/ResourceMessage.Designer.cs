@@ -178,7 +178,7 @@ namespace RIB_Belt.My.Resources
         }
 
         /// <summary>
-        ///   [Hand:Ok]The spring pulley $1 must carry no load.
+        ///   [Hand:Ok]$1: the pulley chosen carries a load. A spring pulley must carry none.
         /// </summary>
         internal static string MSG_058
         {
@@ -218,7 +218,7 @@ namespace RIB_Belt.My.Resources
         }
 
         /// <summary>
-        ///   The logical tension is below $1 $2 per rib.
+        ///   The logical tension is above $1 $2 per rib.
         /// </summary>
         internal static string MSG_089
         {
