@@ -224,11 +224,11 @@ namespace RIB_Belt.Tests
                     int pick = Main.Adjust.StdBeltList.FindIndex(s => s.StdBeltLength > Main.Adjust.CalcLength);
                     m.cboStdBelt.SelectedIndex = pick;
                     m.btnAdjust.PerformClick();
-                    double length = Main.Adjust.CalcLength;
+                    Adjust adjusted = Main.Adjust;
                     m.tabCtrl.SelectedIndex = 1;
                     Assert.Equal(id, Main.Recommend.RecommendID);
                     m.tabCtrl.SelectedIndex = 2;
-                    Assert.Equal(length, Main.Adjust.CalcLength, 3);
+                    Assert.Same(adjusted, Main.Adjust);
                     Assert.Equal(Main.Adjust.StdBeltList[pick].StdBeltName, m.lblAdjustInfo.Text);
                     m.tabCtrl.SelectedIndex = 1;
                 }
