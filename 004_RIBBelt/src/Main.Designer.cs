@@ -196,9 +196,11 @@ namespace RIB_Belt
             tabLayoutDesign.Controls.Add(pctLCAdjust);
             btnLCCalc = Btn(tabLayoutDesign, 10, 320, 150);
             btnLCCalc.Text = "Draw";
-            txtLCResult = new TextBox { Location = new Point(10, 388), Size = new Size(770, 158), Multiline = true, ReadOnly = true };
+            txtLCResult = new TextBox { Location = new Point(10, 356), Size = new Size(770, 190), Multiline = true, ReadOnly = true };
             tabLayoutDesign.Controls.Add(txtLCResult);
-            // the layout design's move, as on the layout tab (InitControls copies those captions)
+            // the layout design's move, as on the layout tab (InitControls copies those captions),
+            // above the result text
+            txtLCResult.Bounds = new Rectangle(10, 388, 770, 158);
             Lbl(tabLayoutDesign, 170, 326, 40).Text = My.Resources.ResourceNames1.grdRecommnd_0;
             cboLCStdBelt = Cbo(tabLayoutDesign, 210, 322, 170);
             Lbl(tabLayoutDesign, 390, 326, 50).Text = My.Resources.ResourceNames1.Pulley;
