@@ -812,7 +812,14 @@ namespace RIB_Belt
             double length, tension;
             if (!TextValue(txtSpringLength, ResourceNames1.SpringLength, 1, out length) || !TextValue(txtSpringTension, ResourceNames1.SpringTension, 1, out tension))
                 return false;
-            GarneLor.SpringMove s = Adjust.SpringMove;
+            Adjust.SpringMove = SpringOn(Adjust.SpringMove, length, tension);
+            CalcSpringForces();
+            return true;
+        }
+
+        /// <summary>The spring s switched on with the pivot length and tension typed in display units.</summary>
+        private static GarneLor.SpringMove SpringOn(GarneLor.SpringMove s, double length, double tension)
+        {
             s.SpringChk = 1;
             s.SpringView = 1;
             s.Length = config.ToLength(length);
@@ -821,9 +828,7 @@ namespace RIB_Belt
             s.DTension = tension;
             s.FDLength = length;
             s.FDTension = tension;
-            Adjust.SpringMove = s;
-            CalcSpringForces();
-            return true;
+            return s;
         }
 
         /// <summary>
@@ -1273,19 +1278,7 @@ namespace RIB_Belt
             LCAdjust.FMoveType = LCAdjust.MoveType;
             LCAdjust.LinearMove = linear;
             LCAdjust.RotationalMove = rotational;
-            GarneLor.SpringMove s = new GarneLor.SpringMove();
-            if (spring)
-            {
-                s.SpringChk = 1;
-                s.SpringView = 1;
-                s.Length = config.ToLength(springLength);
-                s.Tension = config.ToTension(springTension);
-                s.DLength = springLength;
-                s.DTension = springTension;
-                s.FDLength = springLength;
-                s.FDTension = springTension;
-            }
-            LCAdjust.SpringMove = s;
+            LCAdjust.SpringMove = spring ? SpringOn(new GarneLor.SpringMove(), springLength, springTension) : new GarneLor.SpringMove();
             ShowLC();
         }
 
