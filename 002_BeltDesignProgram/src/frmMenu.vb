@@ -406,6 +406,16 @@ Public Class frmMenu
             ' setting up here.
             optBeltDesignProgram_Click(optVBelt, New EventArgs())
 
+            ' Stored as the Start handler stores them: the settings are saved at exit even without Start.
+            My.Settings("UILanguage") = strUILanguage
+            My.Settings("UILength") = strUILength
+            My.Settings("UIForce") = strUIForce
+            My.Settings("UIArea") = strUIArea
+            My.Settings("UIStandard") = intUIStandard.ToString
+            My.Settings("UIBeltDesignProgram") = intBeltDesineProgram.ToString
+            My.Settings("PrintLanguage") = strPrintLanguage
+            My.Settings("PrintSize") = strPrintSize
+
         Else
 
             '    'OS言語

@@ -94,6 +94,23 @@ Public Class FrmMenuTests
         Assert.Equal("2", config.UILanguage)
         Assert.Equal("2", config.PrintLanguage)
         Assert.Equal("1", config.UIBeltDesinProgram)
+        ' Closed without Start, the settings are saved at exit; the next start restores the same defaults.
+        Settings.Default.Save()
+        Try
+            Settings.Default.Reload()
+            Using f As New frmMenu()
+                Run(f, "chkUserConfig")
+                Assert.True(f.optEnglish.Checked)
+                Assert.Equal("JIS", f.cboOther.SelectedItem)
+            End Using
+            Assert.Equal("2", config.PrintLanguage)
+            Assert.Equal("1", config.UIBeltDesinProgram)
+        Finally
+            ' Mono's settings provider writes it under a folder named after this test assembly.
+            For Each d In Directory.GetDirectories(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)).SelectMany(Function(c) Directory.GetDirectories(c, "BeltDesignProgram.Tests_*"))
+                File.Delete(Path.Combine(d, "user.config"))
+            Next
+        End Try
     End Sub
 
     <Fact>

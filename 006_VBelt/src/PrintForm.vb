@@ -22,6 +22,8 @@ Public Class PrintForm
             Dim PreparePrint As GarneLor.PreparePrint = Main.PreparePrint
             Dim Optimize As Picture = Main.Picture
 
+            ' Read before the culture switch below, in the culture that made Result.BeltSize.
+            Dim message2 As String = My.Resources.ResourceMessage.MSG_031
             Dim cryRpt As New ReportDocument
             Try
                 Select Case Main.PreparePrint.Language
@@ -131,7 +133,7 @@ Public Class PrintForm
                 printResultRow.lblBeltSpec = beltSpec.NameEn
             End If
             printResultRow.lblForm = recomend.FormName      'タイプ
-            If (Result.BeltSize = My.Resources.ResourceMessage.MSG_031) Then
+            If (Result.BeltSize = message2) Then
                 printResultRow.lblBeltSize = My.Resources.ResourceMessage.MSG_031
             Else
                 printResultRow.lblBeltSize = Result.BeltSize

@@ -81,6 +81,9 @@ Public Class frmPrint
         Main.PreparePrint.Customer = txtCustomer.Text
         Main.PreparePrint.Title = txtTitle.Text
         Main.PreparePrint.DocNumber = txtDocNumber.Text
+        ' Handed on to the menu, which saves them when the tool closes.
+        ClassLibrary.config.PrintLanguage = Main.PreparePrint.Language.ToString
+        ClassLibrary.config.PrintSize = Main.PreparePrint.PaperSize.ToString
         Return True
     End Function
 

@@ -43,6 +43,12 @@ Public Class DialogTests
             Try
                 System.IO.File.Delete(file)
                 m.SelectCandidate(0)
+                ' A candidate of no standard size, printed in Japanese from the English screen: the print
+                ' language's text, as the PDF writes it (\uXXXX).
+                Dim escaped = Function(text As String) String.Concat(text.Select(Function(ch) "\\u" & AscW(ch).ToString("X4")))
+                Environment.CurrentDirectory = Master.Dir
+                Assert.Equal(0, PrintForm.PdfOut(file, m))
+                Assert.Contains(escaped("標準サイズなし"), System.IO.File.ReadAllText(file))
                 m.txtDirection.Text = "180"
                 m.btnAdjust.PerformClick()
                 m.tabCtrl.SelectedIndex = ClsConst.TABIDX.RESULT
@@ -65,8 +71,8 @@ Public Class DialogTests
                 ' The tension table holds the moved drive's condition.
                 Dim tension As String = pdf.Substring(pdf.IndexOf("(Table PrintTension)"))
                 Assert.Contains("Row 1: 1 | 1 |", tension.Substring(0, tension.IndexOf("(Table ", 1)))
-                ' Printed in Japanese: ResourcePrint's Japanese load input text, as the PDF writes it (\uXXXX).
-                Assert.Contains(String.Concat("実負荷入力".Select(Function(ch) "\\u" & AscW(ch).ToString("X4"))), pdf)
+                ' Printed in Japanese: ResourcePrint's Japanese load input text.
+                Assert.Contains(escaped("実負荷入力"), pdf)
 
                 Environment.CurrentDirectory = Path.GetTempPath()
                 Dim p As New frmPrint()
