@@ -1048,7 +1048,13 @@ namespace RIB_Belt
                 Recommend.SaveLayout();
                 Adjust.crtStdBeltList(r);
                 if (Adjust.SpringChk == 1)
+                {
+                    // The arm's angle, which the spring line is drawn from, is not in the file: the arm
+                    // move is done again through the saved pulley (Calc.RotationalClic), which stays put.
+                    Layout l = Adjust.LayoutList[Math.Max(1, Adjust.RotationalMove.No) - 1];
+                    Calc.RotationalClic((float)l.Xcoord, (float)l.Ycoord, Adjust.RotationalMove, l);
                     CalcSpringForces();
+                }
                 _BeforeTab = 2;
                 SelectAdjust();
                 bool arm = Adjust.MoveType == (int)AdjustMove.OptionEnum.RotationMove;

@@ -556,6 +556,7 @@ namespace RIB_Belt.Tests
         {
             string file = Path.Combine(Path.GetTempPath(), "rib_design.xml");
             double x2, length, tension, arc;
+            float springX, springY;
             int id;
             string sf = "", calc = "", conds = "";
             WithWindow((m, messages) =>
@@ -565,6 +566,12 @@ namespace RIB_Belt.Tests
                 m.grdRecommend.CurrentCell = m.grdRecommend.Rows[1].Cells[0];
                 m.btnGoToAdjust.PerformClick();
                 m.cboStdBelt.SelectedIndex = Main.Adjust.StdBeltList.FindIndex(s => s.StdBeltLength > Main.Adjust.CalcLength);
+                m.optRotational.Checked = true;
+                m.txtArmX.Text = "400";
+                m.txtArmY.Text = "-100";
+                m.chkSpring.Checked = true;
+                m.txtSpringLength.Text = "50";
+                m.txtSpringTension.Text = "100";
                 m.btnAdjust.PerformClick();
                 m.btnGoToDetails.PerformClick();
                 m.optwithoutSpring.Checked = true;
@@ -579,6 +586,8 @@ namespace RIB_Belt.Tests
             id = Main.Recommend.RecommendID;
             x2 = Main.Adjust.LayoutList[1].Xcoord;
             arc = Main.Adjust.LayoutList[1].ArcContact;
+            springX = Main.Adjust.SpringMove.Springx;
+            springY = Main.Adjust.SpringMove.Springy;
             length = Main.Adjust.CalcLength;
             tension = Main.Result.DInitialTension;
             WithWindow((m, messages) =>
@@ -588,7 +597,10 @@ namespace RIB_Belt.Tests
                 Assert.Equal(id, Main.Recommend.RecommendID);
                 Assert.Equal(x2, Main.Adjust.LayoutList[1].Xcoord, 3);
                 Assert.Equal(arc, Main.Adjust.LayoutList[1].ArcContact, 2);
-                Assert.Equal("0", m.txtDirection.Text);
+                Assert.Equal("-100", m.txtArmY.Text);
+                // The spring line is drawn from the arm as moved, not from the arm's start.
+                Assert.Equal(springX, Main.Adjust.SpringMove.Springx, 1.0);
+                Assert.Equal(springY, Main.Adjust.SpringMove.Springy, 1.0);
                 Assert.Equal(length, Main.Recommend.GetRecommend().CalcLength, 2);
                 Assert.True(m.optwithoutSpring.Checked);
                 Assert.Equal(tension.ToString("0.0"), m.txtInitTension.Text);
