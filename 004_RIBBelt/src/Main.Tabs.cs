@@ -700,14 +700,14 @@ namespace RIB_Belt
         }
 
         /// <summary>
-        /// The longest standard length not above length (the shortest when all are above).
+        /// The longest standard length not above length within 0.005 (the shortest when all are above).
         /// </summary>
         private double NearestStdLength(double length)
         {
             double best = 0;
             foreach (StdBeltNames s in Adjust.StdBeltList)
             {
-                if (best == 0 || s.StdBeltLength <= length)
+                if (best == 0 || s.StdBeltLength < length + 0.005)
                     best = s.StdBeltLength;
             }
             return best;
