@@ -703,14 +703,14 @@ namespace RIB_Belt
         }
 
         /// <summary>
-        /// The longest standard length not above length (the shortest when all are above).
+        /// The longest standard length not above length within 0.005 (the shortest when all are above).
         /// </summary>
         private double NearestStdLength(double length)
         {
             double best = 0;
             foreach (StdBeltNames s in Adjust.StdBeltList)
             {
-                if (best == 0 || s.StdBeltLength <= length)
+                if (best == 0 || s.StdBeltLength < length + 0.005)
                     best = s.StdBeltLength;
             }
             return best;
@@ -1051,7 +1051,13 @@ namespace RIB_Belt
                 Recommend.SaveLayout();
                 Adjust.crtStdBeltList(r);
                 if (Adjust.SpringChk == 1)
+                {
+                    // The arm's angle, which the spring line is drawn from, is not in the file: the arm
+                    // move is done again through the saved pulley (Calc.RotationalClic), which stays put.
+                    Layout l = Adjust.LayoutList[Math.Max(1, Adjust.RotationalMove.No) - 1];
+                    Calc.RotationalClic((float)l.Xcoord, (float)l.Ycoord, Adjust.RotationalMove, l);
                     CalcSpringForces();
+                }
                 _BeforeTab = 2;
                 SelectAdjust();
                 bool arm = Adjust.MoveType == (int)AdjustMove.OptionEnum.RotationMove;
