@@ -1092,6 +1092,9 @@ namespace GarneLor
             r = Recommend.GetRecommend(Recommend.RecommendID);
             r.LayoutList = new List<Layout>(Adjust.LayoutList);
             Adjust.BeltRecommend = r;
+            // The result takes the width recommended for the moved layout, as SelectAdjust does.
+            Result.Width = r.RecommendWidthRslt;
+            Result.FWidth = r.RecommendWidthRslt;
             ShowRecommend();
             PictureBox pcb = pctAdjust;
             Picture.DrawPicture(ref pcb, Input.InputData, Adjust.LayoutList, Adjust.RotationalMove);

@@ -269,6 +269,9 @@ namespace GarneLor.Tests
             Assert.True(after > before);
             Assert.Equal(after, Main.Result.CondList[0].ResultList[0].NeedWidth);
             Assert.Equal(config.FromLength(r.CalcWidthRslt).ToString("0.00"), main.grdRecommend.Rows[0].Cells[4].Value);
+            // the result (its tensions, belt size and the saved file) takes the wider belt
+            Assert.True(r.RecommendWidthRslt > r.RecommendWidth);
+            Assert.Equal(r.RecommendWidthRslt, Main.Result.FWidth);
         }
 
         [Fact]
