@@ -1004,6 +1004,16 @@ namespace GarneLor
             {
                 return false;
             }
+            if (length > Adjust.RotationalMove.FDLength)
+            {
+                // The pivot lies on the arm, from 0 to its length (as the design file's reader checks).
+                string msg = ResourceMessage.MSG_012;
+                string item = toolTip.GetToolTip(txtSpringLength);
+                txtSpringLength.BackColor = Color.Red;
+                Message.MeaageShow(ref msg, ref item);
+                txtSpringLength.Focus();
+                return false;
+            }
             SpringMove s = Adjust.SpringMove;
             s.SpringChk = 1;
             s.SpringView = 1;

@@ -246,6 +246,25 @@ namespace GarneLor.Tests
         }
 
         [Fact]
+        public void SpringPivotBeyondTheArmIsRefused()
+        {
+            CalculateAndSelect();
+            main.cboStdBelt.SelectedIndex = 2;
+            main.optRotational.Checked = true;
+            main.txtArmX.Text = "200";
+            main.txtArmY.Text = "-60";   // an arm of 60 mm
+            main.chkSpring.Checked = true;
+            main.txtSpringLength.Text = "61";
+            main.txtSpringTension.Text = "50";
+            using (var box = new MessageCatcher())
+            {
+                Run("btnAdjust_Click");
+                Assert.Contains("Spring point on the arm (mm) has an invalid value", box.All);
+            }
+            Assert.Equal(System.Drawing.Color.Red, main.txtSpringLength.BackColor);
+        }
+
+        [Fact]
         public void NeededWidthsFollowAMovedPulley()
         {
             TypeDrive();

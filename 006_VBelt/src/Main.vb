@@ -875,6 +875,12 @@ Public Class Main
         If Not TextValue(txtSpringLength, chkSpring.Text, 1, length) OrElse Not TextValue(txtSpringTension, chkSpring.Text, 1, tension) Then
             Return False
         End If
+        If length > Adjust.RotationalMove.DLength Then
+            ' The pivot lies on the arm, from 0 to its length (as the design file's reader checks).
+            txtSpringLength.BackColor = Color.Red
+            MeaageShow(ResourceMessage.MSG_015, chkSpring.Text)
+            Return False
+        End If
         RecalcLength()
         Dim s As GarneLor.SpringMove = Adjust.SpringMove
         s.SpringChk = 1
