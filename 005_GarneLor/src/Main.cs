@@ -1004,6 +1004,16 @@ namespace GarneLor
             {
                 return false;
             }
+            if (length > Adjust.RotationalMove.FDLength)
+            {
+                // The pivot lies on the arm, from 0 to its length (as the design file's reader checks).
+                string msg = ResourceMessage.MSG_012;
+                string item = toolTip.GetToolTip(txtSpringLength);
+                txtSpringLength.BackColor = Color.Red;
+                Message.MeaageShow(ref msg, ref item);
+                txtSpringLength.Focus();
+                return false;
+            }
             SpringMove s = Adjust.SpringMove;
             s.SpringChk = 1;
             s.SpringView = 1;
@@ -1092,6 +1102,9 @@ namespace GarneLor
             r = Recommend.GetRecommend(Recommend.RecommendID);
             r.LayoutList = new List<Layout>(Adjust.LayoutList);
             Adjust.BeltRecommend = r;
+            // The result takes the width recommended for the moved layout, as SelectAdjust does.
+            Result.Width = r.RecommendWidthRslt;
+            Result.FWidth = r.RecommendWidthRslt;
             ShowRecommend();
             PictureBox pcb = pctAdjust;
             Picture.DrawPicture(ref pcb, Input.InputData, Adjust.LayoutList, Adjust.RotationalMove);
