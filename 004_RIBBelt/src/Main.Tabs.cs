@@ -100,10 +100,7 @@ namespace RIB_Belt
             Result = new Result();
             Picture = new Picture();
             ServiceFactor = new ServiceFactor();
-            PreparePrint = new GarneLor.PreparePrint();
-            // Print settings start from the menu's print language and paper size, as the V-belt window's do.
-            if (config.PrintLanguage == "1" || config.PrintLanguage == "2") PreparePrint.Language = Utils.ToInt(config.PrintLanguage);
-            if (config.PrintSize == "1" || config.PrintSize == "2") PreparePrint.PaperSize = Utils.ToInt(config.PrintSize);
+            PreparePrint = GarneLor.PreparePrint.FromMenu();
             FileIO = new FileIO();
             GarneLor.BeltClassList noBelts = null;
             LCInput = new GarneLor.LCInput(ref noBelts);

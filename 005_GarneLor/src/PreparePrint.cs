@@ -31,6 +31,20 @@ namespace GarneLor
             this.DocNumber = string.Empty;
         }
 
+        /// <summary>
+        /// Print settings that start from the menu's print language and paper size; codes other than
+        /// "1" and "2" keep the defaults.
+        /// </summary>
+        public static PreparePrint FromMenu()
+        {
+            PreparePrint p = new PreparePrint();
+            if (ClassLibrary.config.PrintLanguage == "1" || ClassLibrary.config.PrintLanguage == "2")
+                p.Language = ClassLibrary.Utils.ToInt(ClassLibrary.config.PrintLanguage);
+            if (ClassLibrary.config.PrintSize == "1" || ClassLibrary.config.PrintSize == "2")
+                p.PaperSize = ClassLibrary.Utils.ToInt(ClassLibrary.config.PrintSize);
+            return p;
+        }
+
 
         public int PaperSize
         {

@@ -91,7 +91,7 @@ Public Class Main
         ServiceFactor = New V_Belt.ServiceFactor()
         Picture = New Picture()
         FileIO = New FileIO()
-        PreparePrint = NewPreparePrint()
+        PreparePrint = GarneLor.PreparePrint.FromMenu()
         LCInput = New LCInput()
         LCCalc = New LCCalc()
         LCCalc.VBelt = VBelt
@@ -100,20 +100,8 @@ Public Class Main
         LCAdjust = New LCAdjust()
         LCResult = New LCResult()
         LCPicture = New LCPicture()
-        LCPreparePrint = NewPreparePrint()
+        LCPreparePrint = GarneLor.PreparePrint.FromMenu()
         Return True
-    End Function
-
-    ''' <summary>Print settings start from the menu's print language and paper size.</summary>
-    Private Shared Function NewPreparePrint() As GarneLor.PreparePrint
-        Dim p As New GarneLor.PreparePrint()
-        If config.PrintLanguage = "1" OrElse config.PrintLanguage = "2" Then
-            p.Language = CInt(config.PrintLanguage)
-        End If
-        If config.PrintSize = "1" OrElse config.PrintSize = "2" Then
-            p.PaperSize = CInt(config.PrintSize)
-        End If
-        Return p
     End Function
 
     Private Sub InitControls()
