@@ -36,6 +36,7 @@ namespace RIB_Belt
             checked
             {
                 int result;
+                ReportDocument reportDocument = null;
                 try
                 {
                     RibBelt aRibBelt = Main.RibBelt;
@@ -48,7 +49,7 @@ namespace RIB_Belt
                     PreparePrint aPreparePrint = Main.PreparePrint;
                     Picture aPicture = Main.Picture;
 
-                    ReportDocument reportDocument = new ReportDocument();
+                    reportDocument = new ReportDocument();
                     string beltSizeMessage = ResourceMessage.MSG_031;
                     // Language 1 selects Japanese and 2 selects English. Any other value loads no
                     // template, and reportDocument stays empty until SetDataSource and Export run
@@ -624,6 +625,11 @@ namespace RIB_Belt
                 finally
                 {
                     config.ReSetChangeUICulture();
+                    if (reportDocument != null)
+                    {
+                        reportDocument.Close();
+                        reportDocument.Dispose();
+                    }
                 }
                 return result;
             }

@@ -27,6 +27,12 @@ namespace CrystalDecisions.CrystalReports.Engine
 
         public void SetDataSource(object dataSource) => DataSource = dataSource;
 
+        public void Close()
+        {
+            FileName = null;
+            DataSource = null;
+        }
+
         public void Export()
         {
             var o = ExportOptions;
