@@ -555,7 +555,7 @@ namespace RIB_Belt
 						wBeltRecommend.BeltLength = Convert.ToDouble(ClassLibrary.Utils.Round((decimal)wBeltLength.Length, 2, System.MidpointRounding.AwayFromZero));
 
 						//格納リストに更新したベルト長を戻す
-						_BeltRecommendList[j] = wBeltRecommend;
+						Recommend.BeltRecommendList[j] = wBeltRecommend;
 
 						//行番号の一致
 						if (wBeltRecommend.SpecID == RecommendRead.SpecID & wBeltRecommend.FormID == RecommendRead.FormID) {
