@@ -108,7 +108,7 @@ namespace GarneLor
             XmlElement xe;
             int iSpec_ID;
             XmlNode xn;
-            var xSpecs0 = xBS.SelectNodes("TimingBelt/Specs/Spec");
+            XmlNodeList xSpecs0;
             string cFn;
             int iProfile_ID;
             string sProfile_Name;
@@ -149,6 +149,7 @@ namespace GarneLor
                 }
 
                 xBS.Load(cFn);
+                xSpecs0 = xBS.SelectNodes("TimingBelt/Specs/Spec");
                 cK = 0;
                 cP = 0;
                 iType = 0;
