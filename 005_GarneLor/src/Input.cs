@@ -356,12 +356,12 @@ namespace GarneLor
         }
 
         /// <summary>
-        /// Cond must be strictly below the count, so the last condition always yields 0 here; a
-        /// missing entry also returns 0.
+        /// Cond is 1-based like the other drive accessors; a condition outside the list or a
+        /// missing entry returns 0.
         /// </summary>
         public virtual double GetTransPower(int Cond, int No)
         {
-            if (Cond < _DriveList.Count)
+            if (Cond >= 1 && Cond <= _DriveList.Count)
             {
                 if ((No - 1) < _DriveList[Cond - 1].TransPowerList.Count)
                 {
