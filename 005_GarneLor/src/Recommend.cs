@@ -302,7 +302,7 @@ namespace GarneLor
 				
 			} else {
 				
-				Belt = (TimingBelt)Main.BeltList.GetBelt(Main.Input.SpecID);
+				Belt = (TimingBelt)Main.BeltList.GetBelt(Input.SpecID);
 				
 				if (Belt.SpecID == Main.SuperTrque.SpecID) {
 					bFlag = false;
