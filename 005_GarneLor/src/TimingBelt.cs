@@ -2462,7 +2462,7 @@ namespace GarneLor
                                 _checks = query.ToList();
                                 // An Empty value of 0 means no speed limit for that tooth count.
                                 // Otherwise reaching the listed speed rejects the belt.
-                                if (_checks[0].Empty != 0 && _checks[0].Empty <= dblRpmp)
+                                if (_checks.Count > 0 && _checks[0].Empty != 0 && _checks[0].Empty <= dblRpmp)
                                 {
                                     Recommend.RecommendWidth = 0;
                                     if (Input.ProfileID != 0)
