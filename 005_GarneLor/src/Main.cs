@@ -387,20 +387,15 @@ namespace GarneLor
 
         private static void SetRows(DataGridView grd, int count)
         {
-            // UserDataGridView never enters its last row (a new-row line): a hidden row closes the grid.
-            while (grd.Rows.Count < count + 1)
+            while (grd.Rows.Count < count)
             {
                 int i = grd.Rows.Add();
                 grd.Rows[i].Cells[0].Value = (i + 1).ToString();
                 grd.Rows[i].Cells[3].Value = ResourceNames1.grdLayout_8;
             }
-            while (grd.Rows.Count > count + 1)
+            while (grd.Rows.Count > count)
             {
                 grd.Rows.RemoveAt(grd.Rows.Count - 1);
-            }
-            foreach (DataGridViewRow r in grd.Rows)
-            {
-                r.Visible = r.Index < count;
             }
         }
 
@@ -564,7 +559,7 @@ namespace GarneLor
         /// <summary>Reads the layout grid into AddLayout: X, Y, inside/outside and teeth or diameter.</summary>
         private bool ReadLayouts(DataGridView grd, Input input, bool diameter)
         {
-            for (int i = 0; i < grd.Rows.Count - 1; i++)
+            for (int i = 0; i < grd.Rows.Count; i++)
             {
                 double x, y, v;
                 if (!CellValue(grd, i, 1, 0, out x) || !CellValue(grd, i, 2, 0, out y)

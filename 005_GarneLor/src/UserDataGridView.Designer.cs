@@ -101,8 +101,13 @@ namespace GarneLor
         //return, tap 키에 대한 이펙트 재정의.
         public bool ProcessRightKey(Keys keyData, bool flag = false)
         {
+            if (this.CurrentCell == null)
+            {
+                return false;
+            }
             int col = this.CurrentCell.ColumnIndex;
             int row = this.CurrentCell.RowIndex;
+            int rowEnd = this.NewRowIndex >= 0 ? this.RowCount - 1 : this.RowCount;
 
             if (((keyData & Keys.KeyCode) == Keys.Return) | ((((keyData & Keys.KeyCode) == Keys.Tab) && (!flag)) ? 1 : 0) != 0)
             {
@@ -111,7 +116,7 @@ namespace GarneLor
                 {
                     //마지막 행과 열에 커서를 위치시키고 return / tap 키 입력시 스킵해버리는 로직이 존재.
                     if (this.CurrentCell.ColumnIndex == this.ColumnCount - 1 &
-                        this.CurrentCell.RowIndex + 1 == this.RowCount - 1)
+                        this.CurrentCell.RowIndex + 1 == rowEnd)
                     {
                         return true;
                     }
@@ -120,12 +125,12 @@ namespace GarneLor
                     if (CurrentCell.ColumnIndex == ColumnCount - 1)
                     {
 
-                        if (CurrentCell.RowIndex + 1 < RowCount - 1)
+                        if (CurrentCell.RowIndex + 1 < rowEnd)
                         {
                             CurrentCell = Rows[CurrentCell.RowIndex + 1].Cells[0];
                             break;
                         }
-                        else if (CurrentCell.RowIndex + 1 == RowCount - 1)
+                        else if (CurrentCell.RowIndex + 1 == rowEnd)
                         {
                             CurrentCell = Rows[row].Cells[col];
                             return true;
@@ -140,12 +145,12 @@ namespace GarneLor
                             return true;
                         }
 
-                        if (this.CurrentCell.ColumnIndex == this.ColumnCount - 1 & this.CurrentCell.RowIndex + 1 < this.RowCount - 1)
+                        if (this.CurrentCell.ColumnIndex == this.ColumnCount - 1 & this.CurrentCell.RowIndex + 1 < rowEnd)
                         {
                             this.CurrentCell = this.Rows[this.CurrentCell.RowIndex + 1].Cells[0];
                             break;
                         }
-                        else if (CurrentCell.ColumnIndex == ColumnCount - 1 & this.CurrentCell.RowIndex + 1 == RowCount - 1)
+                        else if (CurrentCell.ColumnIndex == ColumnCount - 1 & this.CurrentCell.RowIndex + 1 == rowEnd)
                         {
                             CurrentCell = Rows[row].Cells[col];
                             return true;
