@@ -110,6 +110,10 @@ namespace GarneLor
         public bool ProcessEnterKey(Keys keyData, bool flag = false)
         {
 
+            if (this.CurrentCell == null)
+            {
+                return false;
+            }
             int col = this.CurrentCell.ColumnIndex;
             bool readOnly;
 
@@ -120,13 +124,13 @@ namespace GarneLor
 
                 while (true)
                 {
-                    if (this.CurrentCell.ColumnIndex == this.ColumnCount - 1 & this.CurrentCell.RowIndex + 1 == this.RowCount - 1)
+                    if (this.CurrentCell.ColumnIndex == this.ColumnCount - 1 & this.CurrentCell.RowIndex + 1 == this.RowCount - (this.NewRowIndex >= 0 ? 1 : 0))
                     {
                         return true;
                     }
 
 
-                    if (this.CurrentCell.RowIndex + 1 == this.RowCount - 1)
+                    if (this.CurrentCell.RowIndex + 1 == this.RowCount - (this.NewRowIndex >= 0 ? 1 : 0))
                     {
                         if (CurrentCell.ColumnIndex < ColumnCount - 1)
                         {
