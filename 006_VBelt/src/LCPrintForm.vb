@@ -14,9 +14,9 @@ Public Class LCPrintForm
                                   ByRef preparePrint As PreparePrint,
                                   ByRef picture As LCPicture) As Integer
 
+        Dim RptDocument As New CrystalDecisions.CrystalReports.Engine.ReportDocument
         Try
 
-            Dim RptDocument As New CrystalDecisions.CrystalReports.Engine.ReportDocument
             Dim dsLC As VBeltPrint
             Dim drConfig As VBeltPrint.ConfigRow
             Dim Fdrp As VBeltPrint.PrintFootRow
@@ -284,6 +284,8 @@ Public Class LCPrintForm
         Finally
             ' This also runs after the early returns of -9 and -1.
             ReSetChangeUICulture()
+            RptDocument.Close()
+            RptDocument.Dispose()
         End Try
     End Function
 End Class

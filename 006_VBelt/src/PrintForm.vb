@@ -10,6 +10,7 @@ Public Class PrintForm
     ''' </summary>
     Public Shared Function PdfOut(ByVal FileName As String, ByVal Main As Main) As Integer
 
+        Dim cryRpt As New ReportDocument
         Try
 
             Dim VBelt As VBelt = Main.VBelt
@@ -24,7 +25,6 @@ Public Class PrintForm
 
             ' Read before the culture switch below, in the culture that made Result.BeltSize.
             Dim message2 As String = My.Resources.ResourceMessage.MSG_031
-            Dim cryRpt As New ReportDocument
             Try
                 Select Case Main.PreparePrint.Language
                     Case "1"
@@ -550,6 +550,8 @@ Public Class PrintForm
         Finally
             ' This resets the UI culture on every exit path, including returns and exceptions.
             Call config.ReSetChangeUICulture()
+            cryRpt.Close()
+            cryRpt.Dispose()
         End Try
     End Function
 
