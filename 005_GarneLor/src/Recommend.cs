@@ -449,7 +449,7 @@ namespace GarneLor
 							
 							//ベルト長さ、ベルト歯数を再計算する
 							{
-								BeltRecommendRepair = this._BeltRecommendList[j];
+								BeltRecommendRepair = Recommend._BeltRecommendList[j];
 								Layouts = BeltRecommendRepair.LayoutList;
 								// Length and tooth count are recalculated from the copied
 								// coordinates, because the new calculation's values no longer
@@ -460,7 +460,7 @@ namespace GarneLor
 								BeltRecommendRepair.CalcTeeth = CalcTeeth;
 								
 								BeltRecommendRepair.BeltLength = BeltLength;
-								this._BeltRecommendList[j] = BeltRecommendRepair;
+								Recommend._BeltRecommendList[j] = BeltRecommendRepair;
 							}
 							
 							//得られた結果を保持する

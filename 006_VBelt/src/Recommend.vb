@@ -650,7 +650,7 @@ Continue1:
                     ' (1234.565 becomes 1234.57), while CalcLength keeps the full value.
                     Selected.BeltLength = Convert.ToDouble(Utils.Round(CDec(wBeltLength.Length), 2, MidpointRounding.AwayFromZero))
                     'ベルト候補一覧に再セット
-                    Me._BeltRecommendList(jdx) = Selected
+                    Recommend.BeltRecommendList(jdx) = Selected
                     ' Only the saved candidate matching the saved selection's SpecID and
                     ' FormID becomes the selected row and passes on its ReCalc flag.
                     If Readed.SpecID = RecommendRead.SpecID And Readed.FormID = RecommendRead.FormID Then
