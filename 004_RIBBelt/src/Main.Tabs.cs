@@ -12,7 +12,7 @@ namespace RIB_Belt
     /// <summary>
     /// The ribbed-belt tool's window: opening with the master data, the input tab and its
     /// calculation, the tab changes, the layout tab, the layout design tab and return / exit. The
-    /// recommend and result tabs are in Main.cs, Main.2.cs and Main.3.cs.
+    /// recommend and result tabs are in Main.cs, Main.ResultDisplay.cs and Main.ResultCommands.cs.
     /// </summary>
     public partial class Main
     {
@@ -938,7 +938,7 @@ namespace RIB_Belt
         {
             if (Result.SelectTension != (int)SelectTension.Without && Result.SelectTension != (int)SelectTension.SpringTypeWithFreeTension)
                 return true;
-            // Compared and shown in display units: Main.3.cs hands mode 3's need already converted.
+            // Compared and shown in display units: Main.ResultCommands.cs hands mode 3's need already converted.
             double needShown = Result.SelectTension == (int)SelectTension.Without ? config.FromTension(needTension) : needTension;
             if (config.FromTension(initTension) >= needShown)
                 return true;

@@ -340,7 +340,7 @@ namespace RIB_Belt.Tests
             return typeof(Main).GetMethod(name, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
         }
 
-        /// <summary>The result tab's calculation grid (a private property of Main.3.cs).</summary>
+        /// <summary>The result tab's calculation grid (a private property of Main.ResultCommands.cs).</summary>
         private static DataGridView CalcGrid(Main m)
         {
             return (DataGridView)typeof(Main).GetProperty("grdCalcResult", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(m);
