@@ -127,7 +127,7 @@ namespace RIB_Belt
                     printUnitRow.UnitForce = config.Unit3;
                     // Per-unit force label. For example, a force unit of "N" gives "N" followed by
                     // the PerOne suffix.
-                    printUnitRow.UnitForcePerOne = config.Unit3 + (string)ResourceNames1.PerOne;
+                    printUnitRow.UnitForcePerOne = config.Unit3 + ResourceNames1.PerOne;
                     printUnitRow.UnitPower = config.Unit2;
                     printUnitRow.UnitVelocity = config.Unit4;
                     printUnitRow.UnitHz = "Hz";
@@ -159,7 +159,7 @@ namespace RIB_Belt
                         printResultRow.lblBeltSize = aResult.BeltSize;
                     }
                     // At least 3 ribs are always printed. A SelMaxNum of 1 or 2 is shown as 3, and
-                    // the same floor is used for num9 further down.
+                    // the same floor is used for ribNumber further down.
                     if (recommend.SelMaxNum < 3)
                     {
                         printResultRow.lblRibNumber = Conversions.ToString(3);
@@ -211,10 +211,7 @@ namespace RIB_Belt
 
 
                     List<Layout> layoutList = recommend.LayoutList;
-                    int num2 = 0;
-                    // An empty layout list gives num3 = -1, so the loop body never runs.
-                    int num3 = checked(layoutList.Count - 1);
-                    for (int j = num2; j <= num3; j = checked(j + 1))
+                    for (int j = 0; j <= layoutList.Count - 1; j++)
                     {
                         Layout item = layoutList[j];
                         var printLayoutRow2 = (RIBBeltPrint.PrintLayoutRow)PrintDataSet.PrintLayout.NewRow();
@@ -233,56 +230,56 @@ namespace RIB_Belt
                     var printSelectRow = (RIBBeltPrint.PrintSelectRow)PrintDataSet.PrintSelect.NewRow();
                     // The initial tension is printed with one decimal place and the per-unit
                     // label, taking the unit from the row built above.
-                    string text = aResult.FDInitialTension.ToString("0.0") + (string)printUnitRow.UnitForcePerOne;
-                    string text2 = (string)ResourcePrint.SpringNo + Convert.ToString(aResult.SpringNo);
+                    string initialTensionText = aResult.FDInitialTension.ToString("0.0") + printUnitRow.UnitForcePerOne;
+                    string springNoText = ResourcePrint.SpringNo + Convert.ToString(aResult.SpringNo);
                     switch (aResult.FSelectTension)
                     {
                         case (int)SelectTension.Auto:
-                            printSelectRow.SelectTension = (string)ResourcePrint.Calculated;
+                            printSelectRow.SelectTension = ResourcePrint.Calculated;
                             break;
                         case (int)SelectTension.SetDefectionLoad:
-                            printSelectRow.SelectTension = (string)ResourcePrint.WithoutSpring + text;
+                            printSelectRow.SelectTension = ResourcePrint.WithoutSpring + initialTensionText;
                             break;
                         case (int)SelectTension.SetDefection:
-                            printSelectRow.SelectTension = (string)ResourcePrint.CalculatedWith + text2;
+                            printSelectRow.SelectTension = ResourcePrint.CalculatedWith + springNoText;
                             break;
                         case (int)SelectTension.SetDeflectionAndDeflectionLoad:
-                            printSelectRow.SelectTension = (string)ResourcePrint.InitialWith + text + text2;
+                            printSelectRow.SelectTension = ResourcePrint.InitialWith + initialTensionText + springNoText;
                             break;
                     }
                     // The terminator is appended even when FSelectTension matches no case. In that
                     // case SelectTension holds only the terminator text.
-                    printSelectRow.SelectTension += (string)ResourcePrint.Terminate;
+                    printSelectRow.SelectTension += ResourcePrint.Terminate;
                     if (aInput.InputMode == 1.0)
                     {
-                        printSelectRow.LoadInputMethod = (string)ResourcePrint.LoadInputMethod1;
+                        printSelectRow.LoadInputMethod = ResourcePrint.LoadInputMethod1;
                     }
                     else
                     {
-                        printSelectRow.LoadInputMethod = (string)ResourcePrint.LoadInputMethod2;
+                        printSelectRow.LoadInputMethod = ResourcePrint.LoadInputMethod2;
                     }
                     PrintDataSet.PrintSelect.Rows.Add(printSelectRow);
                     List<Conds> condList = recommend.CondList;
 
-                    foreach (Conds item2 in condList)
+                    foreach (Conds driveCond in condList)
                     {
                         var printDriveRow = (RIBBeltPrint.PrintDriveRow)PrintDataSet.PrintDrive.NewRow();
 
-                        printDriveRow.Cond = item2.Cond;
-                        var num4 = config.FromVelocity(item2.Velocity);
+                        printDriveRow.Cond = driveCond.Cond;
+                        var velocity = config.FromVelocity(driveCond.Velocity);
                         // UILength "1" shows the velocity with two decimal places. Other units
                         // round it to a whole number.
                         if (Operators.CompareString(config.UILength, "1", false) == 0)
                         {
-                            printDriveRow.Velocity = Utils.Round(new decimal(num4), 2, MidpointRounding.AwayFromZero).ToString("0.00");
+                            printDriveRow.Velocity = Utils.Round(new decimal(velocity), 2, MidpointRounding.AwayFromZero).ToString("0.00");
                         }
                         else
                         {
-                            printDriveRow.Velocity = Utils.Round(new decimal(num4), 0, MidpointRounding.AwayFromZero).ToString("0");
+                            printDriveRow.Velocity = Utils.Round(new decimal(velocity), 0, MidpointRounding.AwayFromZero).ToString("0");
                         }
-                        printDriveRow.CentTension = config.FromTension(item2.CentTension);
+                        printDriveRow.CentTension = config.FromTension(driveCond.CentTension);
                         PrintDataSet.PrintDrive.Rows.Add(printDriveRow);
-                        Dictionary<int, Results> resultList = item2.ResultList;
+                        Dictionary<int, Results> resultList = driveCond.ResultList;
 
                         // InputMode 0 lists power for every pulley. Any other mode lists power
                         // only for pulley 1 and also hides the factors of pulleys whose load check
@@ -290,19 +287,19 @@ namespace RIB_Belt
                         if (aInput.InputMode == 0.0)
                         {
                             
-                            foreach (int num5 in resultList.Keys)
+                            foreach (int pulleyNo in resultList.Keys)
                             {
-                                Results results = resultList[num5];
+                                Results results = resultList[pulleyNo];
                                 var printResultListRow = (RIBBeltPrint.PrintResultListRow)PrintDataSet.PrintResultList.NewRow();
-                                printResultListRow.Cond = item2.Cond;
-                                printResultListRow.No = num5;
+                                printResultListRow.Cond = driveCond.Cond;
+                                printResultListRow.No = pulleyNo;
                                 printResultListRow.Rpm = results.Rpm;
                                 printResultListRow.TransPower = config.FromPower(results.TransPower, results.Rpm);
                                 printResultListRow.DesignPower = config.FromPower(results.DesignPower, results.Rpm);
-                                Layout layout = aInput.GetLayout(num5);
+                                Layout layout = aInput.GetLayout(pulleyNo);
                                 // Inside pulleys, and pulleys with zero transmitted power in this
                                 // condition, have no power factors, so "-" is printed for them.
-                                if (layout.InOut == (int)Layout.InOutEnum.Inside || aInputc.GetTransPower(item2.Cond, num5) == 0.0)
+                                if (layout.InOut == (int)Layout.InOutEnum.Inside || aInputc.GetTransPower(driveCond.Cond, pulleyNo) == 0.0)
                                 {
                                     printResultListRow.TransPowerwK = "-";
                                     printResultListRow.SpeedFacter = "-";
@@ -326,23 +323,23 @@ namespace RIB_Belt
                         else
                         {
                             
-                            foreach (int num6 in resultList.Keys)
+                            foreach (int pulleyNo in resultList.Keys)
                             {
-                                Results results2 = resultList[num6];
+                                Results results2 = resultList[pulleyNo];
                                 var printResultListRow2 = (RIBBeltPrint.PrintResultListRow)PrintDataSet.PrintResultList.NewRow();
-                                printResultListRow2.Cond = item2.Cond;
-                                printResultListRow2.No = num6;
+                                printResultListRow2.Cond = driveCond.Cond;
+                                printResultListRow2.No = pulleyNo;
                                 printResultListRow2.Rpm = results2.Rpm;
                                 // Only pulley 1 gets TransPower and DesignPower in this mode. The
                                 // typed-row setters would throw on read when these columns are
                                 // empty, but the report only reads them from the table.
-                                if (num6 == 1)
+                                if (pulleyNo == 1)
                                 {
                                     printResultListRow2.TransPower = config.FromPower(results2.TransPower, results2.Rpm);
                                     printResultListRow2.DesignPower = config.FromPower(results2.DesignPower, results2.Rpm);
                                 }
-                                Layout layout = aInput.GetLayout(num6);
-                                if (layout.InOut == (int)Layout.InOutEnum.Inside || aInputc.GetTransPower(item2.Cond, num6) == 0.0 || 0 == aInput.GetLoadChk(num6))
+                                Layout layout = aInput.GetLayout(pulleyNo);
+                                if (layout.InOut == (int)Layout.InOutEnum.Inside || aInputc.GetTransPower(driveCond.Cond, pulleyNo) == 0.0 || 0 == aInput.GetLoadChk(pulleyNo))
                                 {
                                     printResultListRow2.TransPowerwK = "-";
                                     printResultListRow2.SpeedFacter = "-";
@@ -391,20 +388,18 @@ namespace RIB_Belt
                         printServiceFactorRow.RunningTime = resourceManager2.GetString("RunningTime") + "    " + resourceManager2.GetString("RunningTime" + aServiceFactor.RunningTime.ToString("00"));
                         PrintDataSet.PrintSF.Rows.Add(printServiceFactorRow);
                         List<int> useEnvironments = aServiceFactor.UseEnvironments;
-                        string text3 = "";
+                        string envText = "";
                         // Each selected environment goes on its own line. With an empty list, Env
                         // is an empty string.
                         foreach (int idx in useEnvironments)
                         {
-                            text3 = text3 + resourceManager2.GetString("UseEnv" + idx.ToString("00")) + "\r\n";
+                            envText = envText + resourceManager2.GetString("UseEnv" + idx.ToString("00")) + "\r\n";
                         }
                         var printUseEnvironmentsRow = (RIBBeltPrint.PrintUseEnvironmentsRow)PrintDataSet.PrintUseEnvironments.NewRow();
-                        printUseEnvironmentsRow.Env = text3;
+                        printUseEnvironmentsRow.Env = envText;
                         PrintDataSet.PrintUseEnvironments.Rows.Add(printUseEnvironmentsRow);
                         List<NumberOfIdlers> numberOfIdlers = aServiceFactor.GetNumberOfIdlers();
-                        int num7 = 0;
-                        int num8 = checked(numberOfIdlers.Count - 1);
-                        for (int k = num7; k <= num8; k = checked(k + 1))
+                        for (int k = 0; k <= numberOfIdlers.Count - 1; k++)
                         {
                             NumberOfIdlers numberOfIdlers2 = numberOfIdlers[k];
                             // Idlers with a count of 0 are skipped.
@@ -433,29 +428,29 @@ namespace RIB_Belt
                     // Their rib count, floored at 3, must equal the selected count, and their
                     // maximum initial tension must equal the recommended one. More than one
                     // condition can match.
-                    int num9 = recommend.SelMaxNum;
-                    if (num9 < 3)
+                    int ribNumber = recommend.SelMaxNum;
+                    if (ribNumber < 3)
                     {
-                        num9 = 3;
+                        ribNumber = 3;
                     }
-                    foreach (Conds item3 in recommend.CondList)
+                    foreach (Conds cond in recommend.CondList)
                     {
-                        double selectNumber = item3.SelectNumber;
+                        double selectNumber = cond.SelectNumber;
                         if (selectNumber < (double)3)
                         {
                             selectNumber = (double)3;
                         }
                         // The exact double comparison relies on the counts being whole numbers.
-                        if (selectNumber == (double)num9)
+                        if (selectNumber == (double)ribNumber)
                         {
-                            if (item3.MaxInitTension == recommend.MaxInitTension)
+                            if (cond.MaxInitTension == recommend.MaxInitTension)
                             {
-                                foreach (int num10 in item3.ResultList.Keys)
+                                foreach (int pulleyNo in cond.ResultList.Keys)
                                 {
-                                    Results results3 = item3.ResultList[num10];
+                                    Results results3 = cond.ResultList[pulleyNo];
                                     var printTensionRow = (RIBBeltPrint.PrintTensionRow)PrintDataSet.PrintTension.NewRow();
-                                    printTensionRow.Cond = item3.Cond;
-                                    printTensionRow.No = num10;
+                                    printTensionRow.Cond = cond.Cond;
+                                    printTensionRow.No = pulleyNo;
                                     // What is measured depends on the tension mode. Auto prints
                                     // every deflection and frequency. The deflection-load mode
                                     // keeps only the minimum values. Both deflection modes keep
@@ -538,14 +533,14 @@ namespace RIB_Belt
                             printMoveInfoRow.Rotation = Conversions.ToString(Interaction.IIf(rotationalMove.FRotation == 0, ResourceNames1.cboRotation_1, ResourceNames1.cboRotation_2));
                             printMoveInfoRow.RotationalMove = aAdjust.FRotationalMove.ToString();
                             rotationalMove = aAdjust.RotationalMove;
-                            double num11 = Math.Round(config.FromLength(rotationalMove.X), 2, MidpointRounding.AwayFromZero);
-                            printMoveInfoRow.X = num11.ToString("0.00") + " " + config.Unit1;
+                            double moveValue = Math.Round(config.FromLength(rotationalMove.X), 2, MidpointRounding.AwayFromZero);
+                            printMoveInfoRow.X = moveValue.ToString("0.00") + " " + config.Unit1;
                             rotationalMove = aAdjust.RotationalMove;
-                            num11 = Math.Round(config.FromLength(rotationalMove.Y), 2, MidpointRounding.AwayFromZero);
-                            printMoveInfoRow.Y = num11.ToString("0.00") + " " + config.Unit1;
+                            moveValue = Math.Round(config.FromLength(rotationalMove.Y), 2, MidpointRounding.AwayFromZero);
+                            printMoveInfoRow.Y = moveValue.ToString("0.00") + " " + config.Unit1;
                             rotationalMove = aAdjust.RotationalMove;
-                            num11 = Math.Round(config.FromLength(rotationalMove.Length), 2, MidpointRounding.AwayFromZero);
-                            printMoveInfoRow.Length = num11.ToString("0.00") + " " + config.Unit1;
+                            moveValue = Math.Round(config.FromLength(rotationalMove.Length), 2, MidpointRounding.AwayFromZero);
+                            printMoveInfoRow.Length = moveValue.ToString("0.00") + " " + config.Unit1;
                         }
                         else
                         {
@@ -584,12 +579,12 @@ namespace RIB_Belt
                     foreach (string message in aResult.WarningMessage)
                     {
                         var printMessageRow = (RIBBeltPrint.PrintMessageRow)PrintDataSet.PrintMessage.NewRow();
-                        printMessageRow.Message = (string)ResourcePrint.Astah + message;
+                        printMessageRow.Message = ResourcePrint.Astah + message;
                         PrintDataSet.PrintMessage.Rows.Add(printMessageRow);
                     }
 
                     var printFootRow = (RIBBeltPrint.PrintFootRow)PrintDataSet.PrintFoot.NewRow();
-                    printFootRow.PrintFoot = (string)ResourceNames1.Print_Foot;
+                    printFootRow.PrintFoot = ResourceNames1.Print_Foot;
                     printFootRow.PritntFootVer = "Ver . " + AppConfig.Version_RIBi;
                     printFootRow.PrintFootLogo = Utils.ImageToByte(ResourcePrint.Logo);
                     PrintDataSet.PrintFoot.Rows.Add(printFootRow);
