@@ -931,39 +931,12 @@ namespace GarneLor
             }
             int no = (int)nudMovePulley.Value;
             Profile profile = TimingBelt.GetProfile(Adjust.BeltRecommend.ProfileID);
-            Adjust.LayoutListW = new List<Layout>(Adjust.LayoutList);
-            Layout moved;
-            if (optLinear.Checked)
+            if (!MovePulley(Adjust, no, optLinear.Checked, txtDirection, txtArmX, txtArmY, cboArmRotation,
+                () => Calc.LinearCal(Adjust.Adjustments, Adjust.LayoutList, ref profile),
+                () => Calc.RotationalCal(Adjust.Adjustments, Adjust.LayoutList, ref profile)))
             {
-                if (!TextValue(txtDirection, 0, out double direction))
-                {
-                    return;
-                }
-                Adjust.MoveType = 0;
-                Adjust.LinearMove = new LinearMove { No = no, Direction = direction, FNo = no, FDirection = direction };
-                moved = Calc.LinearCal(Adjust.Adjustments, Adjust.LayoutList, ref profile);
-            }
-            else
-            {
-                if (!TextValue(txtArmX, 0, out double ax) || !TextValue(txtArmY, 0, out double ay))
-                {
-                    return;
-                }
-                Adjust.RotationalMove = ArmMove(Adjust.RotationalMove, Adjust.LayoutList[no - 1], no, ax, ay, cboArmRotation.SelectedIndex);
-                Adjust.MoveType = 1;
-                moved = Calc.RotationalCal(Adjust.Adjustments, Adjust.LayoutList, ref profile);
-            }
-            if (moved.No == 0)
-            {
-                string msg = ResourceMessage.MSG_013;
-                Message.MeaageShow(ref msg);
                 return;
             }
-            Layout target = Adjust.LayoutList[no - 1];
-            target.Xcoord = moved.Xcoord;
-            target.Ycoord = moved.Ycoord;
-            Adjust.LayoutList[no - 1] = target;
-            Adjust.FMoveType = Adjust.MoveType;
             Adjust.Renew = true;
             if (!chkSpring.Checked || !optRotational.Checked)
             {
@@ -974,6 +947,51 @@ namespace GarneLor
                 return;
             }
             RefreshLayout();
+        }
+
+        /// <summary>
+        /// Moves pulley no of the layout or layout design linearly (the direction box, linearCal)
+        /// or on its arm (the pivot boxes and rotation, rotationalCal) and writes its new position
+        /// into adjust.LayoutList. A bad box or a move that cannot reach the target shows its
+        /// message and gives false.
+        /// </summary>
+        private bool MovePulley(Adjust adjust, int no, bool linear, TextBox txtDirection, TextBox txtArmX, TextBox txtArmY,
+            ComboBox cboArmRotation, Func<Layout> linearCal, Func<Layout> rotationalCal)
+        {
+            adjust.LayoutListW = new List<Layout>(adjust.LayoutList);
+            Layout moved;
+            if (linear)
+            {
+                if (!TextValue(txtDirection, 0, out double direction))
+                {
+                    return false;
+                }
+                adjust.MoveType = 0;
+                adjust.LinearMove = new LinearMove { No = no, Direction = direction, FNo = no, FDirection = direction };
+                moved = linearCal();
+            }
+            else
+            {
+                if (!TextValue(txtArmX, 0, out double ax) || !TextValue(txtArmY, 0, out double ay))
+                {
+                    return false;
+                }
+                adjust.RotationalMove = ArmMove(adjust.RotationalMove, adjust.LayoutList[no - 1], no, ax, ay, cboArmRotation.SelectedIndex);
+                adjust.MoveType = 1;
+                moved = rotationalCal();
+            }
+            if (moved.No == 0)
+            {
+                string msg = ResourceMessage.MSG_013;
+                Message.MeaageShow(ref msg);
+                return false;
+            }
+            Layout target = adjust.LayoutList[no - 1];
+            target.Xcoord = moved.Xcoord;
+            target.Ycoord = moved.Ycoord;
+            adjust.LayoutList[no - 1] = target;
+            adjust.FMoveType = adjust.MoveType;
+            return true;
         }
 
         /// <summary>
@@ -1414,39 +1432,12 @@ namespace GarneLor
             }
             int no = (int)nudLCMovePulley.Value;
             Profile profile = LCTimingBelt.GetProfile(LCResult.ProfileID);
-            LCAdjust.LayoutListW = new List<Layout>(LCAdjust.LayoutList);
-            Layout moved;
-            if (optLCLinear.Checked)
+            if (!MovePulley(LCAdjust, no, optLCLinear.Checked, txtLCDirection, txtLCArmX, txtLCArmY, cboLCArmRotation,
+                () => LCCalc.LinearCal(LCAdjust.Adjustments, LCAdjust.LayoutList, ref profile),
+                () => LCCalc.RotationalCal(LCAdjust.Adjustments, LCAdjust.LayoutList, ref profile)))
             {
-                if (!TextValue(txtLCDirection, 0, out double direction))
-                {
-                    return;
-                }
-                LCAdjust.MoveType = 0;
-                LCAdjust.LinearMove = new LinearMove { No = no, Direction = direction, FNo = no, FDirection = direction };
-                moved = LCCalc.LinearCal(LCAdjust.Adjustments, LCAdjust.LayoutList, ref profile);
-            }
-            else
-            {
-                if (!TextValue(txtLCArmX, 0, out double ax) || !TextValue(txtLCArmY, 0, out double ay))
-                {
-                    return;
-                }
-                LCAdjust.RotationalMove = ArmMove(LCAdjust.RotationalMove, LCAdjust.LayoutList[no - 1], no, ax, ay, cboLCArmRotation.SelectedIndex);
-                LCAdjust.MoveType = 1;
-                moved = LCCalc.RotationalCal(LCAdjust.Adjustments, LCAdjust.LayoutList, ref profile);
-            }
-            if (moved.No == 0)
-            {
-                string msg = ResourceMessage.MSG_013;
-                Message.MeaageShow(ref msg);
                 return;
             }
-            Layout target = LCAdjust.LayoutList[no - 1];
-            target.Xcoord = moved.Xcoord;
-            target.Ycoord = moved.Ycoord;
-            LCAdjust.LayoutList[no - 1] = target;
-            LCAdjust.FMoveType = LCAdjust.MoveType;
             Layout[] pls = new Layout[23];
             for (int i = 0; i < LCAdjust.LayoutList.Count; i++)
             {
