@@ -759,21 +759,7 @@ namespace RIB_Belt
                 double ax, ay;
                 if (!TextValue(txtArmX, "X", 0, out ax) || !TextValue(txtArmY, "Y", 0, out ay))
                     return;
-                Layout l = Adjust.LayoutList[no - 1];
-                GarneLor.RotationalMove arm = Adjust.RotationalMove;
-                arm.No = no;
-                arm.FNo = no;
-                arm.X = config.ToLength(ax);
-                arm.Y = config.ToLength(ay);
-                arm.DX = ax;
-                arm.DY = ay;
-                Adjust.RotationalMove = arm;
-                arm.Length = Calc.CalcArmLength(Adjust.Adjustments, (float)l.Xcoord, (float)l.Ycoord);
-                arm.DLength = config.FromLength(arm.Length);
-                arm.Rotation = ItemId(cboArmRotation);
-                arm.FRotation = arm.Rotation;
-                arm.ArmView = 1;
-                Adjust.RotationalMove = arm;
+                Adjust.RotationalMove = ArmMove(Adjust.RotationalMove, Adjust.LayoutList[no - 1], no, ax, ay, cboArmRotation);
                 Adjust.MoveType = (int)AdjustMove.OptionEnum.RotationMove;
                 moved = Calc.RotationalCal(Adjust.Adjustments, SelectedBean());
             }
@@ -801,6 +787,28 @@ namespace RIB_Belt
             Recommend.SaveLayout();
             Adjust.Renew = true;
             DrawLayout();
+        }
+
+        /// <summary>
+        /// The arm of pulley no turning about the pivot (ax, ay), typed in display units, in the
+        /// direction chosen in cbo; its length runs from the pivot to the pulley's centre in l.
+        /// </summary>
+        private static GarneLor.RotationalMove ArmMove(GarneLor.RotationalMove arm, Layout l, int no, double ax, double ay, ComboBox cbo)
+        {
+            arm.No = no;
+            arm.FNo = no;
+            arm.X = config.ToLength(ax);
+            arm.Y = config.ToLength(ay);
+            arm.DX = ax;
+            arm.DY = ay;
+            Adjustments pivot = new Adjustments();
+            pivot.RotationalMove = arm;
+            arm.Length = Calc.CalcArmLength(pivot, (float)l.Xcoord, (float)l.Ycoord);
+            arm.DLength = config.FromLength(arm.Length);
+            arm.Rotation = ItemId(cbo);
+            arm.FRotation = arm.Rotation;
+            arm.ArmView = 1;
+            return arm;
         }
 
         /// <summary>
@@ -1253,18 +1261,7 @@ namespace RIB_Belt
             }
             else
             {
-                rotational.No = no;
-                rotational.FNo = no;
-                rotational.X = config.ToLength(ax);
-                rotational.Y = config.ToLength(ay);
-                rotational.DX = ax;
-                rotational.DY = ay;
-                move.RotationalMove = rotational;
-                rotational.Length = Calc.CalcArmLength(move, (float)LCLayoutList[no - 1].Xcoord, (float)LCLayoutList[no - 1].Ycoord);
-                rotational.DLength = config.FromLength(rotational.Length);
-                rotational.Rotation = ItemId(cboLCArmRotation);
-                rotational.FRotation = rotational.Rotation;
-                rotational.ArmView = 1;
+                rotational = ArmMove(rotational, LCLayoutList[no - 1], no, ax, ay, cboLCArmRotation);
                 move.RotationalMove = rotational;
                 moved = Calc.RotationalCal(move, new RibBeltBean());
             }
