@@ -16,6 +16,7 @@ Public Class AreaDifferentException
     End Sub
 
     Public Sub New(ByVal AreaID As String, ByVal StandardID As String)
+        MyBase.New("")
         _AreaID = AreaID
         _StandardID = StandardID
     End Sub
