@@ -12,11 +12,13 @@ Public Class DataDuplicateException
     ''' Single-key form: Param2 is set to an empty string, not left Nothing.
     ''' </summary>
     Public Sub New(ByVal param1 As String)
+        MyBase.New("")
         _Param1 = param1
         _Param2 = ""
     End Sub
 
     Public Sub New(ByVal param1 As String, ByVal param2 As String)
+        MyBase.New("")
         _Param1 = param1
         _Param2 = param2
     End Sub
