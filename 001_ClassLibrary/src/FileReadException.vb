@@ -12,6 +12,7 @@ Public Class FileReadException
     End Sub
 
     Public Sub New(ByVal param1 As String)
+        MyBase.New("")
         _Param1 = param1
     End Sub
 
