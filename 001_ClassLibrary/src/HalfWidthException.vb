@@ -17,6 +17,7 @@ Public Class HalfWidthException
     End Sub
 
     Public Sub New(ByVal param1 As String, ByVal param2 As String)
+        MyBase.New("")
         _Param1 = param1
         _Param2 = param2
     End Sub
