@@ -16,6 +16,7 @@ Public Class InvaildDataException
     End Sub
 
     Public Sub New(ByVal fNm As String, ByVal itemNm As String)
+        MyBase.New("")
         _FileNM = fNm
         _ItemNM = itemNm
     End Sub
