@@ -3,7 +3,7 @@ Public Class NoAvailableBeltException
     Inherits Exception
 
     Public Sub New()
-
+        MyBase.New("")
     End Sub
 
     ''' <summary>
