@@ -6,12 +6,14 @@ Public Class NoConvergeException
     ''' <summary>コンストラクタ</summary>
     ''' <remarks>標準メッセージ</remarks>
     Public Sub New()
+        MyBase.New("収束しません。")
         _Message = "収束しません。"
     End Sub
 
     ''' <summary>コンストラクタ</summary>
     ''' <param name="val"> メッセージ</param>
     Public Sub New(ByVal val As String)
+        MyBase.New(val)
         _Message = val
     End Sub
 
