@@ -16,6 +16,7 @@ Public Class NoInputException
 
     ''' <summary>コンストラクタ</summary>
     Public Sub New(ByVal param1 As String, ByVal param2 As String)
+        MyBase.New("")
         _Param1 = param1
         _Param2 = param2
     End Sub
