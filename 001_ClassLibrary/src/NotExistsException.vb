@@ -17,6 +17,7 @@ Public Class NotExistsException
     ''' <summary>コンストラクタ</summary>
     ''' <param name="param1">デフォルト値</param>
     Public Sub New(ByVal param1 As String)
+        MyBase.New("")
         _Param1 = param1
     End Sub
 
