@@ -15,6 +15,7 @@ Public Class PositiveNumException
     End Sub
 
     Public Sub New(ByVal param1 As String, ByVal param2 As String)
+        MyBase.New("")
         _Param1 = param1
         _Param2 = param2
     End Sub
