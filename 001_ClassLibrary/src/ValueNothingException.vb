@@ -31,6 +31,7 @@ Public Class ValueNothingException
     ''' File name first, item name second.
     ''' </summary>
     Public Sub New(ByVal fNm As String, ByVal itemNm As String)
+        MyBase.New("")
         _FileNM = fNm
         _ItemNM = itemNm
     End Sub
