@@ -24,7 +24,9 @@ Public Class Picture
         p.Dispose()
         g.Dispose() '描画先とPenのリソースを解放する
         font.Dispose()
+        Dim oldImage As Image = pcb.Image
         pcb.Image = bm
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
 
 End Class
