@@ -50,7 +50,9 @@ Public Class UserComboBoxEx
             ' ドロップダウンボタンの枠を描く
             g.DrawRectangle(p, r.X, r.Y, r.Width - 18, r.Height - 1)
         Catch ex As Exception
+        Finally
             p.Dispose()
+            g.Dispose()
         End Try
     End Sub
 
