@@ -93,7 +93,7 @@ Public Class UserDataGridView
                         ' the cursor lands in column 1.
                         CurrentCell = Rows(CurrentCell.RowIndex + 1).Cells(0)
                         Exit Do
-                    ElseIf CurrentCell.RowIndex + 1 = Me.RowCount - 1 Then
+                    Else
                         CurrentCell = Rows(CurRow).Cells(CurCell)
                         Return True
                     End If
