@@ -35,6 +35,7 @@ Public Class UserDataGridView2
 #Region "Protected Functions"
 
     Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+        If Me.CurrentCell Is Nothing Then Return MyBase.ProcessDialogKey(keyData)
         ' Shift+Tab
         If (keyData And Keys.Shift) = Keys.Shift AndAlso (keyData And Keys.KeyCode) = Keys.Tab Then
             Return ProcessEnterKey(keyData, True)
@@ -46,6 +47,7 @@ Public Class UserDataGridView2
         Return MyBase.ProcessDialogKey(keyData)
     End Function
     Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
+        If Me.CurrentCell Is Nothing Then Return MyBase.ProcessDataGridViewKey(e)
         ' Shift+Tab
         If (e.KeyData And Keys.Shift) = Keys.Shift AndAlso e.KeyCode = Keys.Tab Then
             Return ProcessEnterKey(e.KeyData, True)
@@ -91,10 +93,11 @@ Public Class UserDataGridView2
         If FlagKeyDataEnter = True Or FlagKeyDataTab = True Then
 
             Do
-                ' From the last column of the second-to-last row there is nowhere to go.
-                If (CurrentCell.ColumnIndex = Me.ColumnCount - 1 And CurrentCell.RowIndex + 1 = Me.RowCount - 1) Then
+                ' From the last column of the last two rows there is nowhere to go.
+                If (CurrentCell.ColumnIndex = Me.ColumnCount - 1 And CurrentCell.RowIndex + 1 >= Me.RowCount - 1) Then
+                    CurrentCell = Rows(CurRow).Cells(CurCell)
                     Return True
-                ElseIf CurrentCell.RowIndex + 1 = Me.RowCount - 1 Then
+                ElseIf CurrentCell.RowIndex + 1 >= Me.RowCount - 1 Then
                     If CurrentCell.ColumnIndex < Me.ColumnCount - 1 Then
                         CurrentCell = Rows(0).Cells(CurrentCell.ColumnIndex + 1)
                         Return True
@@ -105,7 +108,7 @@ Public Class UserDataGridView2
                 End If
 
                 ' Read before the GridMaxRows test. The row below exists because the
-                ' second-to-last row already returned above.
+                ' last two rows already returned above.
                 CurrentCellRead = Rows(CurrentCell.RowIndex + 1).Cells(CurrentCell.ColumnIndex).ReadOnly
 
                 If CurrentCell.RowIndex + 1 >= GridMaxRows - 1 Then
