@@ -431,8 +431,8 @@ Imports ClassLibrary
                 Truncate(_Adjustments.RotationalMove.DLength, 2) < _IntValue Then
                 Throw New InvaildDataException
             Else
-                ' Spring tension and target length are converted back only when the pivot check
-                ' passes.
+                ' Spring tension is converted back only when the pivot check passes. Target length
+                ' is converted back here or in the Catch block.
                 _Adjustments.SpringMove.FDLength = config.FromLength(_Adjustments.SpringMove.Length)
                 _Adjustments.SpringMove.DTension = config.FromTension(_Adjustments.SpringMove.Tension)
                 _Adjustments.SpringMove.FDTension = config.FromTension(_Adjustments.SpringMove.Tension)
@@ -442,6 +442,7 @@ Imports ClassLibrary
         Catch ex As InvaildDataException
             ' Only InvaildDataException is caught here. Any other exception reaches the caller
             ' without a message.
+            _Adjustments.TargetLength = config.FromLength(_Adjustments.TargetLength)
             MeaageShow(My.Resources.ResourceMessage.MSG_009, _Message)
             Return -1
         End Try
