@@ -218,7 +218,7 @@ Public Class Calc
             If CalcLength.ContactAngle(intIdx) > 2 * pai Then CalcLength.ContactAngle(intIdx) -= 2 * pai
             ' One 2π shift may not be enough, because the angle difference can exceed 2π in size.
             ' A wrap that is still negative is rejected as 1111.
-            If CalcLength.R(intIdx) >= 0 And CalcLength.ContactAngle(intIdx) < 0 Then
+            If CalcLength.R(intIdx + 1) >= 0 And CalcLength.ContactAngle(intIdx) < 0 Then
                 CalcLength.lflag = 1111
                 Return CalcLength
             End If
