@@ -253,7 +253,7 @@ Public Class Input
                     ' The speed follows the pitch ratio. For example, 1000 rpm with pitch 100 on
                     ' pulley 1 and 200 on this pulley gives 500 rpm.
                     TransRpm = Rpm * (Main.Inputc.GetLayout(1).Pitch / Main.Inputc.GetLayout(i + 1).Pitch)
-                    If Rpm <> 0 Then
+                    If Rpm <> 0 AndAlso Main.Inputc.GetLayout(i + 1).Pitch <> 0 Then
                         DrLoad += config.ToPower(TransPower, TransRpm)
                     End If
             End Select
