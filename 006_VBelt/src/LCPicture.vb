@@ -17,9 +17,10 @@ Public Class LCPicture
                                           ByVal Arm As GarneLor.RotationalMove) As Integer
         ' Holds the sign of the first pulley's scaled pitch: 1 or -1.
         Dim plflag As Integer = 0 'プーリ符号のフラグプラス1
+        Dim g As Graphics = Nothing
         Try
             canvas = New System.Drawing.Bitmap(pcb.Width, pcb.Height)
-            Dim g As Graphics = Graphics.FromImage(canvas)
+            g = Graphics.FromImage(canvas)
             Dim csize As Double
 
             Dim amin As Single = 0.0
@@ -257,6 +258,7 @@ Public Class LCPicture
                 ' Labels number the pulleys from 1.
                 bi = i - 1
                 g.DrawString(bi.ToString(), DF, Brushes.White, p.gx(i), p.gy(i))
+                DF.Dispose()
 
                 '直線経路描画
                 z = CSng(p.gx(i) - p.wd(i) / 2 * Math.Sin(wCalcLength.ang3(i - 1)))
@@ -302,6 +304,7 @@ Public Class LCPicture
             ' 0 means drawn. A nonzero value is the flag from length_cal.
             Return 0
         Finally
+            If g IsNot Nothing Then g.Dispose()
         End Try
     End Function
 
@@ -371,6 +374,8 @@ Public Class LCPicture
         ' The line runs from the arm's pulley to the tension point, converted to picture
         ' coordinates.
         g.DrawLine(penc, p.gx(p.az + 1), p.gy(p.az + 1), qpxrq(0), qpxrq(1))
+        penc.Dispose()
+        g.Dispose()
 
         pcb.Image = canvas
 
@@ -410,6 +415,8 @@ Public Class LCPicture
         Dim penc As New Pen(Color.Green, 1)
 
         g.DrawLine(penc, qpxrq(0), qpxrq(1), qpxrq2(0), qpxrq2(1))
+        penc.Dispose()
+        g.Dispose()
 
         pcb.Image = canvas
 
