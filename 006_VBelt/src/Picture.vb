@@ -80,6 +80,7 @@ Public Class Picture
             cl = u.length_cal(cl, beanV)
 
             If cl.lflag <> 0 Then
+                g.Dispose()
                 Return cl.lflag
             End If
 
@@ -299,6 +300,7 @@ Public Class Picture
                 Font = New Font("consolas", 7)
                 txtCaption = i - 1
                 g.DrawString(txtCaption.ToString, Font, Brushes.White, p.gx(i), p.gy(i))
+                Font.Dispose()
 
                 ' Tangent points use signed sizes, so a negative pulley is touched on the opposite
                 ' side. When i is the last pulley, i+1 is the copy of pulley 1.
@@ -329,6 +331,7 @@ Public Class Picture
 
             g.DrawString("Y", f, Brushes.Black, 1, pcb.Height - 30)
             g.DrawString("X", f, Brushes.Black, 30, pcb.Height - 10)
+            f.Dispose()
 
             pent.Dispose()
             penl.Dispose()
@@ -391,6 +394,8 @@ Public Class Picture
         Dim pen4 As Pen
         pen4 = New Pen(Color.Aqua, 1)
         g.DrawLine(pen4, p.gx(p.az + 1), p.gy(p.az + 1), q(0), q(1))
+        pen4.Dispose()
+        g.Dispose()
 
         pcb.Image = Me.canvas
         Return 0
@@ -414,6 +419,8 @@ Public Class Picture
         Dim pen4 As Pen
         pen4 = New Pen(Color.Green, 1)
         g.DrawLine(pen4, xy0(0), xy0(1), xy1(0), xy1(1))
+        pen4.Dispose()
+        g.Dispose()
         pcb.Image = Me.canvas
         Return 0
     End Function
