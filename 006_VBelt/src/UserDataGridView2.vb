@@ -52,6 +52,7 @@ Public Class UserDataGridView2
     End Function
 
     Public Function ProcessEnterKey(ByVal keyData As Keys, Optional ByVal flag As Boolean = False) As Boolean
+        If CurrentCell Is Nothing Then Return False
         ' Starting cell, restored when no editable target exists.
         Dim col6 As Integer = CurrentCell.ColumnIndex
         Dim row As Integer = CurrentCell.RowIndex
@@ -62,13 +63,13 @@ Public Class UserDataGridView2
             While True
                 ' The last row (RowCount - 1) is never entered; from the row above it in the last
                 ' column the cell stays put.
-                If CurrentCell.ColumnIndex = ColumnCount - 1 And CurrentCell.RowIndex + 1 = RowCount - 1 Then
+                If CurrentCell.ColumnIndex = ColumnCount - 1 And CurrentCell.RowIndex + 1 >= RowCount - 1 Then
                     Return True
                 End If
-                If CurrentCell.RowIndex + 1 = RowCount - 1 AndAlso CurrentCell.ColumnIndex < ColumnCount - 1 Then
+                If CurrentCell.RowIndex + 1 >= RowCount - 1 AndAlso CurrentCell.ColumnIndex < ColumnCount - 1 Then
                     CurrentCell = Rows(0).Cells(CurrentCell.ColumnIndex + 1)
-                    Return True
-                ElseIf CurrentCell.RowIndex + 1 = RowCount - 1 AndAlso CurrentCell.ColumnIndex = ColumnCount - 1 Then
+                    If Rows(CurrentCell.RowIndex).Cells(CurrentCell.ColumnIndex).ReadOnly = False Then Return True
+                ElseIf CurrentCell.RowIndex + 1 >= RowCount - 1 AndAlso CurrentCell.ColumnIndex = ColumnCount - 1 Then
                     CurrentCell = Rows(row).Cells(col6)
                     Return True
                 End If

@@ -124,6 +124,12 @@ Public Class MainTests
             Assert.Equal(2, m.grdTransmission.CurrentCell.RowIndex)
             Assert.True(m.grdTransmission.ProcessEnterKey(Keys.Enter))
             Assert.Equal(2, m.grdTransmission.CurrentCell.RowIndex)
+            ' Motor load: Enter on the last load flag passes the read-only unit column to condition 1.
+            m.optMotor.Checked = True
+            m.grdTransmission.CurrentCell = m.grdTransmission.Rows(2).Cells(1)
+            m.grdTransmission.ProcessEnterKey(Keys.Enter)
+            Assert.Equal(0, m.grdTransmission.CurrentCell.RowIndex)
+            Assert.Equal(3, m.grdTransmission.CurrentCell.ColumnIndex)
         Finally
             m.Close()
         End Try
