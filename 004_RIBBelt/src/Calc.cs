@@ -314,10 +314,9 @@ namespace RIB_Belt
                     CalcLength.ContactAngle[i] = CalcLength.ContactAngle[i] - 2 * config.pai;
                 }
 
-                // R[i] here is the previous slot, not the pulley being wrapped. Because the
-                // folding above has already made the angle non-negative, this test does not reject
-                // anything at this point.
-                if (CalcLength.R[i] >= 0 & CalcLength.ContactAngle[i] < 0)
+                // One 2π shift may not be enough, because the angle difference can exceed 2π in
+                // size. A wrap on an outer pulley that is still negative is rejected.
+                if (CalcLength.R[i + 1] >= 0 & CalcLength.ContactAngle[i] < 0)
                 {
                     CalcLength.lflag = 1111;
                     return CalcLength;

@@ -156,7 +156,7 @@ namespace GarneLor
                     {
                         CalcLength.ContactAngle[i] = CalcLength.ContactAngle[i] - 2 * config.pai;
                     }
-                    if (CalcLength.R[i] >= 0 & CalcLength.ContactAngle[i] < 0)
+                    if (CalcLength.R[i + 1] >= 0 & CalcLength.ContactAngle[i] < 0)
                     {
                         CalcLength.lflag = 1111;
                         return CalcLength;
