@@ -40,7 +40,10 @@ namespace RIB_Belt
             bean.FormID = InputData.FormID;
             cl = u.length_cal(cl, bean);
             if (cl.lflag != 0)
+            {
+                g.Dispose();
                 return cl.lflag;
+            }
 
             // Bounding box in layout units, half of |R| around each centre.
             double mx = Math.Abs(cl.R[2]);
@@ -191,6 +194,8 @@ namespace RIB_Belt
             pen4.Dispose();
             g.Dispose();
             sb.Dispose();
+            font.Dispose();
+            f.Dispose();
             // The canvas stays in canvas so DrawTension and DrawSpring can draw over it.
             pcb.Image = canvas;
             return 0;

@@ -102,6 +102,7 @@ namespace GarneLor
 				// A nonzero lflag from length_cal is returned as is, and nothing is drawn.
 				if (CalcLength.lflag != 0) {
 					functionReturnValue = CalcLength.lflag;
+					g.Dispose();
 					return functionReturnValue;
 				}
 
@@ -303,6 +304,7 @@ namespace GarneLor
 					fnt = new Font("consolas", 7);
 
 					g.DrawString((i - 1).ToString(), fnt, Brushes.White, p.gx[i], p.gy[i]);
+					fnt.Dispose();
 
 					// The belt segment from pulley i to pulley i+1 is offset from each centre by
 					// half the drawn size along the angle ang3[i-1]. A negative wd puts the line
@@ -338,6 +340,7 @@ namespace GarneLor
 				g.DrawString("Y", fnt, Brushes.Black, 1, pcb.Height - 30);
 
 				g.DrawString("X", fnt, Brushes.Black, 30, pcb.Height - 10);
+				fnt.Dispose();
 
 
 				pen1.Dispose();
@@ -529,6 +532,8 @@ namespace GarneLor
 
 
 			g.DrawLine(p10, p.gx[p.az + 1], p.gy[p.az + 1], aa[0], aa[1]);
+			p10.Dispose();
+			g.Dispose();
 
 
 
@@ -562,6 +567,8 @@ namespace GarneLor
 
 
 			g.DrawLine(pp, aa[0], aa[1], bb[0], bb[1]);
+			pp.Dispose();
+			g.Dispose();
 
 			pcb.Image = canvas;
 

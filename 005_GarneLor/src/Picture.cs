@@ -118,6 +118,7 @@ namespace GarneLor
                 if (calc.lflag != 0)
                 {
                     k = calc.lflag;
+                    g.Dispose();
                     return k;
                 }
 
@@ -380,6 +381,7 @@ namespace GarneLor
                     // Labels are one-based pulley numbers: slot i shows i-1.
                     k = i - 1;
                     g.DrawString(Conversions.ToString(k), myfont, Brushes.White, p.gx[i], p.gy[i]);
+                    myfont.Dispose();
 
                     // 隣のプーリまでの線を表示
                     ltop = (float)(p.gx[i] - ((double)p.wd[i] / 2 * Math.Sin(calc.ang3[i - 1])));
@@ -406,6 +408,7 @@ namespace GarneLor
                 myfont = new Font("Source Code Pro", 6);
                 g.DrawString("Y", myfont, Brushes.Black, 1, pcb.Height - 30);
                 g.DrawString("X", myfont, Brushes.Black, 30, pcb.Height - 10);
+                myfont.Dispose();
                 bluePen.Dispose();
                 blackPen.Dispose();
                 redPen.Dispose();
@@ -567,6 +570,8 @@ namespace GarneLor
                 aquaPen = new Pen(Color.Aqua, 1);
                 // The tension line starts at the arm pulley chosen by az, which DrawPicture sets.
                 g.DrawLine(aquaPen, withBlock.gx[withBlock.az + 1], withBlock.gy[withBlock.az + 1], 座標[0], 座標[1]);
+                aquaPen.Dispose();
+                g.Dispose();
             }
 
             pcb.Image = this.canvas;
@@ -592,6 +597,8 @@ namespace GarneLor
             座標1 = this.ToGraphic(p, (int)Math.Round(CalcSpring.sx1), (int)Math.Round(CalcSpring.sy1));
             myPen = new Pen(Color.Green, 1);
             g.DrawLine(myPen, 座標0[0], 座標0[1], 座標1[0], 座標1[1]);
+            myPen.Dispose();
+            g.Dispose();
             pcb.Image = this.canvas;
             return 0;
         }

@@ -289,6 +289,7 @@ Public Class LCPicture
             Dim SystemFont As New Font("Source Code Pro", 6)
             g.DrawString("Y", SystemFont, Brushes.Black, 1, pcb.Height - 30)
             g.DrawString("X", SystemFont, Brushes.Black, 30, pcb.Height - 10)
+            SystemFont.Dispose()
 
             pen.Dispose()
             peng.Dispose()
