@@ -158,7 +158,7 @@ namespace RIB_Belt
                 else
                 {
                     double TransRpm = Rpm * (Main.Inputc.GetLayout(1).Pitch / Main.Inputc.GetLayout(i + 1).Pitch);
-                    if (Rpm != 0)
+                    if (Rpm != 0 && Main.Inputc.GetLayout(i + 1).Pitch != 0)
                         DrLoad += config.ToPower(TransPower, TransRpm);
                 }
             }
