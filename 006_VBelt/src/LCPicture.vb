@@ -16,24 +16,24 @@ Public Class LCPicture
                                           ByVal LayoutList As List(Of Layout),
                                           ByVal Arm As GarneLor.RotationalMove) As Integer
         ' Holds the sign of the first pulley's scaled pitch: 1 or -1.
-        Dim plflag As Integer = 0 'プーリ符号のフラグプラス1
+        Dim firstSign As Integer = 0 'プーリ符号のフラグプラス1
         Dim g As Graphics = Nothing
         Try
             canvas = New System.Drawing.Bitmap(pcb.Width, pcb.Height)
             g = Graphics.FromImage(canvas)
-            Dim csize As Double
+            Dim pulleySize As Double
 
-            Dim amin As Single = 0.0
-            Dim amax As Single
-            Dim emin As Single = 0.0
-            Dim emax As Single
-            Dim asize As Single = 0.0
+            Dim yMin As Single = 0.0
+            Dim height As Single
+            Dim xMin As Single = 0.0
+            Dim xMax As Single
+            Dim yMax As Single = 0.0
 
-            emax = 0.0
-            amax = 0.0
-            emin = 0.0
-            amin = 0.0
-            asize = 0.0
+            xMax = 0.0
+            height = 0.0
+            xMin = 0.0
+            yMin = 0.0
+            yMax = 0.0
 
             Dim wCalcLength As CalcLength = Main.LCCalc.CalcLength
             ' Reset so that only a flag set by length_cal counts. A nonzero flag is returned as
@@ -65,63 +65,61 @@ Public Class LCPicture
             End If
 
             '座標の最大最小値と画面補正
-            csize = Math.Abs(wCalcLength.R(2))
+            pulleySize = Math.Abs(wCalcLength.R(2))
             ' The bounds start at pulley 1 and extend half of |R| on each side of every centre.
-            emax = wCalcLength.X(2) + (csize / 2)
-            emin = wCalcLength.X(2) - (csize / 2)
-            asize = wCalcLength.Y(2) + (csize / 2)
-            amin = wCalcLength.Y(2) - (csize / 2)
+            xMax = wCalcLength.X(2) + (pulleySize / 2)
+            xMin = wCalcLength.X(2) - (pulleySize / 2)
+            yMax = wCalcLength.Y(2) + (pulleySize / 2)
+            yMin = wCalcLength.Y(2) - (pulleySize / 2)
 
             For i As Integer = 3 To wCalcLength.pullyNoMax + 1
-                csize = Math.Abs(wCalcLength.R(i))
-                If wCalcLength.X(i) + (csize / 2) > emax Then
-                    emax = wCalcLength.X(i) + (csize / 2)
+                pulleySize = Math.Abs(wCalcLength.R(i))
+                If wCalcLength.X(i) + (pulleySize / 2) > xMax Then
+                    xMax = wCalcLength.X(i) + (pulleySize / 2)
                 End If
-                If wCalcLength.X(i) - (csize / 2) < emin Then
-                    emin = wCalcLength.X(i) - (csize / 2)
+                If wCalcLength.X(i) - (pulleySize / 2) < xMin Then
+                    xMin = wCalcLength.X(i) - (pulleySize / 2)
                 End If
-                If wCalcLength.Y(i) + (csize / 2) > asize Then
-                    asize = wCalcLength.Y(i) + (csize / 2)
+                If wCalcLength.Y(i) + (pulleySize / 2) > yMax Then
+                    yMax = wCalcLength.Y(i) + (pulleySize / 2)
                 End If
-                If wCalcLength.Y(i) - (csize / 2) < amin Then
-                    amin = wCalcLength.Y(i) - (csize / 2)
+                If wCalcLength.Y(i) - (pulleySize / 2) < yMin Then
+                    yMin = wCalcLength.Y(i) - (pulleySize / 2)
                 End If
             Next
 
             ' Arm.No 0 means there is no arm. Otherwise the arm point also widens the bounds.
             If Arm.No <> 0 Then
                 'アーム部分の最大値
-                Dim axemax_A As Single = CSng(Arm.X)
-                Dim axemin_A As Single = CSng(Arm.X)
-                Dim aysize_A As Single = CSng(Arm.Y)
-                Dim aymin_A As Single = CSng(Arm.Y)
+                Dim armX As Single = CSng(Arm.X)
+                Dim armY As Single = CSng(Arm.Y)
 
-                If axemax_A > emax Then
-                    emax = axemax_A
+                If armX > xMax Then
+                    xMax = armX
                 End If
-                If axemin_A < emin Then
-                    emin = axemin_A
+                If armX < xMin Then
+                    xMin = armX
                 End If
-                If aysize_A > asize Then
-                    asize = aysize_A
+                If armY > yMax Then
+                    yMax = armY
                 End If
-                If aymin_A < amin Then
-                    amin = aymin_A
+                If armY < yMin Then
+                    yMin = armY
                 End If
 
             End If
 
             '最大座標幅
-            amax = asize - amin
-            ' From here on emax and amax are the width and height of the bounds. xmin and ymax
-            ' keep the origin so that AdjustScale can reverse the mapping.
-            emax = emax - emin
-            p.xmin = emin
-            p.ymax = asize
+            height = yMax - yMin
+            ' From here on xMax holds the width of the bounds and height their height. xmin and
+            ' ymax keep the origin so that AdjustScale can reverse the mapping.
+            xMax = xMax - xMin
+            p.xmin = xMin
+            p.ymax = yMax
 
             For i As Integer = 2 To wCalcLength.pullyNoMax + 1
-                p.gx(i) = wCalcLength.X(i) - emin
-                p.gy(i) = wCalcLength.Y(i) - asize
+                p.gx(i) = wCalcLength.X(i) - xMin
+                p.gy(i) = wCalcLength.Y(i) - yMax
                 ' Y is negated because screen Y grows downward.
                 p.gy(i) = -p.gy(i)
             Next
@@ -130,21 +128,21 @@ Public Class LCPicture
             p.gy(wCalcLength.pullyNoMax + 2) = 0
 
             If Arm.No <> 0 Then
-                p.ax = CSng(Arm.X - emin)
-                p.ay = CSng(Arm.Y - asize)
+                p.ax = CSng(Arm.X - xMin)
+                p.ay = CSng(Arm.Y - yMax)
                 p.ay = -p.ay
             End If
 
 
             '画面に入れる位置と倍率
-            Dim scrWk1 As Single = pcb.Height / amax * 0.9
+            Dim yRatio As Single = pcb.Height / height * 0.9
             ' The smaller ratio keeps the aspect ratio at 90% of the box. For example, a 400x300
             ' box and a 1000x500 layout give 0.36 and 0.54, so the scale is 0.36.
-            Dim scrWk2 As Single = pcb.Width / emax * 0.9
-            If scrWk1 < scrWk2 Then
-                p.www = scrWk1
+            Dim xRatio As Single = pcb.Width / xMax * 0.9
+            If yRatio < xRatio Then
+                p.www = yRatio
             Else
-                p.www = scrWk2
+                p.www = xRatio
             End If
 
             p.max = wCalcLength.pullyNoMax
@@ -170,32 +168,32 @@ Public Class LCPicture
             End If
 
             '中心に寄せる
-            csize = Math.Abs(p.wd(1) / 2)
-            emax = p.gx(1) + csize
-            asize = p.gy(1) + csize
+            pulleySize = Math.Abs(p.wd(1) / 2)
+            xMax = p.gx(1) + pulleySize
+            yMax = p.gy(1) + pulleySize
             For i As Integer = 2 To wCalcLength.pullyNoMax + 1
-                csize = Math.Abs(p.wd(i) / 2)
-                If p.gx(i) + csize > emax Then
-                    emax = p.gx(i) + csize
+                pulleySize = Math.Abs(p.wd(i) / 2)
+                If p.gx(i) + pulleySize > xMax Then
+                    xMax = p.gx(i) + pulleySize
                 End If
-                If p.gy(i) + csize > asize Then
-                    asize = p.gy(i) + csize
+                If p.gy(i) + pulleySize > yMax Then
+                    yMax = p.gy(i) + pulleySize
                 End If
             Next
 
             If Arm.No <> 0 Then
-                If p.ax > emax Then
-                    emax = p.ax
+                If p.ax > xMax Then
+                    xMax = p.ax
                 End If
-                If p.ay > asize Then
-                    asize = p.ay
+                If p.ay > yMax Then
+                    yMax = p.ay
                 End If
             End If
 
             '中央にプーリがくるよう座標調整
-            p.xdif = (450 - emax) / 2
+            p.xdif = (450 - xMax) / 2
             ' Centring uses a fixed 450x260 area, not the size of the picture box.
-            p.ydif = (260 - asize) / 2
+            p.ydif = (260 - yMax) / 2
 
             For i As Integer = 2 To wCalcLength.pullyNoMax + 1
                 p.gx(i) = p.gx(i) + p.xdif
@@ -212,62 +210,55 @@ Public Class LCPicture
                 p.ay = p.ay + p.ydif
             End If
 
-            Dim SolidBrush As New System.Drawing.SolidBrush(GetArgbCollor("#0071bb"))
-            Dim pen As New Pen(Color.Black, 1)
-            Dim peng As New Pen(Color.Black, 1)
-            Dim penb As New Pen(Color.Blue, 1)
-            Dim penac As New Pen(Color.White, 2)
-            Dim penc As New Pen(Color.White, 2)
-            Dim pend As New Pen(Color.Red, 1)
+            Dim pulleyBrush As New System.Drawing.SolidBrush(GetArgbCollor("#0071bb"))
+            Dim outlinePen As New Pen(Color.Black, 1)
+            Dim axisPen As New Pen(Color.Black, 1)
+            Dim beltPen As New Pen(Color.Blue, 1)
+            Dim armPen As New Pen(Color.Red, 1)
 
             g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
-            peng.CustomEndCap = New System.Drawing.Drawing2D.AdjustableArrowCap(3, 3)
-            penc.CustomEndCap = New System.Drawing.Drawing2D.AdjustableArrowCap(3, 3)
+            axisPen.CustomEndCap = New System.Drawing.Drawing2D.AdjustableArrowCap(3, 3)
 
-            Dim rslt As Single
-            Dim zsize As Single
-            Dim z As Single
-            Dim w As Single
-            Dim bi As Integer
+            Dim x2 As Single
+            Dim y2 As Single
+            Dim x1 As Single
+            Dim y1 As Single
+            Dim pulleyNo As Integer
             For i As Integer = 2 To wCalcLength.pullyNoMax + 1
 
-                zsize = CSng(p.gx(i) - Math.Abs(p.wd(i) / 2) / 1.2)
-                z = CSng(p.gy(i) - Math.Abs(p.wd(i) / 2) / 1.2)
-                rslt = CSng(Math.Abs(p.wd(i)) / 1.2)
-                w = CSng(Math.Abs(p.wd(i)) / 1.2)
 
                 '半径と回転の方向(1プーリ・2プーリ　同じ条件で描く)
                 If i = 2 Then
-                    g.FillEllipse(SolidBrush, CSng((p.gx(i) - Math.Abs(p.wd(i) / 2))), CSng((p.gy(i)) - Math.Abs(p.wd(i) / 2)), CSng(Math.Abs(p.wd(i))), CSng(Math.Abs(p.wd(i))))
+                    g.FillEllipse(pulleyBrush, CSng((p.gx(i) - Math.Abs(p.wd(i) / 2))), CSng((p.gy(i)) - Math.Abs(p.wd(i) / 2)), CSng(Math.Abs(p.wd(i))), CSng(Math.Abs(p.wd(i))))
                     If p.wd(i) < 0 Then
-                        plflag = -1
+                        firstSign = -1
                     Else
-                        plflag = 1
+                        firstSign = 1
                     End If
                 End If
 
-                If p.wd(i) * plflag < 0 Then
-                    g.FillEllipse(SolidBrush, CSng((p.gx(i) - Math.Abs(p.wd(i) / 2))), CSng((p.gy(i)) - Math.Abs(p.wd(i) / 2)), CSng(Math.Abs(p.wd(i))), CSng(Math.Abs(p.wd(i))))
+                If p.wd(i) * firstSign < 0 Then
+                    g.FillEllipse(pulleyBrush, CSng((p.gx(i) - Math.Abs(p.wd(i) / 2))), CSng((p.gy(i)) - Math.Abs(p.wd(i) / 2)), CSng(Math.Abs(p.wd(i))), CSng(Math.Abs(p.wd(i))))
                 Else
-                    g.FillEllipse(SolidBrush, CSng((p.gx(i) - Math.Abs(p.wd(i) / 2))), CSng((p.gy(i)) - Math.Abs(p.wd(i) / 2)), CSng(Math.Abs(p.wd(i))), CSng(Math.Abs(p.wd(i))))
+                    g.FillEllipse(pulleyBrush, CSng((p.gx(i) - Math.Abs(p.wd(i) / 2))), CSng((p.gy(i)) - Math.Abs(p.wd(i) / 2)), CSng(Math.Abs(p.wd(i))), CSng(Math.Abs(p.wd(i))))
                 End If
 
-                g.DrawEllipse(pen, CSng((p.gx(i) - Math.Abs(p.wd(i) / 2))), CSng((p.gy(i)) - Math.Abs(p.wd(i) / 2)), CSng(Math.Abs(p.wd(i))), CSng(Math.Abs(p.wd(i))))
+                g.DrawEllipse(outlinePen, CSng((p.gx(i) - Math.Abs(p.wd(i) / 2))), CSng((p.gy(i)) - Math.Abs(p.wd(i) / 2)), CSng(Math.Abs(p.wd(i))), CSng(Math.Abs(p.wd(i))))
 
-                Dim DF As New Font("consolas", 7)
+                Dim labelFont As New Font("consolas", 7)
                 ' Labels number the pulleys from 1.
-                bi = i - 1
-                g.DrawString(bi.ToString(), DF, Brushes.White, p.gx(i), p.gy(i))
-                DF.Dispose()
+                pulleyNo = i - 1
+                g.DrawString(pulleyNo.ToString(), labelFont, Brushes.White, p.gx(i), p.gy(i))
+                labelFont.Dispose()
 
                 '直線経路描画
-                z = CSng(p.gx(i) - p.wd(i) / 2 * Math.Sin(wCalcLength.ang3(i - 1)))
+                x1 = CSng(p.gx(i) - p.wd(i) / 2 * Math.Sin(wCalcLength.ang3(i - 1)))
                 ' Tangent points are offset half a diameter along ang3. For the last pulley, i+1
                 ' is the closing slot, i.e. pulley 1.
-                w = CSng(p.gy(i) - p.wd(i) / 2 * Math.Cos(wCalcLength.ang3(i - 1)))
-                rslt = CSng(p.gx(i + 1) - p.wd(i + 1) / 2 * Math.Sin(wCalcLength.ang3(i - 1)))
-                zsize = CSng(p.gy(i + 1) - p.wd(i + 1) / 2 * Math.Cos(wCalcLength.ang3(i - 1)))
-                g.DrawLine(penb, z, w, rslt, zsize)
+                y1 = CSng(p.gy(i) - p.wd(i) / 2 * Math.Cos(wCalcLength.ang3(i - 1)))
+                x2 = CSng(p.gx(i + 1) - p.wd(i + 1) / 2 * Math.Sin(wCalcLength.ang3(i - 1)))
+                y2 = CSng(p.gy(i + 1) - p.wd(i + 1) / 2 * Math.Cos(wCalcLength.ang3(i - 1)))
+                g.DrawLine(beltPen, x1, y1, x2, y2)
             Next
 
             '角度保持線描画
@@ -277,28 +268,26 @@ Public Class LCPicture
                 ' index az+1.
                 p.az = Arm.No
 
-                g.DrawLine(pend, p.ax, p.ay, p.gx(p.az + 1), p.gy(p.az + 1))
+                g.DrawLine(armPen, p.ax, p.ay, p.gx(p.az + 1), p.gy(p.az + 1))
 
             End If
 
 
             '左下のｘｙ軸の描画
-            g.DrawLine(peng, 10, pcb.Height - 10, 60, pcb.Height - 10)
-            g.DrawLine(peng, 10, pcb.Height - 10, 10, pcb.Height - 50)
+            g.DrawLine(axisPen, 10, pcb.Height - 10, 60, pcb.Height - 10)
+            g.DrawLine(axisPen, 10, pcb.Height - 10, 10, pcb.Height - 50)
 
-            Dim SystemFont As New Font("Source Code Pro", 6)
-            g.DrawString("Y", SystemFont, Brushes.Black, 1, pcb.Height - 30)
-            g.DrawString("X", SystemFont, Brushes.Black, 30, pcb.Height - 10)
-            SystemFont.Dispose()
+            Dim axisFont As New Font("Source Code Pro", 6)
+            g.DrawString("Y", axisFont, Brushes.Black, 1, pcb.Height - 30)
+            g.DrawString("X", axisFont, Brushes.Black, 30, pcb.Height - 10)
+            axisFont.Dispose()
 
-            pen.Dispose()
-            peng.Dispose()
-            penb.Dispose()
-            penac.Dispose()
-            penc.Dispose()
-            pend.Dispose()
+            outlinePen.Dispose()
+            axisPen.Dispose()
+            beltPen.Dispose()
+            armPen.Dispose()
             g.Dispose()
-            SolidBrush.Dispose()
+            pulleyBrush.Dispose()
 
             pcb.Image = canvas
 
@@ -334,11 +323,11 @@ Public Class LCPicture
             layout.Xcoord = (p.gx(i + 2) - p.xdif) / p.www + p.xmin
 
             'm_yyy　＝　(gy - ydif) / www （but,Y軸反転のため) ＋ ymax
-            Dim cm_Yyy As Single = p.gy(i + 2) - p.ydif
+            Dim y As Single = p.gy(i + 2) - p.ydif
             ' Undoes DrawPicture's Y flip. For X, gx 100, xdif 20, www 0.5 and xmin 10 give
             ' (100-20)/0.5+10 = 170.
-            cm_Yyy = -cm_Yyy
-            layout.Ycoord = cm_Yyy / p.www + p.ymax
+            y = -y
+            layout.Ycoord = y / p.www + p.ymax
             ' Layout is written back because the loop edits a copy of the structure.
             layoutList(i) = layout
 
@@ -362,20 +351,16 @@ Public Class LCPicture
         ' Draws onto the canvas and p.az left by DrawPicture, so DrawPicture must run first.
         Dim g As Graphics = Graphics.FromImage(canvas)
 
-        Dim tension As Integer
-
-        tension = arm.No
-
         ' 受け渡し配列数変更
-        Dim qpxrq(2) As Single
-        qpxrq = ToGraphic(p, calcTension.qx, calcTension.qy)
+        Dim tensionPoint(2) As Single
+        tensionPoint = ToGraphic(p, calcTension.qx, calcTension.qy)
 
-        Dim penc As New Pen(Color.Aqua, 1)
+        Dim tensionPen As New Pen(Color.Aqua, 1)
 
         ' The line runs from the arm's pulley to the tension point, converted to picture
         ' coordinates.
-        g.DrawLine(penc, p.gx(p.az + 1), p.gy(p.az + 1), qpxrq(0), qpxrq(1))
-        penc.Dispose()
+        g.DrawLine(tensionPen, p.gx(p.az + 1), p.gy(p.az + 1), tensionPoint(0), tensionPoint(1))
+        tensionPen.Dispose()
         g.Dispose()
 
         pcb.Image = canvas
@@ -398,25 +383,21 @@ Public Class LCPicture
 
         Dim g As Graphics = Graphics.FromImage(canvas)
 
-        Dim tension As Integer
-
-        tension = arm.No
-
         ' 受け渡し配列数変更
-        Dim qpxrq(2) As Single
-        Dim qpxrq2(2) As Single
+        Dim springStart(2) As Single
+        Dim springEnd(2) As Single
 
         ' The spring ends are in layout coordinates and are mapped onto the same picture as the
         ' pulleys.
-        qpxrq = ToGraphic(p, calcSpring.sx0, calcSpring.sy0)
+        springStart = ToGraphic(p, calcSpring.sx0, calcSpring.sy0)
 
 
-        qpxrq2 = ToGraphic(p, calcSpring.sx1, calcSpring.sy1)
+        springEnd = ToGraphic(p, calcSpring.sx1, calcSpring.sy1)
 
-        Dim penc As New Pen(Color.Green, 1)
+        Dim springPen As New Pen(Color.Green, 1)
 
-        g.DrawLine(penc, qpxrq(0), qpxrq(1), qpxrq2(0), qpxrq2(1))
-        penc.Dispose()
+        g.DrawLine(springPen, springStart(0), springStart(1), springEnd(0), springEnd(1))
+        springPen.Dispose()
         g.Dispose()
 
         pcb.Image = canvas

@@ -12,44 +12,41 @@ Public Class Picture
 
             Dim i As Integer
             Dim sb As SolidBrush
-            Dim pent As Pen
-            Dim penl As Pen
-            Dim pena As Pen
+            Dim outlinePen As Pen
+            Dim axisPen As Pen
+            Dim beltPen As Pen
 
             Dim cl As CalcLength
 
-            Dim x As Single, w As Single, l As Single, cx As Single, cy As Single
+            Dim x1 As Single, width As Single, height As Single, armX As Single, armY As Single
 
-            Dim mx As Double
-            Dim amx As Single
-            Dim my As Single
-            Dim amy As Single
-            Dim segx As Single
-            Dim segy As Single
-            Dim sega As Single
+            Dim pulleySize As Double
+            Dim yMin As Single
+            Dim xMax As Single
+            Dim yMax As Single
+            Dim xMin As Single
 
             Dim YRatio As Single
             Dim XRatio As Single
 
-            my = 0.0
-            l = 0.0
-            w = 0.0
-            segy = 0.0
-            segx = 0.0
-            sega = 0.0
+            yMin = 0.0
+            height = 0.0
+            width = 0.0
+            yMax = 0.0
+            xMax = 0.0
+            xMin = 0.0
 
-            Dim CircleDiameter As Single
+            Dim arcSize As Single
 
             Dim layoutItem As Layout
             Dim lay As Integer
 
 
-            Dim txtA As Single
-            Dim txtW As Single
-            Dim texty As Single
-            Dim textx As Single
+            Dim y1 As Single
+            Dim y2 As Single
+            Dim x2 As Single
 
-            Dim Font As Font
+            Dim labelFont As Font
             Dim txtCaption As Integer
 
             cl = Main.Calc.CalcLength 'Retrieve information from Main.Calc, and add it into cl variable
@@ -86,56 +83,53 @@ Public Class Picture
 
             ' The bounding box in layout units uses half of |R| around each centre, so whole discs
             ' fit.
-            mx = Math.Abs(cl.R(2)) 'interpolation
+            pulleySize = Math.Abs(cl.R(2))
 
-            segx = cl.X(2) + mx / 2
-            sega = cl.X(2) - mx / 2
-            segy = cl.Y(2) + mx / 2
-            my = cl.Y(2) - mx / 2
+            xMax = cl.X(2) + pulleySize / 2
+            xMin = cl.X(2) - pulleySize / 2
+            yMax = cl.Y(2) + pulleySize / 2
+            yMin = cl.Y(2) - pulleySize / 2
 
             For i = 3 To cl.pullyNoMax + 1
 
-                mx = Math.Abs(cl.R(i))
+                pulleySize = Math.Abs(cl.R(i))
 
-                If cl.X(i) + mx / 2 > segx Then segx = cl.X(i) + mx / 2
-                If cl.X(i) - mx / 2 < sega Then sega = cl.X(i) - mx / 2
+                If cl.X(i) + pulleySize / 2 > xMax Then xMax = cl.X(i) + pulleySize / 2
+                If cl.X(i) - pulleySize / 2 < xMin Then xMin = cl.X(i) - pulleySize / 2
 
-                If cl.Y(i) + mx / 2 > segy Then
-                    segy = cl.Y(i) + mx / 2
+                If cl.Y(i) + pulleySize / 2 > yMax Then
+                    yMax = cl.Y(i) + pulleySize / 2
                 End If
 
-                If cl.Y(i) - mx / 2 < my Then
-                    my = cl.Y(i) - mx / 2
+                If cl.Y(i) - pulleySize / 2 < yMin Then
+                    yMin = cl.Y(i) - pulleySize / 2
                 End If
 
             Next
 
-            'If With Arm ton
+            ' With an arm
             If Arm.No <> 0 Then
-                cx = Arm.X
-                amx = Arm.X
-                cy = Arm.Y
-                amy = Arm.Y
-                If cx > segx Then segx = cx
-                If amx < sega Then sega = amx
-                If cy > segy Then segy = cy
-                If amy < my Then
-                    my = amy
+                armX = Arm.X
+                armY = Arm.Y
+                If armX > xMax Then xMax = armX
+                If armX < xMin Then xMin = armX
+                If armY > yMax Then yMax = armY
+                If armY < yMin Then
+                    yMin = armY
                 End If
             End If
 
             ' Height and width of the box that gets scaled into the picture box.
-            l = segy - my   'basic size
-            w = segx - sega
+            height = yMax - yMin
+            width = xMax - xMin
 
-            'rounding
-            p.xmin = sega
-            p.ymax = segy
+            p.xmin = xMin
+            p.ymax = yMax
 
             For i = 2 To cl.pullyNoMax + 1
 
-                p.gx(i) = cl.X(i) - sega
-                p.gy(i) = cl.Y(i) - segy
+                p.gx(i) = cl.X(i) - xMin
+                p.gy(i) = cl.Y(i) - yMax
                 ' Screen Y grows downward. After subtracting the top edge every value is 0 or
                 ' less, and negating makes it 0 or more.
                 p.gy(i) = p.gy(i) * -1   'Rotation upside down
@@ -146,16 +140,16 @@ Public Class Picture
             p.gy(cl.pullyNoMax + 2) = 0
 
             If Arm.No <> 0 Then
-                p.ax = Arm.X - sega
-                p.ay = Arm.Y - segy
+                p.ax = Arm.X - xMin
+                p.ay = Arm.Y - yMax
                 p.ay = p.ay * -1   'Rotation upside down
             End If
 
-            ' The factor 0.9 leaves a 10% margin. For example, a 450x260 box with l=200 and w=500
-            ' gives YRatio 1.17 and XRatio 0.81, so www=0.81. The smaller ratio keeps both axes
-            ' inside.
-            YRatio = (pcb.Height / l) * 0.9
-            XRatio = (pcb.Width / w) * 0.9
+            ' The factor 0.9 leaves a 10% margin. For example, a 450x260 box with height=200 and
+            ' width=500 gives YRatio 1.17 and XRatio 0.81, so www=0.81. The smaller ratio keeps
+            ' both axes inside.
+            YRatio = (pcb.Height / height) * 0.9
+            XRatio = (pcb.Width / width) * 0.9
 
             If YRatio < XRatio Then
                 p.www = YRatio
@@ -181,7 +175,7 @@ Public Class Picture
 
             Next
 
-            'If With Arm ton
+            ' With an arm
             If Arm.No <> 0 Then
                 p.ax = p.ax * p.www
                 p.ay = p.ay * p.www
@@ -190,28 +184,28 @@ Public Class Picture
                 p.al = p.al * p.www
             End If
 
-            mx = Math.Abs(p.wd(1) / 2)
-            segx = p.gx(1) + mx
-            segy = p.gy(1) + mx
+            pulleySize = Math.Abs(p.wd(1) / 2)
+            xMax = p.gx(1) + pulleySize
+            yMax = p.gy(1) + pulleySize
 
             For i = 2 To cl.pullyNoMax + 1
-                mx = Math.Abs(p.wd(i) / 2)
-                If p.gx(i) + mx > segx Then segx = p.gx(i) + mx
-                If p.gy(i) + mx > segy Then
-                    segy = p.gy(i) + mx
+                pulleySize = Math.Abs(p.wd(i) / 2)
+                If p.gx(i) + pulleySize > xMax Then xMax = p.gx(i) + pulleySize
+                If p.gy(i) + pulleySize > yMax Then
+                    yMax = p.gy(i) + pulleySize
                 End If
             Next
 
-            'If With Arm ton
+            ' With an arm
             If Arm.No <> 0 Then
-                If p.ax > segx Then segx = p.ax
-                If p.ay > segy Then segy = p.ay
+                If p.ax > xMax Then xMax = p.ax
+                If p.ay > yMax Then yMax = p.ay
             End If
 
 
             'Centering the Layout coordinate system
-            p.xdif = (450 - segx) / 2
-            p.ydif = (260 - segy) / 2
+            p.xdif = (450 - xMax) / 2
+            p.ydif = (260 - yMax) / 2
 
             For i = 2 To cl.pullyNoMax + 1
                 p.gx(i) = p.gx(i) + p.xdif
@@ -221,25 +215,23 @@ Public Class Picture
             p.gx(cl.pullyNoMax + 2) = p.gx(2)
             p.gy(cl.pullyNoMax + 2) = p.gy(2)
 
-            'If With Arm ton
+            ' With an arm
             If Arm.No <> 0 Then
                 p.ax = p.ax + p.xdif
                 p.ay = p.ay + p.ydif
             End If
 
             sb = New SolidBrush(Me.GetArgbCollor("#0071bb"))
-            pent = New Pen(Color.Black, 1)
-            penl = New Pen(Color.Black, 1)
-            pena = New Pen(Color.Blue, 1)
-            Dim pen2 As Pen = New Pen(Color.White, 2)
-
-            Dim pen3 As Pen = New Pen(Color.White, 2)
-            Dim pen4 As Pen = New Pen(Color.Red, 1)
+            outlinePen = New Pen(Color.Black, 1)
+            axisPen = New Pen(Color.Black, 1)
+            beltPen = New Pen(Color.Blue, 1)
+            Dim arrowPen As Pen = New Pen(Color.White, 2)
+            Dim armPen As Pen = New Pen(Color.Red, 1)
             g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
             'Create the Arrow
-            penl.CustomEndCap = New Drawing2D.AdjustableArrowCap(3, 3)
-            pen3.CustomEndCap = New Drawing2D.AdjustableArrowCap(3, 3)
+            axisPen.CustomEndCap = New Drawing2D.AdjustableArrowCap(3, 3)
+            arrowPen.CustomEndCap = New Drawing2D.AdjustableArrowCap(3, 3)
 
             ' Pulleys whose pitch sign differs from pulley 1 turn the opposite way, so their arrow
             ' sweep is reversed.
@@ -249,21 +241,20 @@ Public Class Picture
 
                 ' The arrow arc sits inside the disc at 1/1.2 of its diameter. It starts at the
                 ' top (-90) and sweeps a quarter turn.
-                x = p.gx(i) - (Math.Abs(p.wd(i) / 2) / 1.2)
+                x1 = p.gx(i) - (Math.Abs(p.wd(i) / 2) / 1.2)
 
-                txtW = p.gy(i) - (Math.Abs(p.wd(i) / 2) / 1.2)
+                y1 = p.gy(i) - (Math.Abs(p.wd(i) / 2) / 1.2)
 
-                CircleDiameter = Math.Abs(p.wd(i)) / 1.2
-                txtA = Math.Abs(p.wd(i)) / 1.2
+                arcSize = Math.Abs(p.wd(i)) / 1.2
 
                 If i = 2 Then
                     g.FillEllipse(sb, p.gx(i) - Math.Abs(p.wd(i) / 2), p.gy(i) - Math.Abs(p.wd(i) / 2), Math.Abs(p.wd(i)), Math.Abs(p.wd(i)))
 
                     If InputData.Rotation = 0 Then '⇐
-                        g.DrawArc(pen3, x, txtW, CircleDiameter, txtA, -90, 90)
+                        g.DrawArc(arrowPen, x1, y1, arcSize, arcSize, -90, 90)
 
                     Else '⇒
-                        g.DrawArc(pen3, x, txtW, CircleDiameter, txtA, -90, -90)
+                        g.DrawArc(arrowPen, x1, y1, arcSize, arcSize, -90, -90)
 
                     End If
 
@@ -278,67 +269,66 @@ Public Class Picture
                     g.FillEllipse(sb, p.gx(i) - Math.Abs(p.wd(i) / 2), p.gy(i) - Math.Abs(p.wd(i) / 2), Math.Abs(p.wd(i)), Math.Abs(p.wd(i)))
 
                     If InputData.Rotation = 0 Then
-                        g.DrawArc(pen3, x, txtW, CircleDiameter, txtA, -90, -90)
+                        g.DrawArc(arrowPen, x1, y1, arcSize, arcSize, -90, -90)
                     Else
-                        g.DrawArc(pen3, x, txtW, CircleDiameter, txtA, -90, 90)
+                        g.DrawArc(arrowPen, x1, y1, arcSize, arcSize, -90, 90)
                     End If
 
                 Else
                     g.FillEllipse(sb, p.gx(i) - Math.Abs(p.wd(i) / 2), p.gy(i) - Math.Abs(p.wd(i) / 2), Math.Abs(p.wd(i)), Math.Abs(p.wd(i)))
 
                     If InputData.Rotation = 0 Then '⇐
-                        g.DrawArc(pen3, x, txtW, CircleDiameter, txtA, -90, 90)
+                        g.DrawArc(arrowPen, x1, y1, arcSize, arcSize, -90, 90)
 
                     Else '⇒
-                        g.DrawArc(pen3, x, txtW, CircleDiameter, txtA, -90, -90)
+                        g.DrawArc(arrowPen, x1, y1, arcSize, arcSize, -90, -90)
 
                     End If
                 End If
 
-                g.DrawEllipse(pent, p.gx(i) - Math.Abs(p.wd(i) / 2), p.gy(i) - Math.Abs(p.wd(i) / 2), Math.Abs(p.wd(i)), Math.Abs(p.wd(i)))
+                g.DrawEllipse(outlinePen, p.gx(i) - Math.Abs(p.wd(i) / 2), p.gy(i) - Math.Abs(p.wd(i) / 2), Math.Abs(p.wd(i)), Math.Abs(p.wd(i)))
 
-                Font = New Font("consolas", 7)
+                labelFont = New Font("consolas", 7)
                 txtCaption = i - 1
-                g.DrawString(txtCaption.ToString, Font, Brushes.White, p.gx(i), p.gy(i))
-                Font.Dispose()
+                g.DrawString(txtCaption.ToString, labelFont, Brushes.White, p.gx(i), p.gy(i))
+                labelFont.Dispose()
 
                 ' Tangent points use signed sizes, so a negative pulley is touched on the opposite
                 ' side. When i is the last pulley, i+1 is the copy of pulley 1.
-                x = p.gx(i) - (p.wd(i) / 2 * Math.Sin((cl.ang3(i - 1))))
+                x1 = p.gx(i) - (p.wd(i) / 2 * Math.Sin((cl.ang3(i - 1))))
 
-                txtW = p.gy(i) - (p.wd(i) / 2 * Math.Cos(cl.ang3(i - 1)))
+                y1 = p.gy(i) - (p.wd(i) / 2 * Math.Cos(cl.ang3(i - 1)))
 
-                textx = p.gx(i + 1) - (p.wd(i + 1) / 2 * Math.Sin(cl.ang3(i - 1)))
-                texty = p.gy(i + 1) - (p.wd(i + 1) / 2 * Math.Cos(cl.ang3(i - 1)))
+                x2 = p.gx(i + 1) - (p.wd(i + 1) / 2 * Math.Sin(cl.ang3(i - 1)))
+                y2 = p.gy(i + 1) - (p.wd(i + 1) / 2 * Math.Cos(cl.ang3(i - 1)))
 
-                g.DrawLine(pena, x, txtW, textx, texty)
+                g.DrawLine(beltPen, x1, y1, x2, y2)
 
             Next i
 
-            'If With Arm ton
+            ' With an arm
             If Arm.No <> 0 Then
                 p.az = Arm.No
                 ' Pulley Arm.No is stored at index Arm.No+1. p.az is kept for DrawTension.
-                g.DrawLine(pen4, p.ax, p.ay, p.gx(p.az + 1), p.gy(p.az + 1))
+                g.DrawLine(armPen, p.ax, p.ay, p.gx(p.az + 1), p.gy(p.az + 1))
             End If
 
             ' The axis arrows are fixed at the bottom-left corner: 50 px for X and 40 px for Y.
-            g.DrawLine(penl, 10, pcb.Height - 10, 60, pcb.Height - 10)
-            g.DrawLine(penl, 10, pcb.Height - 10, 10, pcb.Height - 50)
+            g.DrawLine(axisPen, 10, pcb.Height - 10, 60, pcb.Height - 10)
+            g.DrawLine(axisPen, 10, pcb.Height - 10, 10, pcb.Height - 50)
 
-            Dim f As Font
-            f = New Font("Source Code Pro", 6)
+            Dim axisFont As Font
+            axisFont = New Font("Source Code Pro", 6)
 
-            g.DrawString("Y", f, Brushes.Black, 1, pcb.Height - 30)
-            g.DrawString("X", f, Brushes.Black, 30, pcb.Height - 10)
-            f.Dispose()
+            g.DrawString("Y", axisFont, Brushes.Black, 1, pcb.Height - 30)
+            g.DrawString("X", axisFont, Brushes.Black, 30, pcb.Height - 10)
+            axisFont.Dispose()
 
-            pent.Dispose()
-            penl.Dispose()
-            pena.Dispose()
-            pen2.Dispose()
-            pen3.Dispose()
-            pen4.Dispose()
+            outlinePen.Dispose()
+            axisPen.Dispose()
+            beltPen.Dispose()
+            arrowPen.Dispose()
+            armPen.Dispose()
             g.Dispose()
             sb.Dispose()
 
@@ -384,17 +374,14 @@ Public Class Picture
     ''' </summary>
     Public Function DrawTension(ByRef pcb As PictureBox, Arm As GarneLor.RotationalMove, CalcTension As GarneLor.CalcTension) As Integer
         Dim g As Graphics = Graphics.FromImage(Me.canvas)
-        Dim No As Integer
-
-        No = Arm.No
         Dim q() As Single = New Single(2) {}
 
         q = ToGraphic(p, CInt(CalcTension.qx), CInt(CalcTension.qy))
 
-        Dim pen4 As Pen
-        pen4 = New Pen(Color.Aqua, 1)
-        g.DrawLine(pen4, p.gx(p.az + 1), p.gy(p.az + 1), q(0), q(1))
-        pen4.Dispose()
+        Dim tensionPen As Pen
+        tensionPen = New Pen(Color.Aqua, 1)
+        g.DrawLine(tensionPen, p.gx(p.az + 1), p.gy(p.az + 1), q(0), q(1))
+        tensionPen.Dispose()
         g.Dispose()
 
         pcb.Image = Me.canvas
@@ -407,19 +394,16 @@ Public Class Picture
     ''' </summary>
     Public Function DrawSpring(ByRef pcb As PictureBox, Arm As GarneLor.RotationalMove, CalcSpring As GarneLor.CalcSpring) As Integer
         Dim g As Graphics = Graphics.FromImage(Me.canvas)
-        Dim No As Integer
-
-        No = Arm.No
         Dim xy0() As Single = New Single(2) {}
         Dim xy1() As Single = New Single(2) {}
 
         xy0 = ToGraphic(p, CInt(CalcSpring.sx0), CInt(CalcSpring.sy0))
         xy1 = ToGraphic(p, CInt(CalcSpring.sx1), CInt(CalcSpring.sy1))
 
-        Dim pen4 As Pen
-        pen4 = New Pen(Color.Green, 1)
-        g.DrawLine(pen4, xy0(0), xy0(1), xy1(0), xy1(1))
-        pen4.Dispose()
+        Dim springPen As Pen
+        springPen = New Pen(Color.Green, 1)
+        g.DrawLine(springPen, xy0(0), xy0(1), xy1(0), xy1(1))
+        springPen.Dispose()
         g.Dispose()
         pcb.Image = Me.canvas
         Return 0
