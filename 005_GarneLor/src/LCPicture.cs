@@ -42,25 +42,25 @@ namespace GarneLor
 			int functionReturnValue = 0;
 			Graphics g;
 
-			System.Drawing.SolidBrush bru;
-			System.Drawing.Pen pen1, p1, p3;
+			System.Drawing.SolidBrush pulleyBrush;
+			System.Drawing.Pen outlinePen, axisPen, beltPen;
 			LCCalc obj;
 			CalcLength CalcLength;
 
 			Font fnt;
 			int i;
 
-			System.Drawing.Pen p4, p5, p2;
-			float OX, OY, OW, OH;
-			float inch = 0;
+			System.Drawing.Pen armPen;
+			float armX, armY;
+			float height = 0;
 			float xmaxall = 0;
 			float xminall = 0;
 			float ymaxall = 0;
 			float yminall = 0;
 			double dia;
-			float mx, my, ny, yd, xd;
+			float mx, my, ny, yRatio, xRatio;
 			float wid2;
-			float wwww = 0;
+			float firstSign = 0;
 
 
 
@@ -132,23 +132,21 @@ namespace GarneLor
 
 				//アーム判定
 				if (arm.No != 0) {
-					OW = (float)arm.X;
-					OX = (float)arm.X;
-					OH = (float)arm.Y;
-					OY = (float)arm.Y;
-					if (OW > xmaxall)
-						xmaxall = OW;
-					if (OX < xminall)
-						xminall = OX;
-					if (OH > ymaxall)
-						ymaxall = OH;
-					if (OY < yminall)
-						yminall = OY;
+					armX = (float)arm.X;
+					armY = (float)arm.Y;
+					if (armX > xmaxall)
+						xmaxall = armX;
+					if (armX < xminall)
+						xminall = armX;
+					if (armY > ymaxall)
+						ymaxall = armY;
+					if (armY < yminall)
+						yminall = armY;
 				}
 
-				// Despite its name, inch is the real height of the bounding box, and wid2 is its
-				// width. If either is zero, the division below gives infinity.
-				inch = ymaxall - yminall;
+				// height is the height of the bounding box, and wid2 is its width. If either is
+				// zero, the division below gives infinity.
+				height = ymaxall - yminall;
 				wid2 = xmaxall - xminall;
 
 				//左下基点座標計算
@@ -174,14 +172,14 @@ namespace GarneLor
 				}
 
 				//配置図枠内に収まるプーリ径再設定
-				yd = (float)(pcb.Height / inch * 0.9);  // 枠に対して0.9の大きさ
-				xd = (float)(pcb.Width / wid2 * 0.9);   // 枠に対して0.9の大きさ
+				yRatio = (float)(pcb.Height / height * 0.9);  // 枠に対して0.9の大きさ
+				xRatio = (float)(pcb.Width / wid2 * 0.9);   // 枠に対して0.9の大きさ
 
-				if (yd < xd) {
-					p.www = yd;
+				if (yRatio < xRatio) {
+					p.www = yRatio;
 				}
 				else {
-					p.www = xd;
+					p.www = xRatio;
 				}
 				p.max = CalcLength.pullyNoMax;
 
@@ -249,17 +247,15 @@ namespace GarneLor
 				}
 
 				//枠作成
-				bru = new System.Drawing.SolidBrush(GetArgbCollor("#0071bb"));
-				pen1 = new System.Drawing.Pen(Color.Black, 1);
+				pulleyBrush = new System.Drawing.SolidBrush(GetArgbCollor("#0071bb"));
+				outlinePen = new System.Drawing.Pen(Color.Black, 1);
 
-				p1 = new System.Drawing.Pen(Color.Black, 1);
-				p3 = new System.Drawing.Pen(Color.Blue, 1);
+				axisPen = new System.Drawing.Pen(Color.Black, 1);
+				beltPen = new System.Drawing.Pen(Color.Blue, 1);
 
 
-				p4 = new System.Drawing.Pen(Color.White, 2);
-				p5 = new System.Drawing.Pen(Color.White, 2);
 
-				p2 = new System.Drawing.Pen(Color.Red, 1);
+				armPen = new System.Drawing.Pen(Color.Red, 1);
 
 				//アンチエリアシングする。
 				g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias;
@@ -267,9 +263,8 @@ namespace GarneLor
 
 
 				//矢印を付ける(Ｌ)
-				p1.CustomEndCap = new AdjustableArrowCap(3, 3);
+				axisPen.CustomEndCap = new AdjustableArrowCap(3, 3);
 
-				p5.CustomEndCap = new AdjustableArrowCap(3, 3);
 
 				//印字
 				for (i = 2; i <= CalcLength.pullyNoMax + 1; i++) {
@@ -279,27 +274,27 @@ namespace GarneLor
 					mx = Math.Abs(p.wd[i]) / (float)1.2; //幅寸法
 					ny = Math.Abs(p.wd[i]) / (float)1.2; //高さ寸法
 
-					// wwww takes the sign of pulley 1. Both branches below fill with the same
-					// brush.
+					// firstSign takes the sign of pulley 1. Both branches below fill with the
+					// same brush.
 					if (i == 2) {
 						//基本プーリは青色で表示
-						g.FillEllipse(bru, p.gx[i] - Math.Abs(p.wd[i] / 2), p.gy[i] - Math.Abs(p.wd[i] / 2), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
+						g.FillEllipse(pulleyBrush, p.gx[i] - Math.Abs(p.wd[i] / 2), p.gy[i] - Math.Abs(p.wd[i] / 2), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
 						if (p.wd[i] < 0) {
-							wwww = -1;
+							firstSign = -1;
 						}
 						else {
-							wwww = 1;
+							firstSign = 1;
 						}
 					}
 
-					if ((p.wd[i] * wwww) < 0) {
-						g.FillEllipse(bru, p.gx[i] - Math.Abs(p.wd[i] / 2), p.gy[i] - Math.Abs(p.wd[i] / 2), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
+					if ((p.wd[i] * firstSign) < 0) {
+						g.FillEllipse(pulleyBrush, p.gx[i] - Math.Abs(p.wd[i] / 2), p.gy[i] - Math.Abs(p.wd[i] / 2), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
 					}
 					else {
-						g.FillEllipse(bru, p.gx[i] - Math.Abs(p.wd[i] / 2), p.gy[i] - Math.Abs(p.wd[i] / 2), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
+						g.FillEllipse(pulleyBrush, p.gx[i] - Math.Abs(p.wd[i] / 2), p.gy[i] - Math.Abs(p.wd[i] / 2), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
 
 					}
-					g.DrawEllipse(pen1, p.gx[i] - Math.Abs(p.wd[i] / 2), p.gy[i] - Math.Abs(p.wd[i] / 2), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
+					g.DrawEllipse(outlinePen, p.gx[i] - Math.Abs(p.wd[i] / 2), p.gy[i] - Math.Abs(p.wd[i] / 2), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
 
 					fnt = new Font("consolas", 7);
 
@@ -314,7 +309,7 @@ namespace GarneLor
 					mx = (float)(p.gx[i + 1] - p.wd[i + 1] / 2 * Math.Sin(CalcLength.ang3[i - 1]));
 					ny = (float)(p.gy[i + 1] - p.wd[i + 1] / 2 * Math.Cos(CalcLength.ang3[i - 1]));
 
-					g.DrawLine(p3, wid2, my, mx, ny);
+					g.DrawLine(beltPen, wid2, my, mx, ny);
 
 				}
 
@@ -325,14 +320,14 @@ namespace GarneLor
 
 					// az is the 1-based pulley number of the arm, so az+1 gives its slot in the
 					// arrays. DrawTension relies on az set here.
-					g.DrawLine(p2, p.ax, p.ay, p.gx[p.az + 1], p.gy[p.az + 1]);
+					g.DrawLine(armPen, p.ax, p.ay, p.gx[p.az + 1], p.gy[p.az + 1]);
 
 				}
 
 
 				// These lines draw the X/Y axis marker in the bottom-left corner with arrow heads.
-				g.DrawLine(p1, 10, pcb.Height - 10, 60, pcb.Height - 10);
-				g.DrawLine(p1, 10, pcb.Height - 10, 10, pcb.Height - 50);
+				g.DrawLine(axisPen, 10, pcb.Height - 10, 60, pcb.Height - 10);
+				g.DrawLine(axisPen, 10, pcb.Height - 10, 10, pcb.Height - 50);
 
 
 
@@ -343,14 +338,12 @@ namespace GarneLor
 				fnt.Dispose();
 
 
-				pen1.Dispose();
-				p1.Dispose();
-				p3.Dispose();
-				p5.Dispose();
-				p4.Dispose();
-				p2.Dispose();
+				outlinePen.Dispose();
+				axisPen.Dispose();
+				beltPen.Dispose();
+				armPen.Dispose();
 				g.Dispose();
-				bru.Dispose();
+				pulleyBrush.Dispose();
 
 				pcb.Image = canvas;
 
@@ -516,23 +509,19 @@ namespace GarneLor
 		/// </summary>
 		public int DrawTension(ref PictureBox pcb, List<Layout> LayoutList, RotationalMove Arm, CalcTension CalcTension)
 		{
-			Pen p10;
-			int n10;
-
+			Pen tensionPen;
 			Graphics g = Graphics.FromImage(canvas);
 
-			n10 = Arm.No;
-
 			//Tension描画
-			float[] aa = new float[3];
+			float[] tensionPoint = new float[3];
 
-			aa = ToGraphic(p, (int)Math.Round(CalcTension.qx), (int)Math.Round(CalcTension.qy));
+			tensionPoint = ToGraphic(p, (int)Math.Round(CalcTension.qx), (int)Math.Round(CalcTension.qy));
 
-			p10 = new Pen(Color.Aqua, 1);
+			tensionPen = new Pen(Color.Aqua, 1);
 
 
-			g.DrawLine(p10, p.gx[p.az + 1], p.gy[p.az + 1], aa[0], aa[1]);
-			p10.Dispose();
+			g.DrawLine(tensionPen, p.gx[p.az + 1], p.gy[p.az + 1], tensionPoint[0], tensionPoint[1]);
+			tensionPen.Dispose();
 			g.Dispose();
 
 
@@ -551,23 +540,21 @@ namespace GarneLor
 		/// </summary>
 		public int DrawSpring(ref PictureBox pcb, List<Layout> layoutList, RotationalMove arm, CalcSpring calcSpring)
 		{
-			Pen pp;
-			int n10;
+			Pen springPen;
 		  
 			Graphics g = Graphics.FromImage(canvas);
-			n10 = arm.No;
 			//スプリング描画
-			float[] aa = new float[3];
-			float[] bb = new float[3];
+			float[] springStart = new float[3];
+			float[] springEnd = new float[3];
 
-			aa = ToGraphic(p, (int)Math.Round(calcSpring.sx0), (int)Math.Round(calcSpring.sy0));
-			bb = ToGraphic(p, (int)Math.Round(calcSpring.sx1), (int)Math.Round(calcSpring.sy1));
+			springStart = ToGraphic(p, (int)Math.Round(calcSpring.sx0), (int)Math.Round(calcSpring.sy0));
+			springEnd = ToGraphic(p, (int)Math.Round(calcSpring.sx1), (int)Math.Round(calcSpring.sy1));
 
-			pp = new Pen(Color.Green, 1);
+			springPen = new Pen(Color.Green, 1);
 
 
-			g.DrawLine(pp, aa[0], aa[1], bb[0], bb[1]);
-			pp.Dispose();
+			g.DrawLine(springPen, springStart[0], springStart[1], springEnd[0], springEnd[1]);
+			springPen.Dispose();
 			g.Dispose();
 
 			pcb.Image = canvas;

@@ -52,31 +52,31 @@ namespace GarneLor
             System.Collections.Generic.List<Layout> LayoutList,
             RotationalMove Arm)
         {
-            // gg holds the sign of pulley 2's diameter. Each later pulley is compared against it
-            // to decide which way its rotation arc points.
-            int gg = default;
+            // firstSign holds the sign of pulley 2's diameter. Each later pulley is compared
+            // against it to decide which way its rotation arc points.
+            int firstSign = default;
             int k;
             try
             {
                 // コール元の画面不能対策
                 this.canvas = new Bitmap(pcb.Width, pcb.Height);
-                SolidBrush redBr;
-                Pen bluePen, blackPen, redPen;
+                SolidBrush pulleyBrush;
+                Pen outlinePen, axisPen, beltPen;
                 Calc cl;
                 CalcLength calc;
                 Font myfont;
                 Graphics g = Graphics.FromImage(this.canvas);
                 int i;
-                Pen redPen2, whitePen, aquaPen;
+                Pen arrowPen, armPen;
                 float SmaillRad, ltop, rtop;
                 double dia;
-                float xxx, yyy, ddd, eee;
+                float xMax, yMax, yMin, eee;
                 float xLength = 0;
                 float yLength = 0;
                 eee = 0;
-                ddd = 0;
-                yyy = 0;
-                xxx = 0;
+                yMin = 0;
+                yMax = 0;
+                xMax = 0;
                 // ## データ準備
                 calc = Main.Calc.CalcLength;
                 // length_cal reports failure through lflag, so the flag is cleared before the call
@@ -125,17 +125,17 @@ namespace GarneLor
                 // The bounding box starts from pulley 2 and grows over the rest, edge = centre ±
                 // dia/2. Example: X=100, R=40 gives x range 80..120.
                 dia = Math.Abs(calc.R[2]);
-                xxx = (float)(calc.X[2] + (dia / 2));
+                xMax = (float)(calc.X[2] + (dia / 2));
                 eee = (float)(calc.X[2] - (dia / 2));
-                yyy = (float)(calc.Y[2] + (dia / 2));
-                ddd = (float)(calc.Y[2] - (dia / 2));
+                yMax = (float)(calc.Y[2] + (dia / 2));
+                yMin = (float)(calc.Y[2] - (dia / 2));
                 var loopTo1 = calc.pullyNoMax + 1;
                 for (i = 3; i <= loopTo1; i++)
                 {
                     dia = Math.Abs(calc.R[i]);
-                    if (calc.X[i] + (dia / 2) > xxx)
+                    if (calc.X[i] + (dia / 2) > xMax)
                     {
-                        xxx = (float)(calc.X[i] + (dia / 2));
+                        xMax = (float)(calc.X[i] + (dia / 2));
                     }
 
                     if (calc.X[i] - (dia / 2) < eee)
@@ -143,14 +143,14 @@ namespace GarneLor
                         eee = (float)(calc.X[i] - (dia / 2));
                     }
 
-                    if (calc.Y[i] + (dia / 2) > yyy)
+                    if (calc.Y[i] + (dia / 2) > yMax)
                     {
-                        yyy = (float)(calc.Y[i] + (dia / 2));
+                        yMax = (float)(calc.Y[i] + (dia / 2));
                     }
 
-                    if (calc.Y[i] - (dia / 2) < ddd)
+                    if (calc.Y[i] - (dia / 2) < yMin)
                     {
-                        ddd = (float)(calc.Y[i] - (dia / 2));
+                        yMin = (float)(calc.Y[i] - (dia / 2));
                     }
                 }
 
@@ -164,9 +164,9 @@ namespace GarneLor
                     ltop = (float)Arm.X;
                     SmaillRad = (float)Arm.Y;
                     dia = (float)Arm.Y;
-                    if (rtop > xxx)
+                    if (rtop > xMax)
                     {
-                        xxx = rtop;
+                        xMax = rtop;
                     }
 
                     if (ltop < eee)
@@ -174,25 +174,25 @@ namespace GarneLor
                         eee = ltop;
                     }
 
-                    if (SmaillRad > yyy)
+                    if (SmaillRad > yMax)
                     {
-                        yyy = SmaillRad;
+                        yMax = SmaillRad;
                     }
 
-                    if (dia < ddd)
+                    if (dia < yMin)
                     {
-                        ddd = (float)dia;
+                        yMin = (float)dia;
                     }
                 }
 
-                yLength = yyy - ddd;
-                xLength = xxx - eee;
+                yLength = yMax - yMin;
+                xLength = xMax - eee;
                 p.xmin = eee;
-                p.ymax = yyy;
+                p.ymax = yMax;
                 for (i = 2, loopTo1 = calc.pullyNoMax + 1; i <= loopTo1; i++)
                 {
                     p.gx[i] = calc.X[i] - eee;
-                    p.gy[i] = calc.Y[i] - yyy;
+                    p.gy[i] = calc.Y[i] - yMax;
                     // The Y axis is flipped because screen Y grows downward while millimetre Y
                     // grows upward. Origin is the box's left edge (xmin) and top edge (ymax).
                     p.gy[i] = -p.gy[i];
@@ -205,7 +205,7 @@ namespace GarneLor
                 if (Arm.No != 0)
                 {
                     p.ax = (float)(Arm.X - eee);
-                    p.ay = (float)(Arm.Y - yyy);
+                    p.ay = (float)(Arm.Y - yMax);
                     p.ay = -p.ay;
                 }
 
@@ -252,40 +252,40 @@ namespace GarneLor
                 }
 
                 dia = Math.Abs((double)p.wd[1] / 2);
-                xxx = (float)(p.gx[1] + dia);
-                yyy = (float)(p.gy[1] + dia);
+                xMax = (float)(p.gx[1] + dia);
+                yMax = (float)(p.gy[1] + dia);
                 var loopTo4 = calc.pullyNoMax + 1;
                 for (i = 2; i <= loopTo4; i++)
                 {
                     dia = Math.Abs((double)p.wd[i] / 2);
-                    if (p.gx[i] + dia > xxx)
+                    if (p.gx[i] + dia > xMax)
                     {
-                        xxx = (float)(p.gx[i] + dia);
+                        xMax = (float)(p.gx[i] + dia);
                     }
 
-                    if (p.gy[i] + dia > yyy)
+                    if (p.gy[i] + dia > yMax)
                     {
-                        yyy = (float)(p.gy[i] + dia);
+                        yMax = (float)(p.gy[i] + dia);
                     }
                 }
 
                 if (Arm.No != 0)
                 {
-                    if (p.ax > xxx)
+                    if (p.ax > xMax)
                     {
-                        xxx = p.ax;
+                        xMax = p.ax;
                     }
 
-                    if (p.ay > yyy)
+                    if (p.ay > yMax)
                     {
-                        yyy = p.ay;
+                        yMax = p.ay;
                     }
                 }
 
                 // Centres the scaled drawing in a fixed 450 by 260 area, not the PictureBox size.
                 // Example: right extent 350 gives xdif = 50.
-                p.xdif = (450 - xxx) / 2;
-                p.ydif = (260 - yyy) / 2;
+                p.xdif = (450 - xMax) / 2;
+                p.ydif = (260 - yMax) / 2;
                 var loopTo5 = calc.pullyNoMax + 1;
                 for (i = 2; i <= loopTo5; i++)
                 {
@@ -304,17 +304,16 @@ namespace GarneLor
                 }
 
                 // 図面作成
-                redBr = new SolidBrush(this.GetArgbCollor("#0071bb"));
-                bluePen = new Pen(Color.Black, 1);
-                blackPen = new Pen(Color.Black, 1);
-                redPen = new Pen(Color.Blue, (float)1);
-                whitePen = new Pen(Color.White, 2);
-                redPen2 = new Pen(Color.White, 2);
-                aquaPen = new Pen(Color.Red, 1);
+                pulleyBrush = new SolidBrush(this.GetArgbCollor("#0071bb"));
+                outlinePen = new Pen(Color.Black, 1);
+                axisPen = new Pen(Color.Black, 1);
+                beltPen = new Pen(Color.Blue, (float)1);
+                arrowPen = new Pen(Color.White, 2);
+                armPen = new Pen(Color.Red, 1);
 
                 g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias;
-                blackPen.CustomEndCap = new System.Drawing.Drawing2D.AdjustableArrowCap(3, 3);
-                redPen2.CustomEndCap = new System.Drawing.Drawing2D.AdjustableArrowCap(3, 3);
+                axisPen.CustomEndCap = new System.Drawing.Drawing2D.AdjustableArrowCap(3, 3);
+                arrowPen.CustomEndCap = new System.Drawing.Drawing2D.AdjustableArrowCap(3, 3);
                 var loopTo6 = calc.pullyNoMax + 1;
                 for (i = 2; i <= loopTo6; i++)
                 {
@@ -326,57 +325,57 @@ namespace GarneLor
                     SmaillRad = (float)(Math.Abs(p.wd[i]) / 1.2);
                     if (i == 2)
                     {
-                        g.FillEllipse(redBr, p.gx[i] - Math.Abs(p.wd[i] / 2f), p.gy[i] - Math.Abs(p.wd[i] / 2f), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
+                        g.FillEllipse(pulleyBrush, p.gx[i] - Math.Abs(p.wd[i] / 2f), p.gy[i] - Math.Abs(p.wd[i] / 2f), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
 
                         // draw left
                         if (InputData.Rotation == 0)
                         {
-                            g.DrawArc(redPen2, ltop, eee, rtop, SmaillRad, -90, 90);
+                            g.DrawArc(arrowPen, ltop, eee, rtop, SmaillRad, -90, 90);
                         }
                         else
                         {
-                            g.DrawArc(redPen2, ltop, eee, rtop, SmaillRad, -90, -90);
+                            g.DrawArc(arrowPen, ltop, eee, rtop, SmaillRad, -90, -90);
                         }
 
                         if (p.wd[i] < 0)
                         {
-                            gg = -1;
+                            firstSign = -1;
                         }
                         else
                         {
-                            gg = 1;
+                            firstSign = 1;
                         }
                     }
 
                     // 2005/12/14 JIRA-39対応
-                    if (p.wd[i] * gg < 0)
+                    if (p.wd[i] * firstSign < 0)
                     {
-                        g.FillEllipse(redBr, p.gx[i] - Math.Abs(p.wd[i] / 2f), p.gy[i] - Math.Abs(p.wd[i] / 2f), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
+                        g.FillEllipse(pulleyBrush, p.gx[i] - Math.Abs(p.wd[i] / 2f), p.gy[i] - Math.Abs(p.wd[i] / 2f), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
                         // draw left
                         if (InputData.Rotation == 0)
                         {
-                            g.DrawArc(redPen2, ltop, eee, rtop, SmaillRad, -90, -90);
+                            g.DrawArc(arrowPen, ltop, eee, rtop, SmaillRad, -90, -90);
                         }
                         else
                         {
-                            g.DrawArc(redPen2, ltop, eee, rtop, SmaillRad, -90, 90);
+                            g.DrawArc(arrowPen, ltop, eee, rtop, SmaillRad, -90, 90);
                         }
                     }
                     else
                     {
-                        g.FillEllipse(redBr, p.gx[i] - Math.Abs(p.wd[i] / 2f), p.gy[i] - Math.Abs(p.wd[i] / 2f), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
+                        g.FillEllipse(pulleyBrush, p.gx[i] - Math.Abs(p.wd[i] / 2f), p.gy[i] - Math.Abs(p.wd[i] / 2f), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
                         // draw left
                         if (InputData.Rotation == 0)
                         {
-                            g.DrawArc(redPen2, ltop, eee, rtop, SmaillRad, -90, 90);
+                            g.DrawArc(arrowPen, ltop, eee, rtop, SmaillRad, -90, 90);
                         }
                         else
                         {
-                            g.DrawArc(redPen2, ltop, eee, rtop, SmaillRad, -90, -90);
+                            g.DrawArc(arrowPen, ltop, eee, rtop, SmaillRad, -90, -90);
                         }
                     }
 
-                    g.DrawEllipse(bluePen, p.gx[i] - Math.Abs(p.wd[i] / 2f), p.gy[i] - Math.Abs(p.wd[i] / 2f), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
+                    g.DrawEllipse(outlinePen, p.gx[i] - Math.Abs(p.wd[i] / 2f), p.gy[i] - Math.Abs(p.wd[i] / 2f), Math.Abs(p.wd[i]), Math.Abs(p.wd[i]));
                     myfont = new Font("consolas", 7);
                     // Labels are one-based pulley numbers: slot i shows i-1.
                     k = i - 1;
@@ -388,7 +387,7 @@ namespace GarneLor
                     eee = (float)(p.gy[i] - ((double)p.wd[i] / 2 * Math.Cos(calc.ang3[i - 1])));
                     rtop = (float)((double)p.gx[i + 1] - ((double)p.wd[i + 1] / 2 * Math.Sin(calc.ang3[i - 1])));
                     SmaillRad = (float)((double)p.gy[i + 1] - ((double)p.wd[i + 1] / 2 * Math.Cos(calc.ang3[i - 1])));
-                    g.DrawLine(redPen, ltop, eee, rtop, SmaillRad);
+                    g.DrawLine(beltPen, ltop, eee, rtop, SmaillRad);
                 }
 
                 // アーム表示
@@ -397,26 +396,25 @@ namespace GarneLor
                     p.az = Arm.No;
                     // The arm line runs from the arm point to the selected pulley. Arm number az
                     // maps to slot az+1.
-                    g.DrawLine(aquaPen, p.ax, p.ay, p.gx[p.az + 1], p.gy[p.az + 1]);
+                    g.DrawLine(armPen, p.ax, p.ay, p.gx[p.az + 1], p.gy[p.az + 1]);
                 }
 
                 // 座標
                 // scale
-                g.DrawLine(blackPen, 10, pcb.Height - 10, 60, pcb.Height - 10);
+                g.DrawLine(axisPen, 10, pcb.Height - 10, 60, pcb.Height - 10);
                 // scale
-                g.DrawLine(blackPen, 10, pcb.Height - 10, 10, pcb.Height - 50);
+                g.DrawLine(axisPen, 10, pcb.Height - 10, 10, pcb.Height - 50);
                 myfont = new Font("Source Code Pro", 6);
                 g.DrawString("Y", myfont, Brushes.Black, 1, pcb.Height - 30);
                 g.DrawString("X", myfont, Brushes.Black, 30, pcb.Height - 10);
                 myfont.Dispose();
-                bluePen.Dispose();
-                blackPen.Dispose();
-                redPen.Dispose();
-                whitePen.Dispose();
-                redPen2.Dispose();
-                aquaPen.Dispose();
+                outlinePen.Dispose();
+                axisPen.Dispose();
+                beltPen.Dispose();
+                arrowPen.Dispose();
+                armPen.Dispose();
                 g.Dispose();
-                redBr.Dispose();
+                pulleyBrush.Dispose();
                 pcb.Image = this.canvas;
                 k = 0;
             }
@@ -556,23 +554,17 @@ namespace GarneLor
         /// <param name="Arm">回転移動スプロケット移動数データ</param>
         public int DrawTension(ref PictureBox pcb, System.Collections.Generic.List<Layout> LayoutList, RotationalMove Arm, CalcTension CalcTension)
         {
-            Pen aquaPen;
-            int i;
+            Pen tensionPen;
             // Draws on the canvas from the last DrawPicture call. Calling this first, when canvas
             // is null, throws.
             Graphics g = Graphics.FromImage(this.canvas);
-            i = Arm.No;
-            {
-                var withBlock = p;
-                var withBlock1 = CalcTension;
-                float[] 座標 = new float[3];
-                座標 = this.ToGraphic(p, (int)Math.Round(withBlock1.qx), (int)Math.Round(withBlock1.qy));
-                aquaPen = new Pen(Color.Aqua, 1);
-                // The tension line starts at the arm pulley chosen by az, which DrawPicture sets.
-                g.DrawLine(aquaPen, withBlock.gx[withBlock.az + 1], withBlock.gy[withBlock.az + 1], 座標[0], 座標[1]);
-                aquaPen.Dispose();
-                g.Dispose();
-            }
+            float[] 座標 = new float[3];
+            座標 = this.ToGraphic(p, (int)Math.Round(CalcTension.qx), (int)Math.Round(CalcTension.qy));
+            tensionPen = new Pen(Color.Aqua, 1);
+            // The tension line starts at the arm pulley chosen by az, which DrawPicture sets.
+            g.DrawLine(tensionPen, p.gx[p.az + 1], p.gy[p.az + 1], 座標[0], 座標[1]);
+            tensionPen.Dispose();
+            g.Dispose();
 
             pcb.Image = this.canvas;
             return 0;
@@ -585,19 +577,17 @@ namespace GarneLor
         /// <param name="Arm">回転移動スプロケット移動数データ</param>
         public int DrawSpring(ref PictureBox pcb, System.Collections.Generic.List<Layout> LayoutList, RotationalMove Arm, CalcSpring CalcSpring)
         {
-            int i;
             Graphics g = Graphics.FromImage(this.canvas);
-            Pen myPen;
-            i = Arm.No;
+            Pen springPen;
             float[] 座標0 = new float[3];
             float[] 座標1 = new float[3];
             // Spring end points come in as millimetres and are rounded to whole millimetres before
             // conversion.
             座標0 = this.ToGraphic(p, (int)Math.Round(CalcSpring.sx0), (int)Math.Round(CalcSpring.sy0));
             座標1 = this.ToGraphic(p, (int)Math.Round(CalcSpring.sx1), (int)Math.Round(CalcSpring.sy1));
-            myPen = new Pen(Color.Green, 1);
-            g.DrawLine(myPen, 座標0[0], 座標0[1], 座標1[0], 座標1[1]);
-            myPen.Dispose();
+            springPen = new Pen(Color.Green, 1);
+            g.DrawLine(springPen, 座標0[0], 座標0[1], 座標1[0], 座標1[1]);
+            springPen.Dispose();
             g.Dispose();
             pcb.Image = this.canvas;
             return 0;
