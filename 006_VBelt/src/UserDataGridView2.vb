@@ -54,9 +54,9 @@ Public Class UserDataGridView2
     Public Function ProcessEnterKey(ByVal keyData As Keys, Optional ByVal flag As Boolean = False) As Boolean
         If CurrentCell Is Nothing Then Return False
         ' Starting cell, restored when no editable target exists.
-        Dim col6 As Integer = CurrentCell.ColumnIndex
-        Dim row As Integer = CurrentCell.RowIndex
-        Dim ReadOnly_ As Boolean = False
+        Dim startCol As Integer = CurrentCell.ColumnIndex
+        Dim startRow As Integer = CurrentCell.RowIndex
+        Dim belowReadOnly As Boolean = False
 
         If (keyData And Keys.KeyCode) = Keys.Enter Or ((keyData And Keys.KeyCode) = Keys.Tab And flag = False) Then
 #Region "Skip ReadOnly Column"
@@ -70,16 +70,16 @@ Public Class UserDataGridView2
                     CurrentCell = Rows(0).Cells(CurrentCell.ColumnIndex + 1)
                     If Rows(CurrentCell.RowIndex).Cells(CurrentCell.ColumnIndex).ReadOnly = False Then Return True
                 ElseIf CurrentCell.RowIndex + 1 >= RowCount - 1 AndAlso CurrentCell.ColumnIndex = ColumnCount - 1 Then
-                    CurrentCell = Rows(row).Cells(col6)
+                    CurrentCell = Rows(startRow).Cells(startCol)
                     Return True
                 End If
-                ReadOnly_ = Rows(CurrentCell.RowIndex + 1).Cells(CurrentCell.ColumnIndex).ReadOnly
+                belowReadOnly = Rows(CurrentCell.RowIndex + 1).Cells(CurrentCell.ColumnIndex).ReadOnly
                 ' Rows from GridMaxRows - 1 down are never entered by moving forward; e.g. with
                 ' GridMaxRows = 10 the move wraps after row 8. With the default of 0, every
                 ' forward move wraps to the next column.
                 If CurrentCell.RowIndex + 1 >= GridMaxRows - 1 Then
                     If CurrentCell.ColumnIndex = ColumnCount - 1 Then
-                        CurrentCell = Rows(row).Cells(col6)
+                        CurrentCell = Rows(startRow).Cells(startCol)
                         Return True
                     Else
                         CurrentCell = Rows(0).Cells(CurrentCell.ColumnIndex + 1)
@@ -89,9 +89,9 @@ Public Class UserDataGridView2
                     ' column.
                     If Rows(CurrentCell.RowIndex).Cells(CurrentCell.ColumnIndex).ReadOnly = False Then Return True
 
-                ElseIf ReadOnly_ = True Then
+                ElseIf belowReadOnly = True Then
                     If CurrentCell.RowIndex + 1 >= GridMaxRows - 1 Then
-                        CurrentCell = Rows(row).Cells(col6)
+                        CurrentCell = Rows(startRow).Cells(startCol)
                         Return True
                     End If
                     ' Steps onto the read-only cell and loops; each step sets CurrentCell, so its
@@ -120,9 +120,9 @@ Public Class UserDataGridView2
                     End If
 
                 ElseIf CurrCell.ColumnIndex = 3 And CurrCell.RowIndex = 0 Then
-                    Dim colindex6, rowindex6 As Integer
-                    rowindex6 = CurrCell.RowIndex
-                    colindex6 = CurrCell.ColumnIndex
+                    Dim fromCol, fromRow As Integer
+                    fromRow = CurrCell.RowIndex
+                    fromCol = CurrCell.ColumnIndex
                     ' Searches up from row RowCount - 2 of the previous column, at most RowCount +
                     ' 1 steps; if nothing is editable the current cell is left unchanged.
                     For X As Integer = RowCount To 0 Step -1
@@ -134,7 +134,7 @@ Public Class UserDataGridView2
                             If Rows(CurrCell.RowIndex).Cells(CurrCell.ColumnIndex).ReadOnly = False Then Me.CurrentCell = CurrCell : Return True
                         End If
 
-                        If X = 0 Then CurrCell = Rows(rowindex6).Cells(colindex6) : Return True
+                        If X = 0 Then CurrCell = Rows(fromRow).Cells(fromCol) : Return True
                     Next
 
                 End If
