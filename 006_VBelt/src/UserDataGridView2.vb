@@ -62,10 +62,7 @@ Public Class UserDataGridView2
 #Region "Skip ReadOnly Column"
             While True
                 ' The last row (RowCount - 1) is never entered; from the row above it in the last
-                ' column the cell stays put.
-                If CurrentCell.ColumnIndex = ColumnCount - 1 And CurrentCell.RowIndex + 1 >= RowCount - 1 Then
-                    Return True
-                End If
+                ' column the cursor goes back to where it started.
                 If CurrentCell.RowIndex + 1 >= RowCount - 1 AndAlso CurrentCell.ColumnIndex < ColumnCount - 1 Then
                     CurrentCell = Rows(0).Cells(CurrentCell.ColumnIndex + 1)
                     If Rows(CurrentCell.RowIndex).Cells(CurrentCell.ColumnIndex).ReadOnly = False Then Return True

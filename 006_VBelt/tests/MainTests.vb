@@ -130,6 +130,10 @@ Public Class MainTests
             m.grdTransmission.ProcessEnterKey(Keys.Enter)
             Assert.Equal(0, m.grdTransmission.CurrentCell.RowIndex)
             Assert.Equal(3, m.grdTransmission.CurrentCell.ColumnIndex)
+            ' Below the driver's power only read-only loads follow: Enter leaves the cursor where it was.
+            m.grdTransmission.CurrentCell = m.grdTransmission.Rows(1).Cells(3)
+            Assert.True(m.grdTransmission.ProcessEnterKey(Keys.Enter))
+            Assert.Equal(1, m.grdTransmission.CurrentCell.RowIndex)
         Finally
             m.Close()
         End Try
