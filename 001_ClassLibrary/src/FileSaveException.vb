@@ -12,7 +12,7 @@ Public Class FileSaveException
     End Sub
 
     Public Sub New(ByVal param1 As String, ByVal param2 As String)
-        MyBase.New("ファイル保存エラーです。")
+        MyBase.New("")
         _Param1 = param1
         _Param2 = param2
     End Sub

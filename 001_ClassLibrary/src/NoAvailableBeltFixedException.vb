@@ -18,7 +18,7 @@ Public Class NoAvailableBeltFixedException
     End Sub
 
     Public Sub New(ByVal No As Integer, ByVal errMsg As String)
-        MyBase.New("製造可能なベルトが存在しません。")
+        MyBase.New("")
         _ErrNo = No
 
         _ErrMsg = errMsg
